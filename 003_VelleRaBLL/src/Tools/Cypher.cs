@@ -1,0 +1,60 @@
+using System;
+using System.Text;
+using System.IO;
+using System.Security.Cryptography;
+
+namespace VelleRa.BLL.Tools
+{
+  public static class Cypher
+  {
+    private static byte[] _key = { 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00 };
+    private static byte[] _iv = { 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00 };
+
+    static public string Encrypt(string text)
+    {
+      // Encode the text:
+      byte[] textBytes = System.Text.Encoding.Unicode.GetBytes(text);
+
+      // Create encrypted stream:
+      MemoryStream ms = new MemoryStream();
+      DESCryptoServiceProvider dESProvider = new DESCryptoServiceProvider();
+      ICryptoTransform dESencrypt = dESProvider.CreateEncryptor(_key, _iv);
+      CryptoStream encStream = new CryptoStream(ms, dESencrypt, CryptoStreamMode.Write);
+
+      // Write the data and make it do the encryption 
+      encStream.Write(textBytes, 0, textBytes.Length);
+      encStream.FlushFinalBlock();
+
+      // Return the encrypted buffer
+      return Convert.ToBase64String(ms.ToArray());
+    }
+
+    static public string Decrypt(string text)
+    {
+      byte[] textBytes = Convert.FromBase64String(text);
+
+      // Create a decrypted stream 
+      DESCryptoServiceProvider dESProvider = new DESCryptoServiceProvider();
+      MemoryStream ms = new MemoryStream(textBytes);
+
+      ICryptoTransform dESdecrypt = dESProvider.CreateDecryptor(_key, _iv);
+      CryptoStream decStream = new CryptoStream(ms, dESdecrypt, CryptoStreamMode.Read);
+
+      // Get the result back 
+      StreamReader sReader = new StreamReader(decStream, System.Text.Encoding.Unicode);
+      return sReader.ReadToEnd();
+    }
+
+    static public CypherKeys GenerateKeyAndIV()
+    {
+      DESCryptoServiceProvider dESProvider = new DESCryptoServiceProvider();
+      dESProvider.GenerateKey();
+      dESProvider.GenerateIV();
+
+      CypherKeys cypherKeys = new CypherKeys();
+      cypherKeys.Key = Encoding.Unicode.GetString(dESProvider.Key, 0, dESProvider.Key.Length);
+      cypherKeys.IV = Encoding.Unicode.GetString(dESProvider.IV, 0, dESProvider.IV.Length);
+      return cypherKeys;
+    }
+  }
+}
