@@ -99,7 +99,7 @@ namespace VelleRa.DAL
         /// Executes the given query (single result requested) replacing the given parameters, and returns 
         /// the dataset with the resulting records.
         /// </summary>
-        public static DataSet ExecuteDataset(string commandText, XParam[] parameters)
+        public static DataSet ExecuteDataset(string commandText, params XParam[] parameters)
         {
             DataSet ds = new DataSet();
             IDbConnection con = GetNewConnection();
@@ -119,7 +119,7 @@ namespace VelleRa.DAL
         /// Executes the given query (single result requested) replacing the given parameters, and returns 
         /// the first column/first row value as an object.
         /// </summary>
-        public static object ExecuteScalar(string commandText, XParam[] parameters)
+        public static object ExecuteScalar(string commandText, params XParam[] parameters)
         {
             object o = new object();
             IDbConnection con = GetNewConnection();
@@ -137,7 +137,7 @@ namespace VelleRa.DAL
         /// Executes the given query (single result requested) replacing the given parameters, and returns 
         /// the first column/first row value as an object.
         /// </summary>
-        public static object ExecuteScalar(IDbTransaction trx, string commandText, XParam[] parameters)
+        public static object ExecuteScalar(IDbTransaction trx, string commandText, params XParam[] parameters)
         {
             object o = new object();
             IDbConnection con = trx.Connection;
@@ -197,7 +197,8 @@ namespace VelleRa.DAL
                 ArrayList usedParamIndexes = new ArrayList(parameters.Length);
                 do
                 {
-                    if (com.CommandText.IndexOf(parameters[ubnd].Name) != com.CommandText.LastIndexOf(parameters[ubnd].Name)
+                    // wait while a longer parameter name that starts with this one is still in the text
+                    if (Array.Exists(parameters, p => p.Name.Length > parameters[ubnd].Name.Length && p.Name.StartsWith(parameters[ubnd].Name) && com.CommandText.Contains(p.Name))
                         || usedParamIndexes.Contains(ubnd))
                     {
                         if (ubnd == parameters.GetLowerBound(0))

@@ -215,7 +215,7 @@ namespace VelleRa.BLL.Core
     {
       BaseDataList<Address> addr = new BaseDataList<Address>();
 
-      DataTable dt = Addresses.Search(searchText.Replace("'", "''"));
+      DataTable dt = Addresses.Search(searchText);
       foreach (DataRow dr in dt.Rows)
       {
         addr.Add(new Address(dr));

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
-using VelleRa.DAL.PC;
+using VelleRa.DAL;
 
 namespace VelleRa.BLL.Core
 {
@@ -34,7 +34,7 @@ namespace VelleRa.BLL.Core
                 // only weights of 0.9–58 and heights of 38–150, bounds included.
                 if (analysisType == NSAnalysisType.StandardWithFlag0)
                 {
-                    if (rec.GetFlag() != DataFlag.Normal) continue;
+                    if (rec.GetFlag() != Flag.None) continue;
                 }
                 else if (analysisType == NSAnalysisType.MELVADEXGlobalDatabase)
                 {

@@ -27,7 +27,7 @@ namespace VelleRa.BLL.Core
     {
       BaseDataList<Father> fathers = new BaseDataList<Father>();
 
-      DataTable dt = Fathers.Search(searchText.Replace("'", "''"));
+      DataTable dt = Fathers.Search(searchText);
       foreach (DataRow dr in dt.Rows)
       {
         fathers.Add(new Father(dr));

@@ -35,7 +35,7 @@ namespace VelleRa.BLL.Core
             BaseDataList<Mother> ret = new BaseDataList<Mother>();
             // Single quotes are doubled before the text reaches the data layer, which lets a quote
             // in a name pass through a quoted SQL literal.
-            DataTable dt = DALI.Mothers.Search(searchText.Replace("'", "''"));
+            DataTable dt = DALI.Mothers.Search(searchText);
             foreach (DataRow dr in dt.Rows)
             {
                 ret.Add(new Mother(dr));

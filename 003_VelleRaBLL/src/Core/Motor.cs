@@ -166,7 +166,7 @@ namespace VelleRa.BLL.Core
             //Every child's visit should be evaluated older to newest
             foreach (Visit v in c.Visits)
             {
-                System.Diagnostics.Debug.Print("Evaluate old visit for mm with id " + v.Id 
+                System.Diagnostics.Debug.Print("Evaluate old visit for mm with id " + v.Date 
                     + " and calculate age at assesment " + AnthroComputation.GetAgeInMonths(c.DateOfBirth.Value, v.Date));
                 // Visits on the current date are excluded, so currentVisit's own values are read
                 // only in the last step.
@@ -175,19 +175,19 @@ namespace VelleRa.BLL.Core
                 //Start by oldest mm and continue to newest
                 foreach (MotorMilestone mm in MotorMilestone.GetValues(typeof(MotorMilestone)))
                 {
-                    System.Diagnostics.Debug.Print("Checking state of " + mm.ToString() + "for " + v.Id);
+                    System.Diagnostics.Debug.Print("Checking state of " + mm.ToString() + "for " + v.Date);
                     if (!mmFoundInVisits[(int)mm])
                     {
-                        System.Diagnostics.Debug.Print("Not found yet " + mm.ToString() + "for " + v.Id);
+                        System.Diagnostics.Debug.Print("Not found yet " + mm.ToString() + "for " + v.Date);
                         bool? mmValue = v.GetMMValue(mm);
                         if (mmValue != null)
                         {
-                            System.Diagnostics.Debug.Print("Found " + mm.ToString() + "for " + v.Id + " mmvalue " + mmValue.Value);
+                            System.Diagnostics.Debug.Print("Found " + mm.ToString() + "for " + v.Date + " mmvalue " + mmValue.Value);
                             // Once a milestone is achieved in an earlier visit, that state is kept
                             // and later visits cannot change it.
                             if (v.GetMMValue(mm).Value == true)
                             {
-                                System.Diagnostics.Debug.Print("True " + mm.ToString() + " for " + v.Id);
+                                System.Diagnostics.Debug.Print("True " + mm.ToString() + " for " + v.Date);
                                 states[(int)mm] = GetMMState(mm, AnthroComputation.GetAgeInMonths(
                                     c.DateOfBirth.Value, v.Date), true, true, hasOlder[(int)mm]);
                                 mmFoundInVisits[(int)mm] = true;
@@ -195,7 +195,7 @@ namespace VelleRa.BLL.Core
                             }
                             else
                             {
-                                System.Diagnostics.Debug.Print("False " + mm.ToString() + " for " + v.Id);
+                                System.Diagnostics.Debug.Print("False " + mm.ToString() + " for " + v.Date);
                                 //old not achieved
                                 MotorMilestoneState computedState = GetMMState(mm, AnthroComputation.GetAgeInMonths(c.DateOfBirth.Value, v.Date),
                                     true, false, false);
@@ -219,12 +219,12 @@ namespace VelleRa.BLL.Core
                 }
             }
 
-            Debug.Print("sitting state " + states[(int)MotorMilestone.Sitting].ToString());
-            Debug.Print("hands and knees state " + states[(int)MotorMilestone.HandsAndKneesCrawling].ToString());
-            Debug.Print("standing state " + states[(int)MotorMilestone.Standing].ToString());
-            Debug.Print("walking state " + states[(int)MotorMilestone.Walking].ToString());
-            Debug.Print("running state " + states[(int)MotorMilestone.RunningSkills].ToString());
-            Debug.Print("stairs up state " + states[(int)MotorMilestone.StairsUpWithHandRailOrWallSupport].ToString());
+            Debug.Print("sitting state " + states[(int)MotorMilestone.MM1].ToString());
+            Debug.Print("hands and knees state " + states[(int)MotorMilestone.MM2].ToString());
+            Debug.Print("standing state " + states[(int)MotorMilestone.MM3].ToString());
+            Debug.Print("walking state " + states[(int)MotorMilestone.MM4].ToString());
+            Debug.Print("running state " + states[(int)MotorMilestone.MM5].ToString());
+            Debug.Print("stairs up state " + states[(int)MotorMilestone.MM6].ToString());
 
             return states;
         }

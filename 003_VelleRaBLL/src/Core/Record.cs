@@ -51,7 +51,7 @@ namespace VelleRa.BLL.Core
 		private string _district, _province, _addressState, _country, 
 			_salbLevel1, _salbLevel2, _salbLevel1Name, _salbLevel2Name = null;
 
-		private AnthropometricResult _anthroResult = null;
+		private AnthropometricResult _anthroResult;
 		private bool _anthroResultIsObsolete = true;
 		#endregion
 
@@ -832,7 +832,7 @@ namespace VelleRa.BLL.Core
 			if (IsFlagged(Indicator.Weight4LengthOrHeight))
 				return Flag.W4LHZ; // FlaggedWeight4Height
 			
-			if (IsFlagged(Indicator.BMI4Age) && AnthroComputation.NSCurrentStandards == NutrionalSurveyStandards.MELVADEX97_References)
+			if (IsFlagged(Indicator.BMI4Age) && AnthroComputation.NSCurrentStandards == AnthroMode.MELVADEX)
 				return Flag.BMI4AZ; // Flagged only in BMI.
 			
 			return Flag.None;

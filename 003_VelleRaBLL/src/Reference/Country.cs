@@ -4,7 +4,7 @@ using System.Collections.Generic;
 using System.Data;
 using VelleRa.DAL;
 using VelleRa.DAL.Reference;
-using VelleRa.BLL.Tools.ImportExport;
+using static VelleRa.BLL.Tools.ImportExport;
 
 namespace VelleRa.BLL.Reference
 {

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Data;
 using VelleRa.DAL;
 using VelleRa.DAL.Reference;
-using VelleRa.BLL.Tools.ImportExport;
+using static VelleRa.BLL.Tools.ImportExport;
 
 namespace VelleRa.BLL.Reference
 {
@@ -23,7 +23,7 @@ namespace VelleRa.BLL.Reference
       if (withNull)
         strings.Add(string.Empty);
 
-      DataTable dt = VelleRa.DAL.Reference.GeographicalData.GetList(dataType);
+      DataTable dt = VelleRa.DAL.Reference.GeographicalData.GetList((VelleRa.DAL.Reference.GeographicalData.DataType)dataType);
       foreach (DataRow dr in dt.Rows)
         strings.Add((string)dr["Name"]);
 
@@ -47,7 +47,7 @@ namespace VelleRa.BLL.Reference
           if (name.Length == 0)
             throw new FormatException("The state/province/district name is mandatory.");
 
-          VelleRa.DAL.Reference.GeographicalData.AddOrUpdate(trx, dataType, name);
+          VelleRa.DAL.Reference.GeographicalData.AddOrUpdate(trx, (VelleRa.DAL.Reference.GeographicalData.DataType)dataType, name);
         }
 
         trx.Commit();
@@ -71,7 +71,7 @@ namespace VelleRa.BLL.Reference
 
       try
       {
-        VelleRa.DAL.Reference.GeographicalData.DeleteAll(trx, dataType);
+        VelleRa.DAL.Reference.GeographicalData.DeleteAll(trx, (VelleRa.DAL.Reference.GeographicalData.DataType)dataType);
         trx.Commit();
       }
       catch (Exception ex)

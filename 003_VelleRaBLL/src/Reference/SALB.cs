@@ -5,7 +5,7 @@ using System.Collections.Generic;
 
 using VelleRa.DAL.Reference;
 using VelleRa.DAL;
-using VelleRa.BLL.Tools.ImportExport;
+using static VelleRa.BLL.Tools.ImportExport;
 
 
 namespace VelleRa.BLL.Reference
