@@ -72,7 +72,7 @@ Module Program
         currentDomain.SetPrincipalPolicy(PrincipalPolicy.WindowsPrincipal)
         Dim currentPrincipal As WindowsPrincipal = DirectCast(Thread.CurrentPrincipal, WindowsPrincipal)
         'When it is the adminstrator running the app, set the current user as Admin, so that he can access the admin tools.
-        [Global].CurrentUser = User.CreateDummyUser(Thread.CurrentPrincipal.Identity.Name, If(currentPrincipal.IsInRole(WindowsBuiltInRole.Administrator), UserRole.Admin, UserRole.Clinician))
+        [Global].CurrentUser = User.CreateDummyUser(Thread.CurrentPrincipal.Identity.Name, If(currentPrincipal.IsInRole(WindowsBuiltInRole.Administrator), UserRole.Administrator, UserRole.StandardUser))
 
         'Translate the application to the language previously selected by the user (stored in the configuration file).
         Try

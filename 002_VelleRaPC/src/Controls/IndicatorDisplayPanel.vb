@@ -24,9 +24,9 @@ Partial Public Class IndicatorDisplayPanel
         Dim c As Integer = System.Enum.GetValues(GetType(BLL.Indicator)).Length
 
         ReDim Me._percentileTrackBars(c - 1)
-        Me._percentileTrackBars(BLL.Indicator.W4LH) = Me.tkbW4LH
-        Me._percentileTrackBars(BLL.Indicator.W4A) = Me.tkbW4A
-        Me._percentileTrackBars(BLL.Indicator.Lh4Age) = Me.tkbLH4A
+        Me._percentileTrackBars(BLL.Indicator.Weight4LengthOrHeight) = Me.tkbW4LH
+        Me._percentileTrackBars(BLL.Indicator.Weight4Age) = Me.tkbW4A
+        Me._percentileTrackBars(BLL.Indicator.LengthOrHeight4Age) = Me.tkbLH4A
         Me._percentileTrackBars(BLL.Indicator.Bmi4Age) = Me.tkbBMI4A
         Me._percentileTrackBars(BLL.Indicator.Hc4Age) = Me.tkbHC4A
         Me._percentileTrackBars(BLL.Indicator.MUAC4Age) = Me.tkbMUAC4A
@@ -34,9 +34,9 @@ Partial Public Class IndicatorDisplayPanel
         Me._percentileTrackBars(BLL.Indicator.SSF4Age) = Me.tkbSSF4A
 
         ReDim Me._percentileLabels(c - 1)
-        Me._percentileLabels(BLL.Indicator.W4LH) = Me.lblW4LHP
-        Me._percentileLabels(BLL.Indicator.W4A) = Me.lblW4AP
-        Me._percentileLabels(BLL.Indicator.Lh4Age) = Me.lblLH4AP
+        Me._percentileLabels(BLL.Indicator.Weight4LengthOrHeight) = Me.lblW4LHP
+        Me._percentileLabels(BLL.Indicator.Weight4Age) = Me.lblW4AP
+        Me._percentileLabels(BLL.Indicator.LengthOrHeight4Age) = Me.lblLH4AP
         Me._percentileLabels(BLL.Indicator.Bmi4Age) = Me.lblBMI4AP
         Me._percentileLabels(BLL.Indicator.Hc4Age) = Me.lblHC4AP
         Me._percentileLabels(BLL.Indicator.MUAC4Age) = Me.lblMUAC4AP
@@ -45,9 +45,9 @@ Partial Public Class IndicatorDisplayPanel
 
         ReDim Me._zScoreLabels(c - 1)
 
-        Me._zScoreLabels(BLL.Indicator.W4LH) = Me.lblW4LHZ
-        Me._zScoreLabels(BLL.Indicator.W4A) = Me.lblW4AZ
-        Me._zScoreLabels(BLL.Indicator.Lh4Age) = Me.lblLH4AZ
+        Me._zScoreLabels(BLL.Indicator.Weight4LengthOrHeight) = Me.lblW4LHZ
+        Me._zScoreLabels(BLL.Indicator.Weight4Age) = Me.lblW4AZ
+        Me._zScoreLabels(BLL.Indicator.LengthOrHeight4Age) = Me.lblLH4AZ
         Me._zScoreLabels(BLL.Indicator.Bmi4Age) = Me.lblBMI4AZ
         Me._zScoreLabels(BLL.Indicator.Hc4Age) = Me.lblHC4AZ
         Me._zScoreLabels(BLL.Indicator.MUAC4Age) = Me.lblMUAC4AZ

@@ -241,7 +241,7 @@ Partial Public Class ACMain
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedH4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.Height4Age)
+        Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.LengthOrHeight4Age)
         gr.ShowDialog()
     End Sub
 
@@ -321,7 +321,7 @@ Partial Public Class ACMain
         res = AnthroComputation.GetAnthroResult( _
             If(cbDateIsUnknown.Checked = False, CType(dtpDateOfBirth.Value.Date, Date?), Nothing), _
             CType(dtpDateOfVisit.Value.Date, Date?), _
-            If(rbSexFemale.Checked, Gender.Female, Gender.Male), _
+            If(rbSexFemale.Checked, Gender.Girl, Gender.Boy), _
             nudWeight.Value, _
             nudHeight.Value, _
             rbMeasuredRecumbent.Checked, _
@@ -330,7 +330,7 @@ Partial Public Class ACMain
             nudMUAC.Value, _
             nudTSF.Value, _
             nudSSF.Value, _
-            AnthroMode.Calculator)
+            AnthroMode.MELVADEX)
         ' Kept for the graph buttons, which always chart the most recent calculation.
         _anthroRes = res
         indicatorDisplayPanel.DisplayResult(res)

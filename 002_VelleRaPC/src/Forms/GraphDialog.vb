@@ -237,7 +237,7 @@ Namespace Forms
             Dim xTag1 As Double() = New Double(0) {ordinate.XCoord(ordinate.XCoord.Length - 1)}
 
             Select Case _currentDisplay
-                Case GraphDisplayType.ZScores
+                Case GraphDisplayType.zScore
                     ' Now start plotting.
                     Dim plot3Neg As New LinePlot(ordinate.SD3Neg, ordinate.XCoord)
                     plot3Neg.Color = _SD3COLOR
@@ -343,7 +343,7 @@ Namespace Forms
 
                     ' Weight-for-age and height-for-age graphs show no ±1 SD curves. Every other
                     ' indicator gets all seven z-score curves.
-                    If _currentIndicator <> GraphIndicator.WeightForAge AndAlso _currentIndicator <> GraphIndicator.HeightForAge Then
+                    If _currentIndicator <> GraphIndicator.Weight4Age AndAlso _currentIndicator <> GraphIndicator.LengthOrHeight4Age Then
                         ' Create the lines depicting the mean and standard deviation curves for Z-Scores...
                         ' SD1...
                         Dim plot1Neg As New LinePlot(ordinate.SD1Neg, ordinate.XCoord)
@@ -388,7 +388,7 @@ Namespace Forms
                         gSurface.Add(label4)
                     End If
 
-                Case GraphDisplayType.Percentiles
+                Case GraphDisplayType.Percentile
                     Dim P3Plot As New LinePlot(ordinate.P03, ordinate.XCoord)
                     P3Plot.Color = _P03COLOR
                     P3Plot.Pen.Width = _PEN_DEFAULTWIDTH
@@ -494,7 +494,7 @@ Namespace Forms
             ' The line at 24 months separates the length side (left) from the height side (right).
             ' Both labels sit at the first point of the lowest curve, half a month either side of
             ' the line.
-            If _currentIndicator = GraphIndicator.HeightForAge OrElse _currentIndicator = GraphIndicator.BMIForAge Then
+            If _currentIndicator = GraphIndicator.LengthOrHeight4Age OrElse _currentIndicator = GraphIndicator.BMI4Age Then
                 ' Draw vertical line at x = 24 months...
                 Dim verticalLine As New VerticalLine(24.0, _VLINECOLOR)
                 verticalLine.Pen.Width = 2.3F
@@ -502,7 +502,7 @@ Namespace Forms
                 ' Label the length side of the line.
                 Dim label12 As New LabelPointPlot()
                 label12.AbscissaData = New Double() {23.5}
-                If (_currentDisplay = GraphDisplayType.ZScores) Then
+                If (_currentDisplay = GraphDisplayType.zScore) Then
                     label12.OrdinateData = New Double() {ordinate.SD3Neg(0)}
                 Else
                     label12.OrdinateData = New Double() {ordinate.P03(0)}
@@ -536,31 +536,31 @@ Namespace Forms
 
             x1.TickTextNextToAxis = False ' remove numbers from being placed next to the axis
             Select Case _currentIndicator
-                Case GraphIndicator.WeightForHeight ' Hidden, where _currentStandards = NCHS
+                Case GraphIndicator.Weight4Height ' Hidden, where _currentStandards = NCHS
                     x1.Label = Resources.Texts._Label_HeightCm
                     y1.Label = Resources.Texts._Label_WeightKg
-                Case GraphIndicator.WeightForLength
+                Case GraphIndicator.Weight4Length
                     x1.Label = If(_currentStandards = Nothing, Resources.Texts._Label_LengthCm, Resources.Texts._Label_LengthHeightCm)
                     y1.Label = Resources.Texts._Label_WeightKg
-                Case GraphIndicator.WeightForAge
+                Case GraphIndicator.Weight4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_WeightKg
-                Case GraphIndicator.HeightForAge
+                Case GraphIndicator.LengthOrHeight4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_LengthHeightCm
-                Case GraphIndicator.BMIForAge
+                Case GraphIndicator.BMI4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_BMIFull
-                Case GraphIndicator.HCForAge
+                Case GraphIndicator.HC4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_HCCm
-                Case GraphIndicator.MUACForAge
+                Case GraphIndicator.MUAC4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_MUACCm
-                Case GraphIndicator.TSFForAge
+                Case GraphIndicator.TSF4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_TSFMm
-                Case GraphIndicator.SSFForAge
+                Case GraphIndicator.SSF4Age
                     x1.Label = Resources.Texts._Label_AgeMonths
                     y1.Label = Resources.Texts._Label_SSFMm
             End Select
@@ -572,18 +572,18 @@ Namespace Forms
             y1.WorldMin = GetOrdinateWorldMin(_currentIndicator)
 
             ' Fix the y maximum to 24 for BMI.
-            If _currentIndicator = GraphIndicator.BMIForAge Then
+            If _currentIndicator = GraphIndicator.BMI4Age Then
                 y1.WorldMax = 24
 
-            ElseIf _currentIndicator = GraphIndicator.SSFForAge _
+            ElseIf _currentIndicator = GraphIndicator.SSF4Age _
                  AndAlso _anthroResults(_currentResultIndex).Sex = Gender.Boy Then
                 y1.WorldMax = 15
             End If
 
             ' Graphs with x in cm get a large tick every 10 with 9 small ticks between, one per
             ' cm. Age graphs get a large tick every 12 months with 11 small ticks, one per month.
-            If _currentIndicator = GraphIndicator.WeightForHeight _
-                 OrElse _currentIndicator = GraphIndicator.WeightForLength Then
+            If _currentIndicator = GraphIndicator.Weight4Height _
+                 OrElse _currentIndicator = GraphIndicator.Weight4Length Then
                 x1.NumberOfSmallTicks = 9
                 x1.LargeTickStep = 10
             Else
@@ -635,21 +635,21 @@ Namespace Forms
 
         Private Shared Function GetOrdinateWorldMin(ByVal indicator As GraphIndicator) As Double
             Select Case indicator
-                Case GraphIndicator.WeightForHeight
+                Case GraphIndicator.Weight4Height
                     Return 3.5
-                Case GraphIndicator.WeightForLength, GraphIndicator.WeightForAge
+                Case GraphIndicator.Weight4Length, GraphIndicator.Weight4Age
                     Return 0
-                Case GraphIndicator.HeightForAge
+                Case GraphIndicator.LengthOrHeight4Age
                     Return 40
-                Case GraphIndicator.BMIForAge
+                Case GraphIndicator.BMI4Age
                     Return 8
-                Case GraphIndicator.HCForAge
+                Case GraphIndicator.HC4Age
                     Return 28
-                Case GraphIndicator.MUACForAge
+                Case GraphIndicator.MUAC4Age
                     Return 8
-                Case GraphIndicator.TSFForAge
+                Case GraphIndicator.TSF4Age
                     Return 3
-                Case GraphIndicator.SSFForAge
+                Case GraphIndicator.SSF4Age
                     Return 2.5R
                 Case Else
                     Return 0
@@ -685,7 +685,7 @@ Namespace Forms
                 Dim yy As Double
 
                 Select Case _currentIndicator
-                    Case GraphIndicator.WeightForHeight
+                    Case GraphIndicator.Weight4Height
                         ' Here age holds the x value in cm, not an age. Under Melvadex a length
                         ' reading is moved onto the height scale by subtracting 0.7 cm, so a
                         ' length of 80.0 plots at 79.3.
@@ -702,7 +702,7 @@ Namespace Forms
                             Continue For
                         End If
 
-                    Case GraphIndicator.WeightForLength
+                    Case GraphIndicator.Weight4Length
                         ' This is the reverse conversion: a height of 80.0 plots at a length of
                         ' 80.7 under Melvadex.
                         If (Not result.IsLength) AndAlso _currentStandards = AnthroMode.Melvadex Then
@@ -742,19 +742,19 @@ Namespace Forms
 
                 ' Getting the yy coordinate.
                 Select Case _currentIndicator
-                    Case GraphIndicator.WeightForHeight, GraphIndicator.WeightForLength, GraphIndicator.WeightForAge
+                    Case GraphIndicator.Weight4Height, GraphIndicator.Weight4Length, GraphIndicator.Weight4Age
                         yy = CDbl(result.Weight)
-                    Case GraphIndicator.HeightForAge
+                    Case GraphIndicator.LengthOrHeight4Age
                         yy = CDbl(result.LengthOrHeightAdjusted)
-                    Case GraphIndicator.BMIForAge
+                    Case GraphIndicator.BMI4Age
                         yy = CDbl(AnthroComputation.ComputeExactBMI(result.Weight, result.LengthOrHeightAdjusted))
-                    Case GraphIndicator.HCForAge
+                    Case GraphIndicator.HC4Age
                         yy = CDbl(result.HC)
-                    Case GraphIndicator.MUACForAge
+                    Case GraphIndicator.MUAC4Age
                         yy = CDbl(result.MUAC)
-                    Case GraphIndicator.TSFForAge
+                    Case GraphIndicator.TSF4Age
                         yy = CDbl(result.TSF)
-                    Case GraphIndicator.SSFForAge
+                    Case GraphIndicator.SSF4Age
                         yy = CDbl(result.SSF)
                 End Select
 
@@ -781,7 +781,7 @@ Namespace Forms
                     If result.AgeInDays > 0D Then
                         toolTip.AppendFormat("{0}, ", Utils.GetLocalizedAgeFromMonths(CInt(Fix(result.AgeInDays / 30.4375D))))
                     End If
-                    If _currentDisplay = GraphDisplayType.ZScores Then
+                    If _currentDisplay = GraphDisplayType.zScore Then
                         toolTip.AppendFormat("{0}: {1}", Resources.Texts._Label_zScore, result.GetZScore([Global].GraphIndicatorToIndicator(_currentIndicator)).ToString("N2"))
                     Else
                         Dim percentile As Decimal = result.GetPercentile([Global].GraphIndicatorToIndicator(_currentIndicator))
@@ -986,21 +986,21 @@ Namespace Forms
             ' the space left over.
             gSurface.Dock = DockStyle.None
 
-            lblColor1.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.Unknown)
+            lblColor1.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAssessed)
             lblLegend1.Text = Resources.Texts.GraphDialog_MMLegendNA
-            lblColor2.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAttained_BeforeBirth)
+            lblColor2.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAchievedBelowOrInside)
             lblLegend2.Text = Resources.Texts.GraphDialog_MMLegendNABI
-            lblColor3.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAttained_InAbsence)
+            lblColor3.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAchievedAbove)
             lblLegend3.Text = Resources.Texts.GraphDialog_MMLegendNAA
-            lblColor4.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.InAbsence)
+            lblColor4.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.Achieved)
             lblLegend4.Text = Resources.Texts.GraphDialog_MMLegendA
 
             ' Attained-advanced and regression are only shown for tracks. For a survey record
             ' those two rows are hidden.
             If Not _currentVisit Is Nothing Then
-                lblColor5.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.AttainedAdvanced)
+                lblColor5.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.AchievedAbove)
                 lblLegend5.Text = Resources.Texts.GraphDialog_MMLegendAA
-                lblColor6.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.Regression)
+                lblColor6.BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAssessedAndAbove)
                 lblLegend6.Text = Resources.Texts.GraphDialog_MMLegendNAR
             Else
                 lblColor5.Visible = False
@@ -1029,14 +1029,14 @@ Namespace Forms
             tscIndicator.Items.Clear()
             ' Only the first constructor leaves the standards as Nothing. It gets this extra
             ' WeightForHeight item first, which is the source of opIndex.
-            If _currentStandards = Nothing Then tscIndicator.Items.Add(Utils.GetLocalizedIndicatorName(GraphIndicator.WeightForHeight))
+            If _currentStandards = Nothing Then tscIndicator.Items.Add(Utils.GetLocalizedIndicatorName(GraphIndicator.Weight4Height))
             For Each indicatorItem As Indicator In [Enum].GetValues(GetType(Indicator))
                 ' Under NCHS only weight-for-length, weight-for-age and height-for-age are
                 ' offered.
                 If _currentStandards <> AnthroMode.NCHS OrElse _
-                    (indicatorItem = Indicator.WeightForLength OrElse indicatorItem = Indicator.WeightForAge OrElse indicatorItem = Indicator.HeightForAge) Then
+                    (indicatorItem = Indicator.Weight4LengthOrHeight OrElse indicatorItem = Indicator.Weight4Age OrElse indicatorItem = Indicator.LengthOrHeight4Age) Then
 
-                    If indicatorItem = Indicator.WeightForLength AndAlso _currentStandards = AnthroMode.NCHS Then
+                    If indicatorItem = Indicator.Weight4LengthOrHeight AndAlso _currentStandards = AnthroMode.NCHS Then
                         tscIndicator.Items.Add(String.Format("{0}/{1}", Resources.Texts._Label_W4L, Resources.Texts._Label_Height.ToLower()))
                     Else
                         tscIndicator.Items.Add(Utils.GetLocalizedIndicatorName(indicatorItem))

@@ -242,13 +242,13 @@ Partial Public Class IAAddressDialog
             cmbCountry.DataSource = VelleRa.BLL.Reference.Country.GetCountries(True)
         End If
         If _stateState.HasValue AndAlso _stateState.Value = True Then
-            cmbState.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.State, True)
+            cmbState.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.States, True)
         End If
         If _provinceState.HasValue AndAlso _provinceState.Value = True Then
-            cmbProvince.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.Province, True)
+            cmbProvince.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.Provinces, True)
         End If
         If _districtState.HasValue AndAlso _districtState.Value = True Then
-            cmbDistrict.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.District, True)
+            cmbDistrict.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.Districts, True)
         End If
     End Sub
 

@@ -373,7 +373,7 @@ Namespace Forms
             Catch
               ' Any other exception from the XML import is reported as a generic import failure.
               ' In the .dat branch only ImportException is caught.
-              Utils.DisplayImportError(Me.openFileDialog.FileName, New ImportException(ImportFailureType.GenericFailure))
+              Utils.DisplayImportError(Me.openFileDialog.FileName, New ImportException(ImportFailureType.InvalidStructure))
               Exit Sub
             End Try
           End If
@@ -490,7 +490,7 @@ Namespace Forms
       If Utils.ShowQuestionBox(Resources.Texts.IAMain_CancelChanges) = Windows.Forms.DialogResult.Yes Then
         ' A new child was never saved, so it is dropped and the panel is cleared. A saved child is
         ' reverted and reopened, so the controls show the stored values.
-        If _currentChild.State = BaseBusinessObject.DataState.[New] Then
+        If _currentChild.State = BaseBusinessObject.DataState.Added Then
           ' New child : clear and disable fields
           _currentChild = Nothing
           DisableChildUI(True)
@@ -941,7 +941,7 @@ Namespace Forms
       If Me.dgvVisits.SelectedRows.Count > 0 Then
         ' W4LH is used when AnthroResult.IsLength is true, otherwise W4H. Only the first selected
         ' row is plotted.
-        Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), If(Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.W4LH, GraphIndicator.W4H), False)
+        Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), If(Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), False)
         graphForm.ShowDialog()
       End If
     End Sub
@@ -949,42 +949,42 @@ Namespace Forms
     Private Sub indicatorDisplayPanel_GraphButtonClickedW4L(ByVal sender As Object, ByVal e As System.EventArgs)
       ' The graph handlers read SelectedRows(0), so they need a selected visit row. The indicator
       ' panel is enabled only while a visit is current.
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), If(Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.W4LH, GraphIndicator.W4H), False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), If(Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedH4A(ByVal sender As Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.LH4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.LengthOrHeight4Age, False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedW4A(ByVal sender As Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.W4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.Weight4Age, False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedBMI4A(ByVal sender As Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.BMI4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.BMI4Age, False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedHC4A(ByVal sender As Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.HC4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.HC4Age, False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedMUAC4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.MUAC4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.MUAC4Age, False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedTSF4A(ByVal sender As Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.TSF4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.TSF4Age, False)
       graphForm.ShowDialog()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedSSF4A(ByVal sender As Object, ByVal e As System.EventArgs)
-      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.SSF4A, False)
+      Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.SSF4Age, False)
       graphForm.ShowDialog()
     End Sub
 
@@ -1250,7 +1250,7 @@ Namespace Forms
     ''' Cancel.
     ''' </summary>
     Private Function AskForSave() As DialogResult
-      If (_currentChild Is Nothing) OrElse _currentChild.GlobalState = BaseBusinessObject.DataState.Clean Then
+      If (_currentChild Is Nothing) OrElse _currentChild.GlobalState = BaseBusinessObject.DataState.Unchanged Then
         ' Not necessary
         Return DialogResult.OK
       End If

@@ -146,7 +146,7 @@ Namespace Forms
                         Utils.DisplayImportError(openFileDialog.FileName, ex)
                         Return
                     Catch
-                        Utils.DisplayImportError(openFileDialog.FileName, New ImportExport.ImportException(ImportExport.ImportFailureType.Unknown))
+                        Utils.DisplayImportError(openFileDialog.FileName, New ImportExport.ImportException(ImportExport.ImportFailureType.InvalidStructure))
                         Return
                     End Try
                     ' DISPLAY POSSIBLE IMPORT WARNINGS
@@ -232,7 +232,7 @@ Namespace Forms
             ' make sure no items are selected
             ResetRightPanel()
             DisableSurveyUI(False)
-            _currentSurvey = New Survey(Nothing)
+            _currentSurvey = New Survey(CType(Nothing, AdditionalData))
             lblSurveyTitle.Text = Resources.Texts.NSMain_SurveyTitleNew
             ' A new survey starts unsorted and unfiltered.
             _sortedColumn = -1
@@ -282,7 +282,7 @@ Namespace Forms
                     _surveys.ApplyDataChanges()
                 Catch ex As Exception
                     Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
-                    XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Exception, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
+                    XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Error, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
                 End Try
                 LoadSurveyList(False)
             End If
@@ -305,7 +305,7 @@ Namespace Forms
                 _surveys.ApplyDataChanges()
             Catch ex As Exception
                 Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
-                XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Exception, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
+                XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Error, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
             End Try
             LoadSurveyList(False)
         End Sub
@@ -335,7 +335,7 @@ Namespace Forms
                 _surveys.ApplyDataChanges()
             Catch ex As Exception
                 Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
-                XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Exception, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
+                XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Error, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
             End Try
             LoadSurveyList(True)
         End Sub
@@ -372,7 +372,7 @@ Namespace Forms
             If (Utils.ShowQuestionBox(Resources.Texts.NSMain_CancelChanges) <> DialogResult.Yes) Then Return
             ' A survey that was never saved has nothing to go back to, so cancelling just closes
             ' the panel. A saved survey discards its edits and is reopened.
-            If _currentSurvey.State = BaseBusinessObject.DataState.[New] Then
+            If _currentSurvey.State = BaseBusinessObject.DataState.Added Then
                 ResetRightPanel()
                 DisableSurveyUI(True)
             Else
@@ -458,7 +458,7 @@ Namespace Forms
             If reportDialog.DialogResult = DialogResult.Cancel Then
                 Return
             ElseIf reportDialog.DialogResult = DialogResult.No Then
-                analysis = NSAnalysisType.Restricted
+                analysis = NSAnalysisType.StandardWithFlag0
             End If
 
             ' A blank or whitespace-only name falls back to "Report". A survey named "North" with
@@ -483,7 +483,7 @@ Namespace Forms
             If sfdReport.ShowDialog = DialogResult.OK Then
                 Using wait As New Controls.WaitNotice(Me, Resources.Texts._Msg_GenerateGDBReport)
                     ' The global-database report is never a cluster report.
-                    CreateExcelReport(NSAnalysisType.Global, sfdReport.FileName, False)
+                    CreateExcelReport(NSAnalysisType.MELVADEXGlobalDatabase, sfdReport.FileName, False)
                 End Using
             End If
         End Sub
@@ -622,33 +622,33 @@ Namespace Forms
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedW4L(ByVal sender As Object, ByVal e As EventArgs)
             ' Weight-for-length is charted only when the record was measured as length. Otherwise
-            ' the dialog gets GraphIndicator.Invalid.
-            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), If(_currentSurvey.Records(dgvRecords.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.W4L, GraphIndicator.Invalid), False)
+            ' the dialog gets GraphIndicator.Weight4Height.
+            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), If(_currentSurvey.Records(dgvRecords.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), False)
             graph.ShowDialog()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedH4A(ByVal sender As Object, ByVal e As EventArgs)
-            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.LH4A, False)
+            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.LengthOrHeight4Age, False)
             graph.ShowDialog()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedW4A(ByVal sender As Object, ByVal e As EventArgs)
-            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.W4A, False)
+            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.Weight4Age, False)
             graph.ShowDialog()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedBMI4A(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.BMI4A, False)
+            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.BMI4Age, False)
             graph.ShowDialog()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedHC4A(ByVal sender As Object, ByVal e As EventArgs)
-            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.HC4A, False)
+            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.HC4Age, False)
             graph.ShowDialog()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedMUAC4A(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.MUAC4A, False)
+            Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.MUAC4Age, False)
             graph.ShowDialog()
         End Sub
 

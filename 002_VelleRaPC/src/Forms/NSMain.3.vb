@@ -42,7 +42,7 @@ Namespace Forms
 
             ' GDB mode has its own layout. The country, reference, admin level and survey labels
             ' end in a colon with no value written after them.
-            If aType = NSAnalysisType.NSGDBMode Then
+            If aType = NSAnalysisType.MELVADEXGlobalDatabase Then
                 ' The trailing "*" on the title points to the "*)" note that names the reference
                 ' standard at the end of the report.
                 s.AppendFormat("{0}*" & vbCrLf & vbCrLf, Texts._Reports_GDBTitle)
@@ -65,7 +65,7 @@ Namespace Forms
 
                 s.AppendLine(Texts._Reports_S2Males)
 
-                s.Append(GetMELVADEXReport(Gender.Male, False))
+                s.Append(GetMELVADEXReport(Gender.Boy, False))
                 s.AppendLine()
 
                 ' s3: females 
@@ -73,13 +73,13 @@ Namespace Forms
                 s.AppendLine(Texts._Reports_S3Females)
 
 
-                s.Append(GetMELVADEXReport(Gender.Female, False))
+                s.Append(GetMELVADEXReport(Gender.Girl, False))
                 s.AppendLine()
                 ' s4: both genders by cluster         
                 s.AppendLine(Texts._Reports_S4ClusterCombined)
                 s.Append(GetMELVADEXReport(CType(-1, Gender), True))
                 s.AppendLine()
-                s.AppendFormat("*) {0}" & vbCrLf, If(AnthroComputation.NSCurrentStandards = AnthroMode.NSAnthroStandards, Texts._Reports_ValuesBasedOnMELVADEX, Texts._Reports_ValuesBasedOnNCHS))
+                s.AppendFormat("*) {0}" & vbCrLf, If(AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX, Texts._Reports_ValuesBasedOnMELVADEX, Texts._Reports_ValuesBasedOnNCHS))
                 s.AppendLine(Texts._Reports_NoteValidZ)
                 s.AppendLine(Texts._Reports_NoteOedema)
                 s.AppendLine(Texts._Reports_NoteSD)
@@ -97,7 +97,7 @@ Namespace Forms
 
                 ' Any analysis type other than survey mode gets the restricted title. The four
                 ' survey-only tables are skipped for it.
-                s.AppendLine(If(aType = NSAnalysisType.NSSurveyMode, Texts._Reports_StandardTitle, Texts._Reports_RestrictedTitle))
+                s.AppendLine(If(aType = NSAnalysisType.Standard, Texts._Reports_StandardTitle, Texts._Reports_RestrictedTitle))
 
                 ' The "*" here pairs with the "*)" reference-standard note at the end of the
                 ' report.
@@ -113,35 +113,35 @@ Namespace Forms
                 s.AppendLine()
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_W4LH))
                 s.AppendLine(REPORT_HEADER2)
-                s.Append(GetReportForIndicator(Indicator.W4LH, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.Weight4LengthOrHeight, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_LH4A))
                 s.AppendLine(REPORT_HEADER2LIMITED)
-                s.Append(GetReportForIndicator(Indicator.LH4A, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.LengthOrHeight4Age, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
 
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_W4A))
                 s.AppendLine(REPORT_HEADER2LIMITED)
-                s.Append(GetReportForIndicator(Indicator.W4A, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.Weight4Age, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
                 ' BMI and the survey-only indicators appear only under MELVADEX standards. Under the
                 ' other reference a section holds just the three tables W4LH, LH4A and W4A.
-                If AnthroComputation.NSCurrentStandards = AnthroMode.NSAnthroStandards Then
+                If AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
 
 
                     s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_BMI4A))
                     s.AppendLine(REPORT_HEADER2)
-                    s.Append(GetReportForIndicator(Indicator.BMI4A, aType, g, False, improvedClusterAnalysis))
+                    s.Append(GetReportForIndicator(Indicator.BMI4Age, aType, g, False, improvedClusterAnalysis))
                     s.AppendLine()
 
-                    If aType = NSAnalysisType.NSSurveyMode Then
+                    If aType = NSAnalysisType.Standard Then
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_HC4A))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.HC4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.HC4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         ' The "**" marks the tables covered by the "**)" note, which is written
@@ -150,17 +150,17 @@ Namespace Forms
                         ' no mark.
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_MUAC4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.MUAC4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.MUAC4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_TSF4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.TSF4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.TSF4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_SSF4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.SSF4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.SSF4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                     End If
@@ -171,54 +171,54 @@ Namespace Forms
 
                 ' s2: male 
 
-                g = Gender.Male
+                g = Gender.Boy
 
                 s.AppendLine(Texts._Reports_S2Males)
                 s.AppendLine()
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_W4LH))
                 s.AppendLine(REPORT_HEADER2)
-                s.Append(GetReportForIndicator(Indicator.W4LH, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.Weight4LengthOrHeight, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_LH4A))
                 s.AppendLine(REPORT_HEADER2LIMITED)
-                s.Append(GetReportForIndicator(Indicator.LH4A, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.LengthOrHeight4Age, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
 
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_W4A))
                 s.AppendLine(REPORT_HEADER2LIMITED)
-                s.Append(GetReportForIndicator(Indicator.W4A, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.Weight4Age, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
-                If AnthroComputation.NSCurrentStandards = AnthroMode.NSAnthroStandards Then
+                If AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
 
 
                     s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_BMI4A))
                     s.AppendLine(REPORT_HEADER2)
-                    s.Append(GetReportForIndicator(Indicator.BMI4A, aType, g, False, improvedClusterAnalysis))
+                    s.Append(GetReportForIndicator(Indicator.BMI4Age, aType, g, False, improvedClusterAnalysis))
                     s.AppendLine()
 
-                    If aType = NSAnalysisType.NSSurveyMode Then
+                    If aType = NSAnalysisType.Standard Then
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_HC4A))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.HC4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.HC4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_MUAC4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.MUAC4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.MUAC4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_TSF4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.TSF4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.TSF4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_SSF4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.SSF4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.SSF4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                     End If
@@ -227,53 +227,53 @@ Namespace Forms
                 End If
 
                 ' s3: females 
-                g = Gender.Female
+                g = Gender.Girl
 
                 s.AppendLine(Texts._Reports_S3Females)
                 s.AppendLine()
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_W4LH))
                 s.AppendLine(REPORT_HEADER2)
-                s.Append(GetReportForIndicator(Indicator.W4LH, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.Weight4LengthOrHeight, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_LH4A))
                 s.AppendLine(REPORT_HEADER2LIMITED)
-                s.Append(GetReportForIndicator(Indicator.LH4A, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.LengthOrHeight4Age, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
 
                 s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_W4A))
                 s.AppendLine(REPORT_HEADER2LIMITED)
-                s.Append(GetReportForIndicator(Indicator.W4A, aType, g, False, improvedClusterAnalysis))
+                s.Append(GetReportForIndicator(Indicator.Weight4Age, aType, g, False, improvedClusterAnalysis))
                 s.AppendLine()
 
-                If AnthroComputation.NSCurrentStandards = AnthroMode.NSAnthroStandards Then
+                If AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
 
                     s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Label_BMI4A))
                     s.AppendLine(REPORT_HEADER2)
-                    s.Append(GetReportForIndicator(Indicator.BMI4A, aType, g, False, improvedClusterAnalysis))
+                    s.Append(GetReportForIndicator(Indicator.BMI4Age, aType, g, False, improvedClusterAnalysis))
                     s.AppendLine()
 
-                    If aType = NSAnalysisType.NSSurveyMode Then
+                    If aType = NSAnalysisType.Standard Then
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_HC4A))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.HC4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.HC4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_MUAC4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.MUAC4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.MUAC4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_TSF4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.TSF4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.TSF4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Reports_AgeGroups).Replace("##INDICATOR##", Texts._Reports_SSF4A & "**"))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.SSF4A, aType, g, False, improvedClusterAnalysis))
+                        s.Append(GetReportForIndicator(Indicator.SSF4Age, aType, g, False, improvedClusterAnalysis))
                         s.AppendLine()
 
                     End If
@@ -288,47 +288,47 @@ Namespace Forms
 
                     s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Label_W4LH))
                     s.AppendLine(REPORT_HEADER2)
-                    s.Append(GetReportForIndicator(Indicator.W4LH, aType, g, True, False))
+                    s.Append(GetReportForIndicator(Indicator.Weight4LengthOrHeight, aType, g, True, False))
                     s.AppendLine()
 
                     s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Label_LH4A))
                     s.AppendLine(REPORT_HEADER2LIMITED)
-                    s.Append(GetReportForIndicator(Indicator.LH4A, aType, g, True, False))
+                    s.Append(GetReportForIndicator(Indicator.LengthOrHeight4Age, aType, g, True, False))
                     s.AppendLine()
 
                     s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Label_W4A))
                     s.AppendLine(REPORT_HEADER2LIMITED)
-                    s.Append(GetReportForIndicator(Indicator.W4A, aType, g, True, False))
+                    s.Append(GetReportForIndicator(Indicator.Weight4Age, aType, g, True, False))
                     s.AppendLine()
 
-                    If AnthroComputation.NSCurrentStandards = AnthroMode.NSAnthroStandards Then
+                    If AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
 
 
                         s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Label_BMI4A))
                         s.AppendLine(REPORT_HEADER2)
-                        s.Append(GetReportForIndicator(Indicator.BMI4A, aType, g, True, False))
+                        s.Append(GetReportForIndicator(Indicator.BMI4Age, aType, g, True, False))
                         s.AppendLine()
 
-                        If aType = NSAnalysisType.NSSurveyMode Then
+                        If aType = NSAnalysisType.Standard Then
 
                             s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Reports_HC4A))
                             s.AppendLine(REPORT_HEADER2)
-                            s.Append(GetReportForIndicator(Indicator.HC4A, aType, g, True, False))
+                            s.Append(GetReportForIndicator(Indicator.HC4Age, aType, g, True, False))
                             s.AppendLine()
 
                             s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Reports_MUAC4A))
                             s.AppendLine(REPORT_HEADER2)
-                            s.Append(GetReportForIndicator(Indicator.MUAC4A, aType, g, True, False))
+                            s.Append(GetReportForIndicator(Indicator.MUAC4Age, aType, g, True, False))
                             s.AppendLine()
 
                             s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Reports_TSF4A))
                             s.AppendLine(REPORT_HEADER2)
-                            s.Append(GetReportForIndicator(Indicator.TSF4A, aType, g, True, False))
+                            s.Append(GetReportForIndicator(Indicator.TSF4Age, aType, g, True, False))
                             s.AppendLine()
 
                             s.AppendLine(REPORT_HEADER1.Replace("##AGEGROUPS##", Texts._Label_Cluster).Replace("##INDICATOR##", Texts._Reports_SSF4A))
                             s.AppendLine(REPORT_HEADER2)
-                            s.Append(GetReportForIndicator(Indicator.SSF4A, aType, g, True, False))
+                            s.Append(GetReportForIndicator(Indicator.SSF4Age, aType, g, True, False))
                             s.AppendLine()
 
                         End If
@@ -339,14 +339,14 @@ Namespace Forms
 
                 ' This note names the standard that was active while the report was built. It must
                 ' read the same setting that decided which tables were included.
-                s.AppendFormat("*) {0}" & vbCrLf, If(AnthroComputation.NSCurrentStandards = AnthroMode.NSAnthroStandards, Texts._Reports_ValuesBasedOnMELVADEX, Texts._Reports_ValuesBasedOnNCHS))
+                s.AppendFormat("*) {0}" & vbCrLf, If(AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX, Texts._Reports_ValuesBasedOnMELVADEX, Texts._Reports_ValuesBasedOnNCHS))
                 s.AppendLine(Texts._Reports_NoteValidZ)
                 s.AppendLine(Texts._Reports_NoteOedema)
                 s.AppendLine(Texts._Reports_NoteSD)
                 s.AppendLine(String.Format(Texts._Reports_NbOedemaCases, GetChildrenWithOedemaCount()))
                 ' AppendLine returns the same builder, so a blank line comes before the note in a
                 ' single chained statement.
-                If aType = NSAnalysisType.NSSurveyMode Then s.AppendLine().AppendFormat("**) {0}" & vbCrLf, Texts._Reports_Note2ndSet3Months)
+                If aType = NSAnalysisType.Standard Then s.AppendLine().AppendFormat("**) {0}" & vbCrLf, Texts._Reports_Note2ndSet3Months)
 
                 ' Both notes apply only to improved cluster analysis, the same condition that
                 ' leaves out the by-cluster section.

@@ -19,69 +19,6 @@ Partial Public Class NSMain
 
 #Region "Private consts"
 
-    ''' <summary>
-    ''' The tabs after each label place it over the first of that indicator's columns in the second
-    ''' header line. The two leading tabs of that line skip the group and N columns.
-    ''' </summary>
-    Private Const _WHOREPORT_BLOCKHEADER1 As String = "##AGEGROUPS##" + vbTab + _
-                                                    "##N##" + vbTab + _
-                                                    "##W4A## %" + vbTab + vbTab + vbTab + vbTab + _
-                                                    "##H4A## %" + vbTab + vbTab + vbTab + vbTab + _
-                                                    "##W4H## %" + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + _
-                                                    "##BMI4A##"
-
-    Private Const _WHOREPORT_BLOCKHEADER2 As String = vbTab + vbTab + _
-                                                    "% < -3##SD##" + vbTab + _
-                                                    "% < -2##SD##" + vbTab + _
-                                                    "##MEAN##" + vbTab + _
-                                                    "##SD##" + vbTab + _
-                                                    "% < -3##SD##" + vbTab + _
-                                                    "% < -2##SD##" + vbTab + _
-                                                    "##MEAN##" + vbTab + _
-                                                    "##SD##" + vbTab + _
-                                                    "% < -3##SD##" + vbTab + _
-                                                    "% < -2##SD##" + vbTab + _
-                                                    "% < +1##SD##" + vbTab + _
-                                                    "% < +2##SD##" + vbTab + _
-                                                    "% < +3##SD##" + vbTab + _
-                                                    "##MEAN##" + vbTab + _
-                                                    "##SD##" + vbTab + _
-                                                    "% < -3##SD##" + vbTab + _
-                                                    "% < -2##SD##" + vbTab + _
-                                                    "% < +1##SD##" + vbTab + _
-                                                    "% < +2##SD##" + vbTab + _
-                                                    "% < +3##SD##" + vbTab + _
-                                                    "##MEAN##" + vbTab + _
-                                                    "##SD##" + vbTab
-    ''' <summary>
-    ''' Holds 24 placeholders: label, N, four W4A, four H4A, seven W4H and seven BMI4A columns.
-    ''' Every AppendFormat using it must supply 24 arguments, or String.Format throws.
-    ''' </summary>
-    Private Const _WHOREPORT_BLOCKLINE As String = "{0}" + vbTab + _
-                                                    "{1}" + vbTab + _
-                                                    "{2}" + vbTab + _
-                                                    "{3}" + vbTab + _
-                                                    "{4}" + vbTab + _
-                                                    "{5}" + vbTab + _
-                                                    "{6}" + vbTab + _
-                                                    "{7}" + vbTab + _
-                                                    "{8}" + vbTab + _
-                                                    "{9}" + vbTab + _
-                                                    "{10}" + vbTab + _
-                                                    "{11}" + vbTab + _
-                                                    "{12}" + vbTab + _
-                                                    "{13}" + vbTab + _
-                                                    "{14}" + vbTab + _
-                                                    "{15}" + vbTab + _
-                                                    "{16}" + vbTab + _
-                                                    "{17}" + vbTab + _
-                                                    "{18}" + vbTab + _
-                                                    "{19}" + vbTab + _
-                                                    "{20}" + vbTab + _
-                                                    "{21}" + vbTab + _
-                                                    "{22}" + vbTab + _
-                                                    "{23}" + vbTab + vbCrLf
-
 #End Region
 
 #Region "Private attributes"
@@ -97,7 +34,7 @@ Partial Public Class NSMain
         ' The order of these values decides which block of columns each indicator fills. The first
         ' fills the W4A columns, the second H4A and the third W4H. Only in NSThreshold mode does a
         ' fourth fill BMI4A, and the rows below read element 3 only in that mode.
-        If AnthroComputation.NSCurrentStandards = AnthroMode.NSThreshold Then
+        If AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
             inds = New Integer() {1, 2, 0, 3}
         Else
             inds = New Integer() {1, 2, 0}
@@ -112,14 +49,14 @@ Partial Public Class NSMain
                 ' the groups. The row loop below reads index i from all indicator lists at once,
                 ' so every list must have the same length. By cluster, sex is ignored and the
                 ' total uses both sexes.
-                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, Gender.Unknown, True).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.Indicator, True, False))
-                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByCluster(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.Indicator))
-            ElseIf sex <> Gender.Unknown Then
-                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, sex, False).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.Indicator, False, False))
-                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroupsAndSex(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.Indicator, sex, False))
+                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, Gender.Undefined, True).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, True, False))
+                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByCluster(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase))
+            ElseIf sex <> Gender.Undefined Then
+                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, sex, False).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
+                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroupsAndSex(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, sex, False))
             Else
-                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(_currentSurvey.Records.ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.Indicator, False, False))
-                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroups(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.Indicator, False))
+                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(_currentSurvey.Records.ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
+                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroups(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, False))
             End If
             prevsBySexSummary.Add(prevsValueSummaryByCluster)
         Next
@@ -182,7 +119,7 @@ Partial Public Class NSMain
                      String.Empty, _
                      String.Empty, _
                      String.Empty)
-        ElseIf AnthroComputation.NSCurrentStandards = AnthroMode.NSThreshold Then
+        ElseIf AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
             retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                         rowText, _
                         AnthroComputation.Round(pCount, 0), _
@@ -280,7 +217,7 @@ Partial Public Class NSMain
                                   String.Empty, _
                                   String.Empty, _
                                   String.Empty)
-            ElseIf AnthroComputation.NSCurrentStandards = AnthroMode.NSThreshold Then
+            ElseIf AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
                 retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                    rowText, _
                                  AnthroComputation.Round(prevsBySexSummary(0)(i).PopCount + prevsBySexSummary(0)(i).PopOedemaCount, 0), _
@@ -349,7 +286,7 @@ Partial Public Class NSMain
 
         Dim filteredRecords As Record()
         If byCluster Then
-            filteredRecords = AnthroAnalysis.GetFilteredRecords(_currentSurvey, Gender.Unknown, True).ToArray()
+            filteredRecords = AnthroAnalysis.GetFilteredRecords(_currentSurvey, Gender.Undefined, True).ToArray()
         Else
             filteredRecords = AnthroAnalysis.GetFilteredRecords(_currentSurvey, sex, improvedClusterAnalysis).ToArray()
         End If
@@ -396,7 +333,7 @@ Partial Public Class NSMain
         Dim ageValuesSummary As AnalysisResult() = Nothing
         If byCluster Then
             ageValuesSummary = AnthroAnalysis.GetPrevalencesValuesByCluster(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, aType)
-        ElseIf sex <> Gender.Unknown Then
+        ElseIf sex <> Gender.Undefined Then
             ageValuesSummary = AnthroAnalysis.GetPrevalencesValuesByAgeGroupsAndSex(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, aType, sex, improvedClusterAnalysis)
         Else
             ageValuesSummary = AnthroAnalysis.GetPrevalencesValuesByAgeGroups(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, aType, improvedClusterAnalysis)

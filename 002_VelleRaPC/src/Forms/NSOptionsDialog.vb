@@ -57,9 +57,9 @@ Namespace Forms
 			nudAgeGroup6.Minimum = 0 : nudAgeGroup6.Maximum = 60 : nudAgeGroup6.Value = Nothing
 
 			Select Case CType(Program.AppSettings.AddressRefData, AddressReference)
-				Case AddressReference.None : rbRefDoNotUse.Checked = True
-				Case AddressReference.ReportingAreaList : rbRefUseSALB.Checked = True
-				Case AddressReference.MultilevelList : rbRefUseLists.Checked = True
+				Case AddressReference.DoNotUse : rbRefDoNotUse.Checked = True
+				Case AddressReference.UseSALB : rbRefUseSALB.Checked = True
+				Case AddressReference.UseLists : rbRefUseLists.Checked = True
 			End Select
 			' AddressLists is a bit set: 1 country, 2 state, 4 province, 8 district. For example,
 			' 10 selects state and district.
@@ -77,9 +77,9 @@ Namespace Forms
 			' stays.
 			If _options.AddressRefData <> -1 Then
 				Select Case CType(_options.AddressRefData, AddressReference)
-					Case AddressReference.None : rbRefDoNotUse.Checked = True
-					Case AddressReference.ReportingAreaList : rbRefUseSALB.Checked = True
-					Case AddressReference.MultilevelList : rbRefUseLists.Checked = True
+					Case AddressReference.DoNotUse : rbRefDoNotUse.Checked = True
+					Case AddressReference.UseSALB : rbRefUseSALB.Checked = True
+					Case AddressReference.UseLists : rbRefUseLists.Checked = True
 				End Select
 			End If
 			If _options.AddressLists <> -1 Then
@@ -202,15 +202,15 @@ Namespace Forms
 			_options.MinZScoreBounds = New Decimal() {CDec(nudW4HMin.Value), CDec(nudW4AMin.Value), CDec(nudH4AMin.Value), CDec(nudBMI4AMin.Value), CDec(nudHC4AMin.Value), CDec(nudMUAC4AMin.Value), CDec(nudTSF4AMin.Value), CDec(nudSSF4AMin.Value)}
 			_options.MaxZScoreBounds = New Decimal() {CDec(nudW4HMax.Value), CDec(nudW4AMax.Value), CDec(nudH4AMax.Value), CDec(nudBMI4AMax.Value), CDec(nudHC4AMax.Value), CDec(nudMUAC4AMax.Value), CDec(nudTSF4AMax.Value), CDec(nudSSF4AMax.Value)}
 			If rbRefDoNotUse.Checked Then
-				_options.AddressRefData = CInt(AddressReference.None)
+				_options.AddressRefData = CInt(AddressReference.DoNotUse)
 			ElseIf rbRefUseSALB.Checked Then
-				_options.AddressRefData = CInt(AddressReference.ReportingAreaList)
+				_options.AddressRefData = CInt(AddressReference.UseSALB)
 			Else
-				_options.AddressRefData = CInt(AddressReference.MultilevelList)
+				_options.AddressRefData = CInt(AddressReference.UseLists)
 			End If
 			' AddressLists is rewritten only for multilevel lists. Otherwise it keeps its previous
 			' value.
-			If _options.AddressRefData = CInt(AddressReference.MultilevelList) Then
+			If _options.AddressRefData = CInt(AddressReference.UseLists) Then
 				_options.AddressLists = (If(cbRefCountryList.Checked, 1, 0))
 				If cbRefStateList.Checked Then _options.AddressLists = _options.AddressLists Or 2
 				If cbRefProvinceList.Checked Then _options.AddressLists = _options.AddressLists Or 4
@@ -374,9 +374,9 @@ Namespace Forms
 
 			If withDefaultValues Then
 				Select Case CType(Program.AppSettings.AddressRefData, AddressReference)
-					Case AddressReference.None : rbRefDoNotUse.Checked = True
-					Case AddressReference.ReportingAreaList : rbRefUseSALB.Checked = True
-					Case AddressReference.MultilevelList : rbRefUseLists.Checked = True
+					Case AddressReference.DoNotUse : rbRefDoNotUse.Checked = True
+					Case AddressReference.UseSALB : rbRefUseSALB.Checked = True
+					Case AddressReference.UseLists : rbRefUseLists.Checked = True
 				End Select
 				cbRefCountryList.Checked = ((Program.AppSettings.AddressLists And 1) = 1)
 				cbRefStateList.Checked = ((Program.AppSettings.AddressLists And 2) = 2)

@@ -181,9 +181,9 @@ Public Class NSRecordDialog
         Me.nudHousehold.Enabled = Not _currentSurvey.Options.UseAutoIDHousehold
         Me.txtFirstName.Text = _currentRecord.FirstName
         Me.txtLastName.Text = _currentRecord.LastName
-        ' A record with Gender.None shows as Female.
-        Me.rbSexFemale.Checked = _currentRecord.Sex = Gender.Female OrElse _currentRecord.Sex = Gender.None 'Default to Female
-        Me.rbSexMale.Checked = _currentRecord.Sex = Gender.Male
+        ' A record with Gender.Undefined shows as Female.
+        Me.rbSexFemale.Checked = _currentRecord.Sex = Gender.Girl OrElse _currentRecord.Sex = Gender.Undefined 'Default to Female
+        Me.rbSexMale.Checked = _currentRecord.Sex = Gender.Boy
         ' Suspended so that filling the dates and age does not run the shared date handler on
         ' half-loaded values. RefreshAge and ComputeBMI are called once at the end instead.
         _suspendEvents = True
@@ -228,7 +228,7 @@ Public Class NSRecordDialog
                 Dim state As MotorMilestoneState = Motor.GetMMState(mm, AnthroComputation.GetAgeInMonths(Me.dtpDateOfBirth.Value, Me.dtpDateOfVisit.Value.Value), Me._mmAssessedBoxes(mm).Checked, Me._mmObservedBoxes(mm).Checked, False)
                 Me._mmNoteLabels(mm).BackColor = Utils.GetMMColorFromState(state)
             Else
-                Me._mmNoteLabels(mm).BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NoState)
+                Me._mmNoteLabels(mm).BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAssessed)
             End If
             _suspendEvents = False
         Next
@@ -437,7 +437,7 @@ Public Class NSRecordDialog
 
         Dim graphsDialog As GraphDialog
         ' Opens on the motor graph when the motor tab is the selected one.
-        graphsDialog = New GraphDialog(Me._currentSurvey, Me._currentRecord, If(Me._currentRecord.AnthroResult.IsLength, GraphIndicator.LengthHeightFor32, GraphIndicator.None), Me.tabcTabs.SelectedTab Is tabpMotor)
+        graphsDialog = New GraphDialog(Me._currentSurvey, Me._currentRecord, If(Me._currentRecord.AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), Me.tabcTabs.SelectedTab Is tabpMotor)
         graphsDialog.ShowDialog()
     End Sub
 
@@ -456,51 +456,51 @@ Public Class NSRecordDialog
     End Sub
 
     Private Sub cbMM1Ass_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMAssCheckedChanged(MotorMilestone.SWS)
+        MMAssCheckedChanged(MotorMilestone.MM1)
     End Sub
 
     Private Sub cbMM2Ass_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMAssCheckedChanged(MotorMilestone.SWA)
+        MMAssCheckedChanged(MotorMilestone.MM2)
     End Sub
 
     Private Sub cbMM3Ass_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMAssCheckedChanged(MotorMilestone.WHK)
+        MMAssCheckedChanged(MotorMilestone.MM3)
     End Sub
 
     Private Sub cbMM4Ass_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMAssCheckedChanged(MotorMilestone.WWA)
+        MMAssCheckedChanged(MotorMilestone.MM4)
     End Sub
 
     Private Sub cbMM5Ass_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMAssCheckedChanged(MotorMilestone.SA)
+        MMAssCheckedChanged(MotorMilestone.MM5)
     End Sub
 
     Private Sub cbMM6Ass_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMAssCheckedChanged(MotorMilestone.WA)
+        MMAssCheckedChanged(MotorMilestone.MM6)
     End Sub
 
     Private Sub cbMM1Obs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMObsCheckedChanged(MotorMilestone.SWS)
+        MMObsCheckedChanged(MotorMilestone.MM1)
     End Sub
 
     Private Sub cbMM2Obs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMObsCheckedChanged(MotorMilestone.SWA)
+        MMObsCheckedChanged(MotorMilestone.MM2)
     End Sub
 
     Private Sub cbMM3Obs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMObsCheckedChanged(MotorMilestone.WHK)
+        MMObsCheckedChanged(MotorMilestone.MM3)
     End Sub
 
     Private Sub cbMM4Obs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMObsCheckedChanged(MotorMilestone.WWA)
+        MMObsCheckedChanged(MotorMilestone.MM4)
     End Sub
 
     Private Sub cbMM5Obs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMObsCheckedChanged(MotorMilestone.SA)
+        MMObsCheckedChanged(MotorMilestone.MM5)
     End Sub
 
     Private Sub cbMM6Obs_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        MMObsCheckedChanged(MotorMilestone.WA)
+        MMObsCheckedChanged(MotorMilestone.MM6)
     End Sub
 
 #End Region
@@ -534,8 +534,8 @@ Public Class NSRecordDialog
         End If
         Me._currentRecord.FirstName = Utils.TextToNullableString(Me.txtFirstName.Text)
         Me._currentRecord.LastName = Utils.TextToNullableString(Me.txtLastName.Text)
-        ' Any state other than Female, including Gender.None, is saved as Male.
-        Me._currentRecord.Sex = If(Me.rbSexFemale.Checked, Gender.Female, Gender.Male)
+        ' Any state other than Female, including Gender.Undefined, is saved as Male.
+        Me._currentRecord.Sex = If(Me.rbSexFemale.Checked, Gender.Girl, Gender.Boy)
         ' Birth date is stored as Nothing when unknown, but the approximate flag is still written
         ' from its box.
         Me._currentRecord.DateOfBirth = If(Me.cbDateIsUnknown.Checked, CType(Nothing, Nullable(Of DateTime)), Me.dtpDateOfBirth.Value)
@@ -659,7 +659,7 @@ Public Class NSRecordDialog
             Dim state As MotorMilestoneState = Motor.GetMMState(m, AnthroComputation.GetAgeInMonths(Me.dtpDateOfBirth.Value, Me.dtpDateOfVisit.Value.Value), Me._mmAssessedBoxes(m).Checked, Me._mmObservedBoxes(m).Checked, False)
             Me._mmNoteLabels(m).BackColor = Utils.GetMMColorFromState(state)
         Else
-            Me._mmNoteLabels(m).BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NoState)
+            Me._mmNoteLabels(m).BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAssessed)
         End If
     End Sub
 
@@ -684,12 +684,12 @@ Public Class NSRecordDialog
                     Me._mmRepLabels(m).Visible = Me._mmReportedPics(m).Visible
 
                     'if cbMM6Obs is checked, mark all previous as assessed and observed as well
-                    If m = MotorMilestone.WA Then
+                    If m = MotorMilestone.MM6 Then
                         ' Loop bounds assume the milestones are numbered 0 to WA, with WA last.
                         ' Every milestone before WA that was not yet assessed becomes assessed and
                         ' observed, and takes WA's reported flag. Milestones already assessed are
                         ' left as they are.
-                        For i As Integer = 0 To MotorMilestone.WA - 1
+                        For i As Integer = 0 To MotorMilestone.MM6 - 1
                             If Not Me._mmAssessedBoxes(i).Checked Then
                                 ' Suspended so that checking the earlier observed boxes does not
                                 ' open MMDialog once per milestone. The assessed handler still
@@ -717,7 +717,7 @@ Public Class NSRecordDialog
             Dim state As MotorMilestoneState = Motor.GetMMState(m, AnthroComputation.GetAgeInMonths(Me.dtpDateOfBirth.Value, Me.dtpDateOfVisit.Value.Value), Me._mmAssessedBoxes(m).Checked, Me._mmObservedBoxes(m).Checked, False)
             Me._mmNoteLabels(m).BackColor = Utils.GetMMColorFromState(state)
         Else
-            Me._mmNoteLabels(m).BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NoState)
+            Me._mmNoteLabels(m).BackColor = Utils.GetMMColorFromState(MotorMilestoneState.NotAssessed)
         End If
     End Sub
 
@@ -790,13 +790,13 @@ Public Class NSRecordDialog
             Me.cmbCountrySALB.DataSource = VelleRa.BLL.Reference.Country.GetCountries(True)
         End If
         If (Me._stateState.HasValue AndAlso Me._stateState.Value) Then
-            Me.cmbState.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.State, True)
+            Me.cmbState.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.States, True)
         End If
         If (Me._provinceState.HasValue AndAlso Me._provinceState.Value) Then
-            Me.cmbProvince.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.Province, True)
+            Me.cmbProvince.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.Provinces, True)
         End If
         If (Me._districtState.HasValue AndAlso Me._districtState.Value) Then
-            Me.cmbDistrict.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.District, True)
+            Me.cmbDistrict.DataSource = VelleRa.BLL.Reference.GeographicalData.GetAll(BLL.Reference.GeographicalData.DataType.Districts, True)
 
         End If
 

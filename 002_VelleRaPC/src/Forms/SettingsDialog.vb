@@ -49,11 +49,11 @@ Public Class SettingsDialog
         cbEnableRefDataCaching.Checked = Program.AppSettings.EnableRefDataCaching
 
         Select Case CType(Program.AppSettings.AddressRefData, AddressReference)
-            Case AddressReference.None
+            Case AddressReference.DoNotUse
                 rbRefDoNotUse.Checked = True
-            Case AddressReference.SALB
+            Case AddressReference.UseSALB
                 rbRefUseSALB.Checked = True
-            Case AddressReference.Lists
+            Case AddressReference.UseLists
                 rbRefUseLists.Checked = True
         End Select
 
@@ -76,9 +76,9 @@ Public Class SettingsDialog
         cmbCountries.DataSource = _countries
         RefreshSALBLevel1And2()
 
-        cmbStates.DataSource = GeographicalData.GetAll(GeographicalData.DataType.State, False)
-        cmbProvinces.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Province, False)
-        cmbDistricts.DataSource = GeographicalData.GetAll(GeographicalData.DataType.District, False)
+        cmbStates.DataSource = GeographicalData.GetAll(GeographicalData.DataType.States, False)
+        cmbProvinces.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Provinces, False)
+        cmbDistricts.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Districts, False)
     End Sub
 #End Region
 
@@ -175,8 +175,8 @@ Public Class SettingsDialog
     Private Sub btnStatesClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles btnStatesClear.Click
         If Utils.ShowQuestionBox(Resources.Texts._Msg_DeleteDataWarning) = Windows.Forms.DialogResult.Yes Then
-            GeographicalData.ClearAll(GeographicalData.DataType.State)
-            cmbStates.DataSource = GeographicalData.GetAll(GeographicalData.DataType.State, False)
+            GeographicalData.ClearAll(GeographicalData.DataType.States)
+            cmbStates.DataSource = GeographicalData.GetAll(GeographicalData.DataType.States, False)
         End If
     End Sub
 
@@ -184,8 +184,8 @@ Public Class SettingsDialog
             Handles btnStatesLoad.Click
         If ofdOpenFile.ShowDialog() = DialogResult.OK Then
             Try
-                GeographicalData.LoadFromFile(GeographicalData.DataType.State, ofdOpenFile.FileName)
-                cmbStates.DataSource = GeographicalData.GetAll(GeographicalData.DataType.State, False)
+                GeographicalData.LoadFromFile(GeographicalData.DataType.States, ofdOpenFile.FileName)
+                cmbStates.DataSource = GeographicalData.GetAll(GeographicalData.DataType.States, False)
             Catch ex As Exception
                 Utils.ShowErrorBox(Resources.Texts.Settings_MsgErrorLoadListData)
                 Tools.XMLLog.Log(DateTime.Now, Tools.XMLLog.LogLevel.Error, _
@@ -197,8 +197,8 @@ Public Class SettingsDialog
     Private Sub btnProvincesClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles btnProvincesClear.Click
         If Utils.ShowQuestionBox(Resources.Texts._Msg_DeleteDataWarning) = Windows.Forms.DialogResult.Yes Then
-            GeographicalData.ClearAll(GeographicalData.DataType.Province)
-            cmbProvinces.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Province, False)
+            GeographicalData.ClearAll(GeographicalData.DataType.Provinces)
+            cmbProvinces.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Provinces, False)
         End If
     End Sub
 
@@ -206,8 +206,8 @@ Public Class SettingsDialog
             Handles btnProvincesLoad.Click
         If ofdOpenFile.ShowDialog() = DialogResult.OK Then
             Try
-                GeographicalData.LoadFromFile(GeographicalData.DataType.Province, ofdOpenFile.FileName)
-                cmbProvinces.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Province, False)
+                GeographicalData.LoadFromFile(GeographicalData.DataType.Provinces, ofdOpenFile.FileName)
+                cmbProvinces.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Provinces, False)
             Catch ex As Exception
                 Utils.ShowErrorBox(Resources.Texts.Settings_MsgErrorLoadListData)
                 Tools.XMLLog.Log(DateTime.Now, Tools.XMLLog.LogLevel.Error, _
@@ -219,8 +219,8 @@ Public Class SettingsDialog
     Private Sub btnDistrictsClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles btnDistrictsClear.Click
         If Utils.ShowQuestionBox(Resources.Texts._Msg_DeleteDataWarning) = Windows.Forms.DialogResult.Yes Then
-            GeographicalData.ClearAll(GeographicalData.DataType.District)
-            cmbDistricts.DataSource = GeographicalData.GetAll(GeographicalData.DataType.District, False)
+            GeographicalData.ClearAll(GeographicalData.DataType.Districts)
+            cmbDistricts.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Districts, False)
         End If
     End Sub
 
@@ -228,8 +228,8 @@ Public Class SettingsDialog
             Handles btnDistrictsLoad.Click
         If ofdOpenFile.ShowDialog() = DialogResult.OK Then
             Try
-                GeographicalData.LoadFromFile(GeographicalData.DataType.District, ofdOpenFile.FileName)
-                cmbDistricts.DataSource = GeographicalData.GetAll(GeographicalData.DataType.District, False)
+                GeographicalData.LoadFromFile(GeographicalData.DataType.Districts, ofdOpenFile.FileName)
+                cmbDistricts.DataSource = GeographicalData.GetAll(GeographicalData.DataType.Districts, False)
             Catch ex As Exception
                 Utils.ShowErrorBox(Resources.Texts.Settings_MsgErrorLoadListData)
                 Tools.XMLLog.Log(DateTime.Now, Tools.XMLLog.LogLevel.Error, _
@@ -258,11 +258,11 @@ Public Class SettingsDialog
 
         ' Lists is the fallback when neither of the other two options is checked.
         If rbRefDoNotUse.Checked Then
-            Program.AppSettings.AddressRefData = AddressReference.None
+            Program.AppSettings.AddressRefData = AddressReference.DoNotUse
         ElseIf rbRefUseSALB.Checked Then
-            Program.AppSettings.AddressRefData = AddressReference.SALB
+            Program.AppSettings.AddressRefData = AddressReference.UseSALB
         Else
-            Program.AppSettings.AddressRefData = AddressReference.Lists
+            Program.AppSettings.AddressRefData = AddressReference.UseLists
         End If
 
         ' The first assignment resets the value, so unticked lists lose their bit. For example,
