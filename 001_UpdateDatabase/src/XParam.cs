@@ -1,3 +1,6 @@
+using System.Globalization;
+using System.Linq;
+
 namespace UpdateDatabase
 {
     /// <summary>
@@ -69,5 +72,82 @@ namespace UpdateDatabase
         public abstract string ValueToDBString();
 
         #endregion
+    }
+
+    /// <summary>
+    /// Writes a bool as 0 or 1, or NULL for a nullable parameter without a value.
+    /// </summary>
+    class XParamBool : XParam
+    {
+        private readonly bool? _value;
+
+        public XParamBool(string name, bool? value, bool isNullable = false)
+            : base(name, isNullable)
+        {
+            _value = value;
+        }
+
+        public override string ValueToDBString()
+        {
+            if (_isNullable && !_value.HasValue)
+                return "NULL";
+            return _value.Value ? "1" : "0";
+        }
+    }
+
+    /// <summary>
+    /// Writes the number in the invariant culture, or NULL for a nullable parameter without a value.
+    /// </summary>
+    class XParamInt : XParam
+    {
+        private readonly int? _value;
+
+        public XParamInt(string name, int? value, bool isNullable = false)
+            : base(name, isNullable)
+        {
+            _value = value;
+        }
+
+        public override string ValueToDBString()
+        {
+            if (_isNullable && !_value.HasValue)
+                return "NULL";
+            return _value.Value.ToString(NumberFormatInfo.InvariantInfo);
+        }
+    }
+
+    /// <summary>
+    /// Writes the number in the invariant culture, keeping its decimals as given.
+    /// </summary>
+    class XParamDecimal : XParam
+    {
+        private readonly decimal? _value;
+
+        public XParamDecimal(string name, decimal? value, bool isNullable = false)
+            : base(name, isNullable)
+        {
+            _value = value;
+        }
+
+        public override string ValueToDBString()
+        {
+            if (_isNullable && !_value.HasValue)
+                return "NULL";
+            return _value.Value.ToString(NumberFormatInfo.InvariantInfo);
+        }
+    }
+
+    static class DBHelper
+    {
+        /// <summary>
+        /// Replaces each parameter name in the command text with its value, longest names first, so
+        /// @MM1IsReported is not taken for @MM1.
+        /// </summary>
+        public static string ReplaceParams(string commandText, params XParam[] parameters)
+        {
+            foreach (XParam p in parameters.OrderByDescending(p => p.Name.Length))
+                commandText = commandText.Replace(p.Name, p.ValueToDBString());
+            return commandText;
+        }
     }
 }

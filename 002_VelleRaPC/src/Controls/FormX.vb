@@ -50,11 +50,11 @@ Namespace Controls
                 Select Case message.WParam.ToInt32()
                     Case Keys.Enter
                         ' Only execute when enabled in the settings
-                        If Program.AppSettings.UseEnterForNextControl Then
+                        If Program.AppSettings.UseEnterForNextControl AndAlso Form.ActiveForm Is Me Then
                             ' Only execute if the focused control is one of our choosing
                             If Not Me.ActiveControl Is Nothing AndAlso _
                                ((TypeOf (Me.ActiveControl) Is CheckBox) OrElse _
-                                (TypeOf (Me.ActiveControl) Is ComboBox) OrElse _
+                                (TypeOf (Me.ActiveControl) Is ComboBox AndAlso CType(Me.ActiveControl, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList) OrElse _
                                 (TypeOf (Me.ActiveControl) Is DateTimePicker) OrElse _
                                 (TypeOf (Me.ActiveControl) Is NumericUpDown) OrElse _
                                 (TypeOf (Me.ActiveControl) Is RadioButton) OrElse _

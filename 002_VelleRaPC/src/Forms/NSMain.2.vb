@@ -295,7 +295,7 @@ Namespace Forms
                 _surveys(clbSurveys.CheckedIndices(i)).IsArchived = True
                 ' When the open survey is archived, its panel is closed, since archived surveys
                 ' leave the active list.
-                If _surveys(clbSurveys.CheckedIndices(i)).Equals(_currentSurvey) Then currentIsArchived = True
+                If _currentSurvey IsNot Nothing AndAlso _surveys(clbSurveys.CheckedIndices(i)).SurveyID = _currentSurvey.SurveyID Then currentIsArchived = True
             Next
             If currentIsArchived Then
                 ResetRightPanel()

@@ -312,7 +312,7 @@ Partial Class NSRecordDialog
         Me.dtpDateOfBirth.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
         resources.ApplyResources(Me.dtpDateOfBirth, "dtpDateOfBirth")
         Me.dtpDateOfBirth.Name = "dtpDateOfBirth"
-        AddHandler Me.dtpDateOfBirth.ValueChanged, AddressOf Me.dtpDateOfVisit_ValueChanged
+        AddHandler Me.dtpDateOfBirth.ValueChanged, AddressOf Me.dtpDateOfBirth_ValueChanged
         '
         'label18
         '

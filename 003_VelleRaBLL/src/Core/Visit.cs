@@ -297,12 +297,12 @@ namespace VelleRa.BLL.Core
                     if (_createdBy == null)
                         _createdBy = Global.CurrentUser.UserName;
                     _lastUpdatedAt = DateTime.Now;
-                    Visits.Add(trx, _child.ChildID, _date, _weight, _height, _isRecumbent, _hasOedema, _hc, _muac, _tsf, _ssf, _mm[0], _mm[1], _mm[2], _mm[3], _mm[4], _mm[5], _notes, _additionalData.GetXML(), _createdBy, _lastUpdatedAt);
+                    Visits.Add(trx, _child.ChildID, _date, _weight, _height, _isRecumbent, _hasOedema, _hc, _muac, _tsf, _ssf, _mm[0], _mm[1], _mm[2], _mm[3], _mm[4], _mm[5], _notes, _additionalData == null ? null : _additionalData.GetXML(), _createdBy, _lastUpdatedAt);
 					break;
 				case DataState.Updated:
 					_lastUpdatedBy = Global.CurrentUser.UserName;
 					_lastUpdatedAt = DateTime.Now;
-					Visits.Update(trx, _child.ChildID, _date, _weight, _height, _isRecumbent, _hasOedema, _hc, _muac, _tsf, _ssf, _mm[0], _mm[1], _mm[2], _mm[3], _mm[4], _mm[5], _notes, _additionalData.GetXML(), _lastUpdatedBy, _lastUpdatedAt);
+					Visits.Update(trx, _child.ChildID, _date, _weight, _height, _isRecumbent, _hasOedema, _hc, _muac, _tsf, _ssf, _mm[0], _mm[1], _mm[2], _mm[3], _mm[4], _mm[5], _notes, _additionalData == null ? null : _additionalData.GetXML(), _lastUpdatedBy, _lastUpdatedAt);
 					break;
 				case DataState.Deleted:
 					Visits.Delete(trx, _child.ChildID, _date);
@@ -437,7 +437,7 @@ namespace VelleRa.BLL.Core
 			mm[4] = DBHelper.GetNullableBool(dr["MM5"]);
 			mm[5] = DBHelper.GetNullableBool(dr["MM6"]);
 			notes = DBHelper.GetNullableString(dr["Notes"]);
-			additionalData = new AdditionalData(DBHelper.GetNullableString(dr["AdditionalData"]));
+			additionalData = dr["AdditionalData"] == DBNull.Value ? null : new AdditionalData((string)dr["AdditionalData"]);
 			createdBy = (string)dr["CreatedBy"];
 			lastUpdatedBy = DBHelper.GetNullableString(dr["LastUpdatedBy"]);
 			lastUpdatedAt = (DateTime)dr["LastUpdatedAt"];
