@@ -1256,7 +1256,7 @@ Namespace Forms
       End If
 
       ' Ask if need save
-      Dim result As DialogResult = Utils.ShowQuestionBox(Resources.Texts.IAMain_SaveChild)
+      Dim result As DialogResult = Utils.ShowQuestionBox(Resources.Texts.IAMain_SaveChild, MessageBoxButtons.YesNoCancel)
 
       If result = DialogResult.Yes Then
         ' Save changes
