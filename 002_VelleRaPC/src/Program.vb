@@ -40,6 +40,8 @@ Module Program
             ' again on the next start.
             AppSettings.Upgrade()
             AppSettings.DoSettingsUpgrade = False
+            ' Mono saves strings left at their default as empty values; assigning them keeps them.
+            AppSettings.Language = AppSettings.Language : AppSettings.IAAdditionalDataTemplate = AppSettings.IAAdditionalDataTemplate
             AppSettings.Save()
         End If
 
@@ -53,6 +55,8 @@ Module Program
 
         'Add the event handler for handling non-UI thread exceptions to the event. 
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf OnUnhandledException
+        ' Mono hands exceptions from UI messages to Application.ThreadException whatever the mode; they come here too.
+        AddHandler Application.ThreadException, Sub(s, te) OnUnhandledException(s, New UnhandledExceptionEventArgs(te.Exception, True))
 
         Try
             'Init global database.

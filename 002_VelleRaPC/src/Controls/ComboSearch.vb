@@ -134,8 +134,12 @@ Namespace Controls
             ' Message rows are added with no data source, so the members are cleared for them. The
             ' configured members apply only to result lists.
             If TypeOf (_cmb.DataSource) Is BaseDataList(Of T) Then
+                Try
+                    _cmb.DisplayMember = _displayMember
+                Catch ex As ArgumentOutOfRangeException
+                    ' Mono selects the bound row before it fills the items; the items follow.
+                End Try
                 _cmb.ValueMember = _valueMember
-                _cmb.DisplayMember = _displayMember
             Else
                 _cmb.ValueMember = Nothing
                 _cmb.DisplayMember = Nothing

@@ -75,7 +75,10 @@ Namespace Controls
         End Sub
 
         Protected Overrides Sub UpdateEditText()
-            If _isNull Then
+            ' Typed text is parsed first (as the base does), so leaving the box keeps what was typed.
+            If UserEdit Then
+                ValidateEditText()
+            ElseIf _isNull Then
                 ' ChangingText keeps this change from counting as a user edit; reset it in case the
                 ' text was already empty and no change event cleared it.
                 ChangingText = True

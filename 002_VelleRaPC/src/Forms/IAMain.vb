@@ -626,6 +626,8 @@ Namespace Forms
         ' Prevent date of birth posterior to first visit
         If _currentChild.Visits.Count > 0 AndAlso Me.dtpDateOfBirth.Value > _currentChild.Visits(0).Date Then
           Me.dtpDateOfBirth.Value = _currentChild.Visits(0).Date
+        ElseIf Me.dtpDateOfBirth.Value > DateTime.Today Then
+          Me.dtpDateOfBirth.Value = DateTime.Today
         End If
         _dobPrevDate = Me.dtpDateOfBirth.Value
         _suspendEditionEvents = False
@@ -843,6 +845,8 @@ Namespace Forms
 
         ' Set as current visit
         _currentVisit = newVisit
+        Me.dgvVisits.CurrentCell = Me.dgvVisits.Item(0, _currentChild.Visits.IndexOf(newVisit))
+        Me.UpdateIndicators()
 
         ' Update age
         RefreshAge()

@@ -157,6 +157,7 @@ Namespace Forms
                     _suspendEvents = True
                     ' Same random day rule as the date handler.
                     dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month)))
+                    If dtpDateOfBirth.Value > Date.Today Then dtpDateOfBirth.Value = Date.Today
                     ' Keeps the next ValueChanged from treating this day as a user edit.
                     _dobPrevDate = dtpDateOfBirth.Value
                     _suspendEvents = False

@@ -498,10 +498,10 @@ Namespace Forms
             If _currentSurvey Is Nothing OrElse e.RowIndex >= _currentSurvey.Records.Count Then Return
             Dim r As Record = _currentSurvey.Records(e.RowIndex)
             Dim num As Func(Of Decimal?, String) = Function(v As Decimal?) If(v.HasValue, v.Value.ToString("N2"), String.Empty)
-            ' -1 without a percentile, or -2000, marks a z-score that could not be computed.
+            ' Decimal.MinValue (the BLL's Global.DECIMALNaN) marks a z-score that could not be computed.
             Dim z As Func(Of Indicator, String) = Function(i As Indicator)
                                                       Dim v As Decimal = r.AnthroResult.GetZScore(i)
-                                                      Return If((v = -1D AndAlso r.AnthroResult.GetPercentile(i) < 0) OrElse v <= -2000D, String.Empty, v.ToString("N2"))
+                                                      Return If(v = Decimal.MinValue, String.Empty, v.ToString("N2"))
                                                   End Function
             Dim yesNo As Func(Of Boolean?, String) = Function(v As Boolean?) If(v.HasValue, If(v.Value, Resources.Texts._Value_Yes, Resources.Texts._Value_No), String.Empty)
             Dim shortDate As Func(Of Date?, String) = Function(d As Date?) If(d.HasValue, d.Value.ToShortDateString(), String.Empty)

@@ -110,10 +110,9 @@ namespace VelleRa.BLL.Core
                     }
                 }
 
-                // A z-score of exactly -1 is the "not computed" sentinel, so a real value of -1 is
-                // also dropped. Values outside the survey's per-indicator bounds are excluded from
-                // every statistic.
-                if (zScore != -1 && CheckZBounds(curIndicator, zScore, options))
+                // Global.DECIMALNaN is the "not computed" sentinel. Values outside the survey's
+                // per-indicator bounds are excluded from every statistic.
+                if (zScore != Global.DECIMALNaN && CheckZBounds(curIndicator, zScore, options))
                 {
                     res.PopCount = res.PopCount + ((decimal)1 * rec.WeightingFactor);
 
@@ -499,7 +498,7 @@ namespace VelleRa.BLL.Core
             foreach (Record r in recordList)
             {
                 curIndValue = r.AnthroResult.GetZScore(ind);
-                if (curIndValue == -1) continue;
+                if (curIndValue == Global.DECIMALNaN) continue;
                 // These bounds come from AnthroComputation, not from the survey options used by
                 // ComputePrevalences, so the two can keep different scores.
                 if (curIndValue < AnthroComputation.MINZSCOREBOUNDS[(int)ind]) continue;

@@ -216,8 +216,8 @@ namespace VelleRa.BLL.Core
                 else
                 {
                     currentAnthroResult.HC = -1;
-                    currentAnthroResult.ZHC4A = -1;
-                    currentAnthroResult.PHC4A = -1;
+                    currentAnthroResult.ZHC4A = Global.DECIMALNaN;
+                    currentAnthroResult.PHC4A = Global.DECIMALNaN;
                 }
                 //muac
                 if (muac != null)
@@ -230,8 +230,8 @@ namespace VelleRa.BLL.Core
                 else
                 {
                     currentAnthroResult.MUAC = -1;
-                    currentAnthroResult.ZMUAC4A = -1;
-                    currentAnthroResult.PMUAC4A = -1;
+                    currentAnthroResult.ZMUAC4A = Global.DECIMALNaN;
+                    currentAnthroResult.PMUAC4A = Global.DECIMALNaN;
                 }
                 //tsf
                 if (tsf != null)
@@ -244,8 +244,8 @@ namespace VelleRa.BLL.Core
                 else
                 {
                     currentAnthroResult.TSF = -1;
-                    currentAnthroResult.ZTSF4A = -1;
-                    currentAnthroResult.PTSF4A = -1;
+                    currentAnthroResult.ZTSF4A = Global.DECIMALNaN;
+                    currentAnthroResult.PTSF4A = Global.DECIMALNaN;
                 }
                 //ssf
                 if (ssf != null)
@@ -258,8 +258,8 @@ namespace VelleRa.BLL.Core
                 else
                 {
                     currentAnthroResult.SSF = -1;
-                    currentAnthroResult.ZSSF4A = -1;
-                    currentAnthroResult.PSSF4A = -1;
+                    currentAnthroResult.ZSSF4A = Global.DECIMALNaN;
+                    currentAnthroResult.PSSF4A = Global.DECIMALNaN;
                 }
             }
             else//age is unknown
@@ -908,10 +908,9 @@ namespace VelleRa.BLL.Core
 
         public static bool IsFlaggedUsingDefault(Indicator ind, decimal zScore)
         {
-            // -1 marks an uncomputed z-score and is also flagged. A real z-score of exactly -1
-            // (after rounding) is flagged too. The bounds arrays are indexed by the Indicator enum
-            // value, so their order has to follow that enum.
-            return (zScore == -1 || zScore < MINZSCOREBOUNDS[(int)ind] || zScore > MAXZSCOREBOUNDS[(int)ind]);
+            // Global.DECIMALNaN marks an uncomputed z-score and is also flagged. The bounds arrays
+            // are indexed by the Indicator enum value, so their order has to follow that enum.
+            return (zScore == Global.DECIMALNaN || zScore < MINZSCOREBOUNDS[(int)ind] || zScore > MAXZSCOREBOUNDS[(int)ind]);
         }
 
         /// <summary>
@@ -1174,13 +1173,13 @@ namespace VelleRa.BLL.Core
         #region Tools
         private static decimal Centile(decimal zScoreValue)
         {
-            // Percentiles beyond ±3 SD are reported as unknown (-1), even though the z-score
+            // Percentiles beyond ±3 SD are reported as unknown (Global.DECIMALNaN), even though the z-score
             // itself is kept.
             if (zScoreValue > 3)
-                return -1;
+                return Global.DECIMALNaN;
 
             if (zScoreValue < -3)
-                return -1;
+                return Global.DECIMALNaN;
 
             decimal absZScore = Math.Abs(zScoreValue);
 
@@ -1203,7 +1202,7 @@ namespace VelleRa.BLL.Core
             // values are reported as unknown.
             if (Q >= 0 && Q <= 100)
                 return Q;
-            return -1;
+            return Global.DECIMALNaN;
         }
 
         private static IndicatorValue CalculateZandP(ReferenceData refDat, bool computeFinalZScore)
@@ -1275,7 +1274,7 @@ namespace VelleRa.BLL.Core
         public static decimal Round(decimal value, int precision)
         {
             //Rounding toward a multiple of 10 power precision
-            if (value == -1)
+            if (value == -1 || value == Global.DECIMALNaN)
                 return value;
             else
             {

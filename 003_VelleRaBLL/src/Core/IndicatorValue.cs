@@ -9,17 +9,15 @@ namespace VelleRa.BLL.Core
     public struct IndicatorValue
     {
         /// <summary>
-        /// Creates a new IndicatorValue with values initialized to -1, not applicable.
+        /// Creates a new IndicatorValue with values initialized to Global.DECIMALNaN, not applicable.
         /// </summary>
         /// <param name="undefined">Set to true to create an undefined IndicatorValue</param>
         public IndicatorValue(bool undefined)
         {
-            // -1 marks "not applicable" for both fields; the undefined argument is not read, so
-            // the result is the same whatever is passed.
-            P = -1;
-            // A real Z-score can equal -1, so -1 cannot be told apart from a computed value by Z
-            // alone.
-            Z = -1;
+            // Global.DECIMALNaN marks "not applicable" for both fields; the undefined argument is
+            // not read, so the result is the same whatever is passed.
+            P = Global.DECIMALNaN;
+            Z = Global.DECIMALNaN;
         }
         /// <summary>
         /// Percentile

@@ -9,7 +9,7 @@ using DALI = VelleRa.DAL.Core;
 namespace VelleRa.BLL.Core
 {
     /// <summary>
-    /// One child's measurements with their z-scores and percentiles. Output fields use -2000 to
+    /// One child's measurements with their z-scores and percentiles. Output fields use Global.DECIMALNaN to
     /// mean undefined, and AgeInDays uses -1 to mean unknown age.
     /// </summary>
     public struct AnthropometricResult
@@ -28,7 +28,7 @@ namespace VelleRa.BLL.Core
         public decimal TSF;
         public decimal SSF;
         //----------------------------
-        //Output - All of the following: -2000 if undefined
+        //Output - All of the following: Global.DECIMALNaN if undefined
         public decimal ZW4LH;
         public decimal ZW4A;
         public decimal ZLH4A;
@@ -51,20 +51,20 @@ namespace VelleRa.BLL.Core
         public void SetAgeUnknown()
         {
             AgeInDays = -1; // this is the special 'unknown' value
-            ZW4A = -2000;
-            ZLH4A = -2000;
-            ZBMI4A = -2000;
-            ZHC4A = -2000;
-            ZMUAC4A = -2000;
-            ZTSF4A = -2000;
-            ZSSF4A = -2000;            
-            PW4A = -2000;
-            PLH4A = -2000;
-            PBMI4A = -2000;
-            PHC4A = -2000;
-            PMUAC4A = -2000;
-            PTSF4A = -2000;
-            PSSF4A = -2000;
+            ZW4A = Global.DECIMALNaN;
+            ZLH4A = Global.DECIMALNaN;
+            ZBMI4A = Global.DECIMALNaN;
+            ZHC4A = Global.DECIMALNaN;
+            ZMUAC4A = Global.DECIMALNaN;
+            ZTSF4A = Global.DECIMALNaN;
+            ZSSF4A = Global.DECIMALNaN;            
+            PW4A = Global.DECIMALNaN;
+            PLH4A = Global.DECIMALNaN;
+            PBMI4A = Global.DECIMALNaN;
+            PHC4A = Global.DECIMALNaN;
+            PMUAC4A = Global.DECIMALNaN;
+            PTSF4A = Global.DECIMALNaN;
+            PSSF4A = Global.DECIMALNaN;
         }
 
         // sets those parameters that depent on the length/height to unknown
@@ -72,12 +72,12 @@ namespace VelleRa.BLL.Core
         {
             // LengthOrHeightAdjusted is not reset here.
             LengthOrHeight = -2000;
-            ZW4LH = -2000;
-            PW4LH = -2000;
+            ZW4LH = Global.DECIMALNaN;
+            PW4LH = Global.DECIMALNaN;
         }
 
         /// <summary>
-        /// Returns the stored z-score, which may be -2000; any value outside the eight Indicator
+        /// Returns the stored z-score, which may be Global.DECIMALNaN; any value outside the eight Indicator
         /// members throws.
         /// </summary>
         public decimal GetZScore(Indicator ind)

@@ -608,13 +608,13 @@ namespace VelleRa.BLL.Tools
                 case FieldType.UnsignedFloat:
                     if (value is decimal?)
                     {
-                        // -1 is written as empty text, so it reads back as null when nullable. A
+                        // -1 and Global.DECIMALNaN are written as empty text, so they read back as null when nullable. A
                         // real value of -1 cannot be exported.
-                        return ((decimal?)value).Value != -1.0M ? ((decimal?)value).Value.ToString() : string.Empty;
+                        return ((decimal?)value).Value != -1.0M && ((decimal?)value).Value != Global.DECIMALNaN ? ((decimal?)value).Value.ToString() : string.Empty;
                     }
                     else
                     {
-                        return ((decimal)value) != -1.0M ? ((decimal)value).ToString() : string.Empty;
+                        return ((decimal)value) != -1.0M && (decimal)value != Global.DECIMALNaN ? ((decimal)value).ToString() : string.Empty;
                     }
                     
                 case FieldType.UnsignedInteger:
