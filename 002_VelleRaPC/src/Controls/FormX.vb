@@ -50,7 +50,7 @@ Namespace Controls
                 Select Case message.WParam.ToInt32()
                     Case Keys.Enter
                         ' Only execute when enabled in the settings
-                        If Program.AppSettings.UseEnterForNextControl AndAlso Form.ActiveForm Is Me Then
+                        If Program.AppSettings.UseEnterForNextControl AndAlso Me.ContainsFocus Then
                             ' Only execute if the focused control is one of our choosing
                             If Not Me.ActiveControl Is Nothing AndAlso _
                                ((TypeOf (Me.ActiveControl) Is CheckBox) OrElse _

@@ -166,6 +166,9 @@ Partial Public Class ACMain
             End If
             _dobPrevDate = dtpDateOfBirth.Value
             _dobBlockEvents = False
+            ' The new day changes the age, which the blocked birth date handler did not pass on.
+            RefreshAge()
+            UpdateIndicators()
         End If
     End Sub
 

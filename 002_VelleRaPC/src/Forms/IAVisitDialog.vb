@@ -93,7 +93,6 @@ Namespace Forms
             ' "Observed" is confirmed through the milestone's criteria.
             If _mmObserved(mm).Checked Then
                 Using dialog As New MMDialog(mm)
-                    dialog.Width = 310
                     If dialog.ShowDialog() <> DialogResult.OK Then _mmObserved(mm).Checked = False
                 End Using
             End If

@@ -202,6 +202,7 @@ Partial Class NSMain
         Me.clbSurveys.Name = "clbSurveys"
         AddHandler Me.clbSurveys.SelectedIndexChanged, AddressOf Me.clbSurveys_SelectedIndexChanged
         AddHandler Me.clbSurveys.DoubleClick, AddressOf Me.cblSurveys_DoubleClick
+        AddHandler Me.clbSurveys.Click, AddressOf Me.cblSurveys_DoubleClick
         '
         'tsChildren
         '

@@ -33,16 +33,16 @@ Namespace Forms
 
         ''' <summary>
         ''' The tabs after each indicator label leave empty cells so the next label starts where its
-        ''' group of columns in block header 2 starts. W4A and H4A each take 4 columns.
+        ''' group of columns in block header 2 starts. W4A and H4A each take 4 columns, W4H 7.
         ''' </summary>
-        Private Const _WHOREPORT_BLOCKHEADER1 As String = "##AGEGROUPS##" & vbTab & "##N##" & vbTab & "##W4A## %" & vbTab & vbTab & vbTab & vbTab & "##H4A## %" & vbTab & vbTab & vbTab & vbTab & "##W4H## %" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "##BMI4A##"
+        Private Const _WHOREPORT_BLOCKHEADER1 As String = "##AGEGROUPS##" & vbTab & "##N##" & vbTab & "##W4A## %" & vbTab & vbTab & vbTab & vbTab & "##H4A## %" & vbTab & vbTab & vbTab & vbTab & "##W4H## %" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "##BMI4A##"
         ''' <summary>
         ''' After the two empty cells under age group and N come four groups. W4A and H4A have 4
         ''' columns each (-3, -2, mean, SD). W4H and BMI4A have 7 columns each (five thresholds,
         ''' mean, SD). That is 2 + 4 + 4 + 7 + 7 = 24 cells, and the trailing vbTab leaves an empty
         ''' last cell.
         ''' </summary>
-        Private Const _WHOREPORT_BLOCKHEADER2 As String = vbTab & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "% < +1##SD##" & vbTab & "% < +2##SD##" & vbTab & "% < +3##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "% < +1##SD##" & vbTab & "% < +2##SD##" & vbTab & "% < +3##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab
+        Private Const _WHOREPORT_BLOCKHEADER2 As String = vbTab & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "% > +1##SD##" & vbTab & "% > +2##SD##" & vbTab & "% > +3##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab & "% < -3##SD##" & vbTab & "% < -2##SD##" & vbTab & "% > +1##SD##" & vbTab & "% > +2##SD##" & vbTab & "% > +3##SD##" & vbTab & "##MEAN##" & vbTab & "##SD##" & vbTab
         ''' <summary>
         ''' There are 24 placeholders, {0} to {23}, one for each cell of block header 2. The caller
         ''' has to supply 24 values in that column order, or String.Format fails or shifts the

@@ -151,6 +151,7 @@ Public Class NSRecordDialog
     Private _mmAssessedBoxes As CheckBox()
     Private _mmObservedBoxes As CheckBox()
     Private _mmReportedPics As PictureBox()
+    Private _mmReported(5) As Boolean
     Private _mmNoteLabels As Label()
     Private _mmRepLabels As Label()
 
@@ -218,8 +219,7 @@ Public Class NSRecordDialog
             ' An observed box is only editable once the milestone is assessed.
             Me._mmObservedBoxes(mm).Enabled = assessed
             Dim isReported As Boolean = _currentRecord.GetMMIsReportedValue(mm)
-            Me._mmRepLabels(mm).Visible = isReported
-            Me._mmReportedPics(mm).Visible = isReported
+            Me.SetReported(mm, isReported)
 
             Me._mmNoteLabels(mm).Text = String.Empty
             ' Without a birth date and a visit date, no age exists to grade the milestone, so the
@@ -551,32 +551,32 @@ Public Class NSRecordDialog
         Me._currentRecord.TSF = Me.nudTSF.Value
         Me._currentRecord.SSF = Me.nudSSF.Value
         Me._currentRecord.Notes = Utils.TextToNullableString(Me.txtNotes.Text)
-        ' The text box takes precedence over the combo. When neither is visible, the stored value
-        ' is left unchanged.
-        If Me.txtDistrict.Visible Then
+        ' The text box takes precedence over the combo. When neither is shown, the stored value
+        ' is left unchanged. The states are read, not Visible, which is False off the selected tab.
+        If Me._districtState = False Then
             Me._currentRecord.District = If(Me.txtDistrict.Text.Trim().Length = 0, Nothing, Me.txtDistrict.Text.Trim())
-        ElseIf Me.cmbDistrict.Visible Then
+        ElseIf Me._districtState Then
             Me._currentRecord.District = If(Me.cmbDistrict.Text.Trim().Length = 0, Nothing, Me.cmbDistrict.Text.Trim())
         End If
-        If Me.txtProvince.Visible Then
+        If Me._provinceState = False Then
             Me._currentRecord.Province = If(Me.txtProvince.Text.Trim().Length = 0, Nothing, Me.txtProvince.Text.Trim())
-        ElseIf Me.cmbProvince.Visible Then
+        ElseIf Me._provinceState Then
             Me._currentRecord.Province = If(Me.cmbProvince.Text.Trim().Length = 0, Nothing, Me.cmbProvince.Text.Trim())
         End If
-        If Me.txtState.Visible Then
+        If Me._stateState = False Then
             Me._currentRecord.AddressState = If(Me.txtState.Text.Trim().Length = 0, Nothing, Me.txtState.Text.Trim())
-        ElseIf Me.cmbState.Visible Then
+        ElseIf Me._stateState Then
             Me._currentRecord.AddressState = If(Me.cmbState.Text.Trim().Length = 0, Nothing, Me.cmbState.Text.Trim())
         End If
-        If Me.txtCountry.Visible Then
+        If Me._countryState = False Then
             Me._currentRecord.Country = If(Me.txtCountry.Text.Trim().Length = 0, Nothing, Me.txtCountry.Text.Trim())
-        ElseIf Me.cmbCountry.Visible Then
+        ElseIf Me._countryState Then
             Me._currentRecord.Country = If(Me.cmbCountry.Text.Trim().Length = 0, Nothing, Me.cmbCountry.Text.Trim())
         End If
 
         ' In SALB mode this overwrites any country set above. SelectedValue is Nothing when no
         ' item is selected, and so is the stored code.
-        If Me.cmbCountrySALB.Visible Then
+        If Me._countryStateForSALB Then
             Dim aControl As Integer = Program.AppSettings.AddressRefData
             If Me._currentSurvey.Options.AddressRefData <> -1 Then _
                 aControl = Me._currentSurvey.Options.AddressRefData
@@ -591,7 +591,7 @@ Public Class NSRecordDialog
 
         For Each mm As MotorMilestone In [Enum].GetValues(GetType(MotorMilestone))
             Me._currentRecord.SetMMValue(mm, Motor.AssessedObservedToMM(Me._mmAssessedBoxes(mm).Checked, Me._mmObservedBoxes(mm).Checked))
-            Me._currentRecord.SetMMIsReportedValue(mm, Me._mmReportedPics(mm).Visible)
+            Me._currentRecord.SetMMIsReportedValue(mm, Me._mmReported(mm))
         Next
 
         Utils.SaveAddDataFromControls(Me._addDataVarLinks)
@@ -643,6 +643,16 @@ Public Class NSRecordDialog
         End If
     End Sub
 
+    ''' <summary>
+    ''' The reported flag is kept here as well as shown: a control on a tab page that is not shown
+    ''' reads as not Visible, so the pictures cannot be read back on save.
+    ''' </summary>
+    Private Sub SetReported(ByVal m As MotorMilestone, ByVal reported As Boolean)
+        Me._mmReported(m) = reported
+        Me._mmReportedPics(m).Visible = reported
+        Me._mmRepLabels(m).Visible = reported
+    End Sub
+
     Private Sub MMAssCheckedChanged(ByVal m As MotorMilestone)
         ' Unassessing clears the observed box and its reported marker.
         If Not Me._mmAssessedBoxes(m).Checked Then
@@ -650,7 +660,7 @@ Public Class NSRecordDialog
             Me._mmObservedBoxes(m).Checked = False
             ' Suspended so the cleared observed box opens no dialog. Its handler still hides the
             ' reported label.
-            Me._mmReportedPics(m).Visible = False
+            Me.SetReported(m, False)
             Me._suspendEvents = False
         End If
         Me._mmObservedBoxes(m).Enabled = Me._mmAssessedBoxes(m).Checked
@@ -674,14 +684,10 @@ Public Class NSRecordDialog
                 If (dialog.ShowDialog() <> DialogResult.OK) Then
                     Me._suspendEvents = True
                     Me._mmObservedBoxes(m).Checked = False
-                    Me._mmRepLabels(m).Visible = False
-                    Me._mmReportedPics(m).Visible = False
+                    Me.SetReported(m, False)
                     Me._suspendEvents = False
                 Else
-                    ' Reported state is kept in the visibility of the picture box and its label,
-                    ' and SaveRecord reads it back from there.
-                    Me._mmReportedPics(m).Visible = (Utils.ShowQuestionBox(Resources.Texts.NSRecordDialog_MsgIsReported) = DialogResult.Yes)
-                    Me._mmRepLabels(m).Visible = Me._mmReportedPics(m).Visible
+                    Me.SetReported(m, Utils.ShowQuestionBox(Resources.Texts.NSRecordDialog_MsgIsReported) = DialogResult.Yes)
 
                     'if cbMM6Obs is checked, mark all previous as assessed and observed as well
                     If m = MotorMilestone.MM6 Then
@@ -698,8 +704,7 @@ Public Class NSRecordDialog
                                 Me._mmAssessedBoxes(i).Checked = True
                                 Me._mmObservedBoxes(i).Checked = True
                                 ' Earlier milestones take WA's reported flag.
-                                Me._mmRepLabels(i).Visible = Me._mmReportedPics(m).Visible
-                                Me._mmReportedPics(i).Visible = Me._mmReportedPics(m).Visible
+                                Me.SetReported(CType(i, MotorMilestone), Me._mmReported(m))
                                 Me._suspendEvents = False
                             End If
                         Next
@@ -707,8 +712,7 @@ Public Class NSRecordDialog
                 End If
             End If
         Else
-            Me._mmReportedPics(m).Visible = False
-            Me._mmRepLabels(m).Visible = False
+            Me.SetReported(m, False)
         End If
 
         Me._mmNoteLabels(m).Text = String.Empty

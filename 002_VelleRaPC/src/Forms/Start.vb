@@ -46,6 +46,11 @@ Namespace Forms
                 ' every open window stay as they are.
                 If Utils.ShowQuestionBox(Resources.Texts._Msg_ExitWarning) = Windows.Forms.DialogResult.No Then
                     e.Cancel = True
+                Else
+                    ' Mono closes this form before asking the others, so they are closed (and ask to save) first.
+                    If _ia IsNot Nothing Then _ia.Close()
+                    If _ns IsNot Nothing Then _ns.Close()
+                    e.Cancel = _ia IsNot Nothing OrElse _ns IsNot Nothing
                 End If
             End If
         End Sub
@@ -164,9 +169,9 @@ Namespace Forms
         End Sub
 
         Private Sub miExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-            ' Application.Exit still raises FormClosing, so the exit confirmation applies here
-            ' too.
-            Application.Exit()
+            ' Closing the main form ends the program and raises FormClosing, so the exit confirmation
+            ' applies here too. (Mono's Application.Exit asks the closed windows again and loses its quit.)
+            Close()
         End Sub
 
 #End Region
