@@ -78,11 +78,10 @@ namespace NPlot.Windows
 
         public void CopyToClipboard()
         {
-            using (var bmp = new Bitmap(Math.Max(1, Width), Math.Max(1, Height)))
-            {
-                using (var g = Graphics.FromImage(bmp)) Draw(g, new Rectangle(0, 0, bmp.Width, bmp.Height));
-                Clipboard.SetImage(bmp);
-            }
+            // Not disposed: Mono's clipboard keeps this bitmap and serves it later.
+            var bmp = new Bitmap(Math.Max(1, Width), Math.Max(1, Height));
+            using (var g = Graphics.FromImage(bmp)) Draw(g, new Rectangle(0, 0, bmp.Width, bmp.Height));
+            Clipboard.SetImage(bmp);
         }
 
         public void Print(bool preview)

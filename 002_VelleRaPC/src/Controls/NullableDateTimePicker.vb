@@ -48,6 +48,12 @@ Namespace Controls
             MyBase.OnValueChanged(e)
         End Sub
 
+        ''' <summary>Mono raises no CloseUp, so a click on an empty box fills it with the date the calendar opens on.</summary>
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If _isNull Then Value = MyBase.Value
+            MyBase.OnMouseDown(e)
+        End Sub
+
         Protected Overrides Sub OnCloseUp(ByVal e As EventArgs)
             If _isNull Then Value = MyBase.Value
             MyBase.OnCloseUp(e)

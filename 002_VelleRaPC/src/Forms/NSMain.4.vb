@@ -58,6 +58,13 @@ Partial Public Class NSMain
                 prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(_currentSurvey.Records.ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
                 prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroups(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, False))
             End If
+            ' An indicator without measured children has no prevalence, mean or SD: Decimal.MinValue, which
+            ' the written report leaves blank, rather than the -1 and 0 of the result.
+            For i As Integer = 0 To prevsValueSummaryByCluster.Count - 1
+                Dim r As AnalysisResult = prevsValueSummaryByCluster(i)
+                If r.PopCount = 0 Then r.SD3Neg = Decimal.MinValue : r.SD2Neg = Decimal.MinValue : r.SD1 = Decimal.MinValue : r.SD2 = Decimal.MinValue : r.SD3 = Decimal.MinValue : r.PopMean = Decimal.MinValue : r.PopSD = Decimal.MinValue
+                prevsValueSummaryByCluster(i) = r
+            Next
             prevsBySexSummary.Add(prevsValueSummaryByCluster)
         Next
 

@@ -269,7 +269,8 @@ Namespace Forms
             lblSurveyList.Text = If(inArchive, Resources.Texts.NSMain_ArchivedSurveys, Resources.Texts.NSMain_Surveys)
             clbSurveys.Items.Clear()
             For Each s As Survey In _surveys
-                clbSurveys.Items.Add(s.Name)
+                ' A StringBuilder per row: Mono keys check marks by item, so rows with equal names would share one.
+                clbSurveys.Items.Add(New System.Text.StringBuilder(s.Name))
                 If s.SurveyID = selectedID Then clbSurveys.SelectedIndex = clbSurveys.Items.Count - 1
             Next
             RefreshUI()

@@ -379,6 +379,8 @@ namespace VelleRa.BLL.Core
             // The bandwidth follows a rule of thumb of 0.9·sd·n^(-1/5). With 32 scores and sd = 1,
             // 32^0.2 = 2, so h = 0.45.
             h = 0.9M * sd / (decimal)Math.Pow(zScores.Length, 0.2);
+            // Scores without spread give no bandwidth, and no curve (t below would divide by 0).
+            if (h == 0) { abscissa = new double[0]; return new double[0]; }
 
             // The grid has at most 50 steps across [-5, 5]. With a sample weight of 50 or more,
             // the step is 0.2 and the loop yields 51 points from -5 to 5 inclusive. Smaller

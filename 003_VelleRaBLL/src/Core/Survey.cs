@@ -643,6 +643,7 @@ namespace VelleRa.BLL.Core
 
                 row[Field.SurveyName.ToString()] = ImportExport.WriteField(survey.Name, FieldType.Text);
                 row[Field.SurveyNotes.ToString()] = ImportExport.WriteField(survey.Notes, FieldType.Text);
+                row[Field.AdditionalDataDef.ToString()] = ImportExport.WriteField(survey.AdditionalDataDef.GetXML(), FieldType.Text);
                 row[Field.SurveyOptions.ToString()] = ImportExport.WriteField(survey.Options.GetXML(), FieldType.Text);
                 row[Field.SurveyCreatedBy.ToString()] = ImportExport.WriteField(survey.CreatedBy, FieldType.Text);
                 row[Field.Date.ToString()] = ImportExport.WriteField(record.Date, FieldType.Date);
