@@ -1439,7 +1439,8 @@ Namespace Forms
         ' Rows are added in the order of _children, so row i of clbChildren is always
         ' _children(i). Open, delete, archive, restore and export all index _children with list
         ' box indices and depend on this.
-        Me.clbChildren.Items.Add(String.Format("{0} ({1})", childItem.DisplayName, childItem.DisplayID))
+        ' A StringBuilder per row: Mono keys check marks by item, so rows with equal texts would share one.
+        Me.clbChildren.Items.Add(New StringBuilder(String.Format("{0} ({1})", childItem.DisplayName, childItem.DisplayID)))
         ' The selection is restored by ChildID rather than by position, because a reload can
         ' reorder rows or drop them. Setting SelectedIndex raises SelectedIndexChanged, which runs
         ' RefreshUI.

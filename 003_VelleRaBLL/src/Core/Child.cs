@@ -1227,7 +1227,7 @@ namespace VelleRa.BLL.Core
                             // returned. Warnings from the other fields are reported only through
                             // the single fieldWarning flag.
                             if (errors.Count < 10)
-                                errors.Add(new ImportFieldError(lineNum, "Sex"));
+                                errors.Add(new ImportFieldError(lineNum - 1, "Sex"));
                             moreChildren = ReadToNextChildWithCount(file, ref lineNum);
                             continue;
                         }
@@ -1236,7 +1236,7 @@ namespace VelleRa.BLL.Core
                         // A true value in the third column means the birth date is unknown, so the
                         // date and approx columns are ignored. If that column fails to parse, the
                         // birth date is read as usual.
-                        if (ParseField(out retVal, FieldType.Boolean, splitLine[2], false, true) &&
+                        if (ParseField(out retVal, FieldType.Boolean, splitLine[2], false, false) &&
                             (bool)retVal == true)
                         {
                             lastChild.DateOfBirth = null;
@@ -1340,15 +1340,15 @@ namespace VelleRa.BLL.Core
                             // When a birth date is known, it is passed as the lower bound for the
                             // visit date. Without a birth date, only the date format is checked.
                             if (lastChild.DateOfBirth.HasValue)
-                                aRetVal = ParseField(out retVal, FieldType.Date, splitLine[0], false, lastChild.DateOfBirth.Value, true);
+                                aRetVal = ParseField(out retVal, FieldType.Date, splitLine[0], false, lastChild.DateOfBirth.Value, false);
                             else
-                                aRetVal = ParseField(out retVal, FieldType.Date, splitLine[0], false, true);
+                                aRetVal = ParseField(out retVal, FieldType.Date, splitLine[0], false, false);
                             if (aRetVal)
                                 visit.Date = (DateTime)retVal;
                             else
                             {
                                 if (errors.Count < 10)
-                                    errors.Add(new ImportFieldError(lineNum, "Date"));
+                                    errors.Add(new ImportFieldError(lineNum - 1, "Date"));
                                 // A visit needs a date, so the whole line is skipped and the loop
                                 // moves on to the next line. The error list is capped at 10
                                 // entries; errors past that cap are dropped silently.
