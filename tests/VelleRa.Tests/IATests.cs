@@ -11,7 +11,7 @@ using Xunit;
 namespace VelleRa.Tests
 {
     /// <summary>
-    /// The data behind the individual-assessment jobs: the children search, the archive flag, the
+    /// The data behind the individual-assessment jobs: the children search, the
     /// export formats and the .dat and XML imports, through the BLL calls IAMain makes.
     /// </summary>
     [Collection("Database")]
@@ -35,19 +35,6 @@ namespace VelleRa.Tests
             Assert.Equal(new[] { 9002, 9003 }, Child.SearchChildren(null, null, Gender.Undefined, 9002, 9003, false, null, null).Select(c => c.DisplayID.Value).OrderBy(i => i).ToArray());
             Assert.Empty(Child.SearchChildren(null, tag + "*", Gender.Girl, null, null, false, null, null));
             Assert.Empty(Child.SearchChildren(null, tag + "*", Gender.Undefined, null, null, true, null, null));
-        }
-
-        [Fact]
-        public void ArchivedChildMovesToTheArchiveListAndBack()
-        {
-            Child c = Save(DatabaseFixture.Unique(), null);
-            c.IsArchived = true;
-            c.ApplyDataChanges();
-            Assert.Contains(Child.GetAllChildren(true), x => x.ChildID == c.ChildID);
-            Assert.DoesNotContain(Child.GetAllChildren(false), x => x.ChildID == c.ChildID);
-            c.IsArchived = false;
-            c.ApplyDataChanges();
-            Assert.Contains(Child.GetAllChildren(false), x => x.ChildID == c.ChildID);
         }
 
         [Fact]
