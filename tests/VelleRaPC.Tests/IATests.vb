@@ -18,48 +18,7 @@ Imports VelleRa.PC.Tests.ProgramFixture
 Public Class IATests
 
     Private Shared Sub Run(f As Form, handler As String, ParamArray answers As Object())
-        Dim queue As New Queue(Of Object)(answers)
-        Dim unexpected As String = Nothing
-        Using t As New Timer() With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   Dim w As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x IsNot f)
-                                   If w Is Nothing Then Return
-                                   If queue.Count = 0 Then
-                                       unexpected = w.Text & ": " & String.Join(" ", w.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) x.GetValue(w)))
-                                       w.Close()
-                                       Return
-                                   End If
-                                   Dim a As Object = queue.Dequeue()
-                                   If TypeOf a Is [Delegate] Then
-                                       CType(a, [Delegate]).DynamicInvoke(w)
-                                   ElseIf CStr(a).Contains("|") Then
-                                       Dim fd As FileDialog = Field(Of FileDialog)(f, CStr(a).Split("|"c)(0))
-                                       FdControl(Of ComboBox)(fd, "fileNameComboBox").Text = CStr(a).Split("|"c)(1)
-                                       FdControl(Of Button)(fd, "openSaveButton").PerformClick()
-                                   Else
-                                       Click(w, CStr(a))
-                                   End If
-                               End Sub
-            t.Start()
-            Invoke(f, handler, Nothing, EventArgs.Empty)
-        End Using
-        Assert.Null(unexpected)
-        Assert.Equal(0, queue.Count)
-    End Sub
-
-    Private Shared Function FdControl(Of T)(fd As FileDialog, name As String) As T
-        Return CType(GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(fd), T)
-    End Function
-
-    Private Shared Sub Click(c As Control, text As String)
-        Dim b As Button = Nothing
-        Dim all As New Stack(Of Control)(New Control() {c})
-        While b Is Nothing
-            Dim x As Control = all.Pop()
-            If TypeOf x Is Button AndAlso x.Text = text Then b = CType(x, Button)
-            For Each y As Control In x.Controls : all.Push(y) : Next
-        End While
-        b.PerformClick()
+        Assert.Empty(Answer(Sub() Invoke(f, handler, Nothing, EventArgs.Empty), f, Nothing, answers))
     End Sub
 
     Private Shared Function Fill(fill_ As Action(Of Form), button As String) As Action(Of Form)

@@ -16,44 +16,10 @@ Public Class NSTests
 
     Private Shared ReadOnly _birth As New Date(2020, 1, 1), _visit As New Date(2020, 12, 31) ' 365 days
 
-    ''' <summary>
-    ''' Runs a handler of f and answers the modal windows it opens in order: an Action(Of Form) acts on
-    ''' the window, a rooted path is typed into the file dialog of field dialogField and saved or opened,
-    ''' any other text clicks the button of that text. A modal window with no answer left fails the test.
-    ''' </summary>
+    ''' <summary>Runs a handler of f under Answer (paths go to the file dialog dialogField); an unanswered window fails the test.</summary>
     Private Shared Sub Run(f As Form, handler As String, dialogField As String, ParamArray answers As Object())
-        Dim queue As New Queue(Of Object)(answers)
-        Dim unexpected As String = Nothing
-        Using t As New Timer() With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   Dim w As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x IsNot f)
-                                   If w Is Nothing Then Return
-                                   If queue.Count = 0 Then
-                                       unexpected = w.Text & ": " & String.Join(" ", w.Controls.Cast(Of Control)().Select(Function(c) c.Text))
-                                       w.Close()
-                                       Return
-                                   End If
-                                   Dim a As Object = queue.Dequeue()
-                                   If TypeOf a Is Action(Of Form) Then
-                                       CType(a, Action(Of Form))(w)
-                                   ElseIf Path.IsPathRooted(CStr(a)) Then
-                                       Dim fd As FileDialog = Field(Of FileDialog)(f, dialogField)
-                                       FdControl(Of ComboBox)(fd, "fileNameComboBox").Text = CStr(a)
-                                       FdControl(Of Button)(fd, "openSaveButton").PerformClick()
-                                   Else
-                                       w.Controls.OfType(Of Button)().First(Function(b) b.Text = CStr(a)).PerformClick()
-                                   End If
-                               End Sub
-            t.Start()
-            Invoke(f, handler, Nothing, EventArgs.Empty)
-        End Using
-        Assert.Null(unexpected)
-        Assert.Empty(queue)
+        Assert.Empty(Answer(Sub() Invoke(f, handler, Nothing, EventArgs.Empty), f, dialogField, answers))
     End Sub
-
-    Private Shared Function FdControl(Of T)(fd As FileDialog, name As String) As T
-        Return CType(GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(fd), T)
-    End Function
 
     ''' <summary>A control of a dialog found by name among all its descendants.</summary>
     Private Shared Function Ctl(Of T As Control)(w As Form, name As String) As T

@@ -34,6 +34,52 @@ Public Class ProgramFixture
         Return CType(target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target), T)
     End Function
 
+    ''' <summary>
+    ''' Runs a job while a timer answers the modal windows it opens, in order: a delegate acts on the window, "field|path"
+    ''' (or a rooted path, for the dialog in field fileDialog) is typed into that Mono file dialog of owner and confirmed,
+    ''' other text clicks the button of that text. Windows with no answer left are closed and returned; all answers must be used.
+    ''' </summary>
+    Public Shared Function Answer(run As Action, owner As Form, fileDialog As String, ParamArray answers As Object()) As List(Of Form)
+        Dim unexpected As New List(Of Form), queue As New Queue(Of Object)(answers)
+        Using t As New Timer() With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   Dim w As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x IsNot owner)
+                                   If w Is Nothing Then Return
+                                   If queue.Count = 0 Then unexpected.Add(w) : w.Close() : Return
+                                   Dim a As Object = queue.Dequeue(), s As String = TryCast(a, String)
+                                   If s Is Nothing Then
+                                       CType(a, [Delegate]).DynamicInvoke(w)
+                                   ElseIf s.Contains("|") OrElse Path.IsPathRooted(s) Then
+                                       Dim p As String() = If(s.Contains("|"), s, fileDialog & "|" & s).Split("|"c)
+                                       Dim fd As FileDialog = Field(Of FileDialog)(owner, p(0))
+                                       FdControl(Of ComboBox)(fd, "fileNameComboBox").Text = p(1)
+                                       FdControl(Of Button)(fd, "openSaveButton").PerformClick()
+                                   Else
+                                       Click(w, s)
+                                   End If
+                               End Sub
+            t.Start()
+            run()
+        End Using
+        Assert.Empty(queue)
+        Return unexpected
+    End Function
+
+    ''' <summary>A control of Mono's file dialog (private fields of FileDialog).</summary>
+    Public Shared Function FdControl(Of T)(fd As FileDialog, name As String) As T
+        Return CType(GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(fd), T)
+    End Function
+
+    ''' <summary>Clicks the button with that text among the control's descendants.</summary>
+    Public Shared Sub Click(c As Control, text As String)
+        Dim all As New Stack(Of Control)(New Control() {c})
+        Do
+            Dim x As Control = all.Pop()
+            If TypeOf x Is Button AndAlso x.Text = text Then CType(x, Button).PerformClick() : Return
+            For Each y As Control In x.Controls : all.Push(y) : Next
+        Loop
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         [Global].Exit()
     End Sub

@@ -19,44 +19,9 @@ Public Class SettingsTests
         Return f
     End Function
 
-    ''' <summary>
-    ''' Runs a handler of a form and answers the modal windows it opens, in order: a rooted path is typed
-    ''' into the file dialog and opened, other replies click the message box button with that text. A
-    ''' modal window with no reply left is closed and returned in the list of unexpected ones.
-    ''' </summary>
+    ''' <summary>Runs a handler of a form under Answer (paths go to its _ofdOpenFile); returns the unanswered windows.</summary>
     Private Shared Function Reply(target As Form, handler As String, ParamArray replies As String()) As List(Of Form)
-        Dim ofd As FileDialog = TryCast(target.GetType().GetField("_ofdOpenFile", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(target), FileDialog)
-        Return Answer(Sub() Invoke(target, handler, Nothing, EventArgs.Empty), target, ofd, replies)
-    End Function
-
-    Private Shared Function Answer(run As Action, target As Form, ofd As FileDialog, replies As String()) As List(Of Form)
-        Dim unexpected As New List(Of Form)
-        Dim queue As New Queue(Of String)(replies)
-        Using t As New Timer() With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso x IsNot target)
-                                   If f Is Nothing Then Return
-                                   If queue.Count = 0 Then
-                                       unexpected.Add(f)
-                                       f.Close()
-                                   ElseIf Path.IsPathRooted(queue.Peek()) Then
-                                       OfdControl(Of ComboBox)(ofd, "fileNameComboBox").Text = queue.Dequeue()
-                                       OfdControl(Of Button)(ofd, "openSaveButton").PerformClick()
-                                   Else
-                                       Dim text As String = queue.Dequeue()
-                                       f.Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
-                                   End If
-                               End Sub
-            t.Start()
-            run()
-        End Using
-        Assert.Empty(queue)
-        Return unexpected
-    End Function
-
-    ''' <summary>A control of Mono's file dialog (private fields of FileDialog).</summary>
-    Private Shared Function OfdControl(Of T)(ofd As FileDialog, name As String) As T
-        Return CType(GetType(FileDialog).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(ofd), T)
+        Return Answer(Sub() Invoke(target, handler, Nothing, EventArgs.Empty), target, "_ofdOpenFile", replies)
     End Function
 
     Private Shared Function Names(cmb As ComboBox) As List(Of String)
