@@ -63,6 +63,24 @@ namespace VelleRa.Tests
         }
 
         [Fact]
+        public void ArmAndSkinfoldZScoresBeforeTheirTablesStartAreUndefined()
+        {
+            // The MUAC, TSF and SSF tables start at day 91; head circumference starts at day 0.
+            AnthropometricResult res = AnthroComputation.GetAnthroResult((DateTime?)_birth, _birth, Gender.Girl,
+                3.2m, 49.0m, true, false, 34.0m, 15.8m, 9.6m, 6.8m, AnthroMode.MELVADEX);
+            foreach (Indicator ind in new[] { Indicator.MUAC4Age, Indicator.TSF4Age, Indicator.SSF4Age })
+                Assert.Equal(Global.DECIMALNaN, res.GetZScore(ind));
+            Assert.NotEqual(Global.DECIMALNaN, res.GetZScore(Indicator.HC4Age));
+        }
+
+        [Fact]
+        public void HalvesRoundAwayFromZero()
+        {
+            Assert.Equal(-1.23m, AnthroComputation.Round(-1.225m, 2));
+            Assert.Equal(1.23m, AnthroComputation.Round(1.225m, 2));
+        }
+
+        [Fact]
         public void SurveyIsSavedReloadedAndAnalysed()
         {
             string name = "Survey " + DatabaseFixture.Unique();

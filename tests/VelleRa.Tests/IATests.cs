@@ -68,9 +68,9 @@ namespace VelleRa.Tests
             Assert.Contains(">3</Num>", back[0].Visits[0].AdditionalData.GetXML());
         }
 
-        /// <summary>A bad sex drops that child and a bad visit date drops that visit; both are reported by 0-based line.</summary>
+        /// <summary>A bad sex drops that child and a bad visit date drops that visit; both are reported by 0-based line. End of file ends the last child's visits.</summary>
         [Fact]
-        public void DatImportReportsBrokenLinesAndABrokenStructureFails()
+        public void DatImportReportsBrokenLinesReadsToTheEndAndABrokenStructureFails()
         {
             string m = "\u00a5", t = "   \t", visit = "\t\t9,5\t0\tl\t74" + new string('\t', 26);
             string[] lines = { m, "Dat\tIda\t1", "m", "01/10/2024\t0\t0", "   n", t + t + t + t, t + t + t + t + t + t, t + t + t + t + t + t + t + t + t,
@@ -83,6 +83,11 @@ namespace VelleRa.Tests
             Assert.Equal("Ida", read.Single().FirstName);
             Assert.Equal(9.5m, read[0].Visits.Single().Weight);
             Assert.Equal(new[] { "9 Date", "12 Sex" }, errors.Select(e => e.LineIndex + " " + e.FieldName).ToArray());
+
+            // A file that ends on a visit line, with no blank line after it, imports every child and visit.
+            string[] ida = lines.Take(9).ToArray();
+            File.WriteAllText(file, string.Join("\r\n", ida.Concat(ida)), Encoding.GetEncoding("ISO-8859-1"));
+            Assert.Equal(new decimal?[] { 9.5m, 9.5m }, Child.ImportChildrenFromPhaseIDAT(file, out errors, out warning).SelectMany(c => c.Visits).Select(v => v.Weight));
 
             File.WriteAllText(file, m + "\r\nDat\tIda\t1\r\nm\r\n", Encoding.GetEncoding("ISO-8859-1"));
             Assert.Equal(ImportExport.ImportFailureType.InvalidStructure, Assert.Throws<ImportExport.ImportException>(() => Child.ImportChildrenFromPhaseIDAT(file, out errors, out warning)).FailureType);

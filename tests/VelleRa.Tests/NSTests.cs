@@ -26,7 +26,8 @@ namespace VelleRa.Tests
             Survey s = new Survey(new AdditionalData("<Data><Cat ID=\"S1\" Descr=\"Household\"><Txt ID=\"WATER\" Descr=\"Water source\"></Txt></Cat></Data>")) { Name = "Export " + DatabaseFixture.Unique() };
             foreach (string water in new[] { "well", "river" })
             {
-                Record r = new Record(s) { Sex = Gender.Girl, DateOfBirth = new DateTime(2020, 1, 1), Date = new DateTime(2020, 12, 31), Weight = 9m, Height = 75m, IsRecumbent = true };
+                Record r = new Record(s) { Sex = Gender.Girl, DateOfBirth = new DateTime(2020, 1, 1), Date = new DateTime(2020, 12, 31), Weight = 9m, Height = 75m, IsRecumbent = true, Notes = "from the " + water };
+                r.SetCreatedByImport("nurse");
                 ((Text)r.AdditionalData.FindSection("S1").FindVariable("WATER")).Value = water;
                 s.Records.Add(r);
             }
@@ -34,7 +35,7 @@ namespace VelleRa.Tests
         }
 
         [Fact]
-        public void ExportedSurveyKeepsItsAdditionalDataDefinitionAndValues()
+        public void ExportedSurveyKeepsItsAdditionalDataDefinitionValuesNotesAndCreator()
         {
             Survey s = SurveyWithWater();
             string txt = TempFile(".txt"), xml = TempFile(".xml");
@@ -42,6 +43,9 @@ namespace VelleRa.Tests
             DataTable table = ImportExport.Delimited.ParseFile(txt, '\t', true);
             Assert.Equal(new[] { "well", "river" }, table.Rows.Cast<DataRow>().Select(r => (string)r["WATER"]));
             Assert.Equal(s.AdditionalDataDef.GetXML(), (string)table.Rows[0][Survey.Field.AdditionalDataDef.ToString()]);
+            Record[] read = Survey.ImportSurveysFromDelimitedFile(txt, '\t').Single().Records.ToArray();
+            Assert.Equal(new[] { "from the well", "from the river" }, read.Select(r => r.Notes));
+            Assert.All(read, r => Assert.Equal("nurse", r.CreatedBy));
 
             Survey.ExportSurveysToXML(new BaseDataList<Survey> { s }, xml, false);
             Survey back = Survey.ImportSurveysFromXML(xml).Single();

@@ -1207,8 +1207,8 @@ namespace VelleRa.BLL.Core
 
         private static IndicatorValue CalculateZandP(ReferenceData refDat, bool computeFinalZScore)
         {
-            //No zScore can be calculated
-            if (refDat.Y == -1)
+            //No zScore can be calculated (no measurement, or no reference row: M = -1)
+            if (refDat.Y == -1 || refDat.M == -1)
                 return new IndicatorValue(true);
             else
             {
@@ -1283,7 +1283,7 @@ namespace VelleRa.BLL.Core
                 // 2.35. The value -1 is returned as is because it is the "unknown" marker used
                 // throughout; a real value that rounds to -1 afterwards cannot be told apart from
                 // it.
-                return Math.Sign(value) * (Math.Abs(decimal.Floor((value * (decimal)Math.Pow(10.0, precision)) + 0.5M)) / (decimal)Math.Pow(10.0, (double)precision));
+                return Math.Sign(value) * (decimal.Floor((Math.Abs(value) * (decimal)Math.Pow(10.0, precision)) + 0.5M) / (decimal)Math.Pow(10.0, (double)precision));
             }
         }
 
@@ -1385,8 +1385,8 @@ namespace VelleRa.BLL.Core
                     object keyDown = GetHashKey(sex, xUp);
 
                     // If either neighbouring row is missing, the result is marked extreme.
-                    // CalculateZandP then sees Y = -1 and returns an unknown value, unless the
-                    // caller overwrites Y afterwards.
+                    // CalculateZandP then sees M = -1 and returns an unknown value, even after
+                    // the caller sets Y.
                     if (!_referenceTablesCache[ind].Contains(keyUp) || !_referenceTablesCache[ind].Contains(keyDown))
                         return new ReferenceData().SetExtreme();
 
@@ -1408,7 +1408,7 @@ namespace VelleRa.BLL.Core
         /// <summary>
         /// Ages are whole days here; callers round the decimal age first. If there is no row for
         /// that sex and day, the result is marked extreme (all -1). The caller then overwrites Y,
-        /// so L, M and S stay at -1 and feed into the z-score.
+        /// and CalculateZandP returns an unknown value because M stays at -1.
         /// </summary>
         private static ReferenceData Get4AgeIndicatorReference(GraphIndicator ind, Gender sex, int ageInDays)
         {

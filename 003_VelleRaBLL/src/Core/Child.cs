@@ -1327,10 +1327,9 @@ namespace VelleRa.BLL.Core
                         // Visit lines are read until the next line starts with the same marker
                         // value that ReadToNextChildWithCount looks for, or until an empty line.
                         // Peek checks that marker before ReadLine consumes the line, so the next
-                        // child's header is left for ReadToNextChildWithCount. If ReadLine returns
-                        // null at end of file, reading Length throws, and the outer catch turns
-                        // that into InvalidStructure.
-                        while (file.Peek() != 165 && (line = ReadLineWithCount(file, ref lineNum)).Length > 0)
+                        // child's header is left for ReadToNextChildWithCount. End of file ends
+                        // the visits of the last child.
+                        while (!file.EndOfStream && file.Peek() != 165 && (line = ReadLineWithCount(file, ref lineNum)).Length > 0)
                         {
                             Visit visit = new Visit(lastChild);
 

@@ -596,6 +596,7 @@ namespace VelleRa.BLL.Core
             data.Columns.Add(new DataColumn(Field.MM6Obs.ToString()));
             data.Columns.Add(new DataColumn(Field.MM6Rep.ToString()));
             data.Columns.Add(new DataColumn(Field.Notes.ToString()));
+            data.Columns.Add(new DataColumn(Field.AdditionalData.ToString()));
             data.Columns.Add(new DataColumn(Field.CreatedBy.ToString()));
 
             // include the computed results...
@@ -697,6 +698,10 @@ namespace VelleRa.BLL.Core
                 row[Field.MM6Ass.ToString()] = ImportExport.WriteField(assessed, FieldType.Boolean);
                 row[Field.MM6Obs.ToString()] = ImportExport.WriteField(observed, FieldType.Boolean);
                 row[Field.MM6Rep.ToString()] = ImportExport.WriteField(record.MM6IsReported, FieldType.Boolean);
+
+                row[Field.Notes.ToString()] = ImportExport.WriteField(record.Notes, FieldType.Text);
+                row[Field.AdditionalData.ToString()] = ImportExport.WriteField(record.AdditionalData == null ? null : record.AdditionalData.GetXML(), FieldType.Text);
+                row[Field.CreatedBy.ToString()] = ImportExport.WriteField(record.CreatedBy, FieldType.Text);
 
                 row[Field.District.ToString()] = ImportExport.WriteField(record.District, FieldType.Text);
                 row[Field.Province.ToString()] = ImportExport.WriteField(record.Province, FieldType.Text);
