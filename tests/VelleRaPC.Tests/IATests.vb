@@ -49,12 +49,14 @@ Public Class IATests
     Private Shared Function OpenIA(Optional child As Child = Nothing) As IAMain
         Dim ia As New IAMain()
         ia.Show()
-        If child IsNot Nothing Then
-            Field(Of CheckedListBox)(ia, "clbChildren").SelectedIndex = Rows(ia).FindIndex(Function(c) c.ChildID = child.ChildID)
-            Run(ia, "tsbChildrenOpen_Click")
-        End If
+        If child IsNot Nothing Then OpenChild(ia, child)
         Return ia
     End Function
+
+    Private Shared Sub OpenChild(ia As IAMain, child As Child)
+        Field(Of CheckedListBox)(ia, "clbChildren").SelectedIndex = Rows(ia).FindIndex(Function(c) c.ChildID = child.ChildID)
+        Run(ia, "tsbChildrenOpen_Click")
+    End Sub
 
     <Fact>
     Public Sub NewChildIsTypedWithParentsAndAddressAndSavedWithTheNextID()
@@ -297,6 +299,25 @@ Public Class IATests
             Dim reloaded As New Child(saved.ChildID)
             Assert.Equal("Eva", reloaded.ChildMother.FirstName)
             Assert.Equal("9999", reloaded.ChildAddress.ZIP)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChildWithoutParentsAndNewChildShowNoParentOrAddressOfThePreviousChild()
+        Dim orphan As Child = SaveChild("Orphan", 705)
+        Dim parented As Child = SaveChild("Withparents", 704)
+        Dim parts As String() = {"Mother", "Father", "Address"}
+        Using ia As IAMain = OpenIA(parented)
+            Run(ia, "btnMotherNew_Click", Fill(Sub(w) Field(Of TextBox)(w, "txtLastName").Text = "Oldmother", "Save"))
+            Run(ia, "btnFatherNew_Click", Fill(Sub(w) Field(Of TextBox)(w, "txtLastName").Text = "Oldfather", "Save"))
+            Run(ia, "btnAddressNew_Click", Fill(Sub(w) Field(Of TextBox)(w, "txtPlace").Text = "Oldtown", "Save"))
+            Run(ia, "tsbChildSave_Click")
+            Assert.All(parts, Sub(p) Assert.NotEqual(String.Empty, Field(Of Label)(ia, "lbl" & p & "Info").Text))
+            OpenChild(ia, orphan)
+            Assert.All(parts, Sub(p) Assert.Equal(String.Empty, Field(Of Label)(ia, "lbl" & p & "Info").Text))
+            OpenChild(ia, parented)
+            Run(ia, "tsbChildrenNew_Click")
+            Assert.All(parts, Sub(p) Assert.Equal(String.Empty, Field(Of ComboBox)(ia, "cmb" & p).Text & Field(Of Label)(ia, "lbl" & p & "Info").Text))
         End Using
     End Sub
 

@@ -426,6 +426,20 @@ Public Class NSTests
     End Sub
 
     <Fact>
+    Public Sub StandardReportAgeRowCountsAnOedemaChild()
+        ' A girl of 12 months and one of 26 months with oedema, who has no weight-for-height z-score.
+        Using f As NSMain = Open(Unique(), 9D)
+            Dim r As Record = Girl(Current(f), 12D, 88D)
+            r.DateOfBirth = _visit.AddMonths(-26)
+            r.HasOedema = True
+            Dim lines As String() = Report(f, "tsbExportExcel_Click", "No", "Standard analysis")
+            Dim w4h As String = Texts._Label_W4LH & " (%)"
+            Assert.Equal("2", TotalUnder(lines, w4h)(1))
+            Assert.Equal("1", lines.SkipWhile(Function(l) Not l.EndsWith(w4h)).First(Function(l) l.StartsWith("(24-35)")).Split(vbTab(0))(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GlobalDatabaseReportColumnsLineUpWithTheirHeaders()
         Using f As NSMain = Open(Unique(), 6D, 6.9D, 7D, 9D, 11D)
             Dim lines As String() = Report(f, "tsbReportExcelGlobal_Click")

@@ -1090,9 +1090,12 @@ Namespace Forms
       Me.cbDateIsApprox.Checked = False
       Me.cbDateIsApprox.Enabled = True
       Me.cbDateIsUnknown.Checked = False
-      Me.cmbMother.DataSource = Nothing
-      Me.cmbFather.DataSource = Nothing
-      Me.cmbAddress.DataSource = Nothing
+      _csMother.Reset()
+      _csFather.Reset()
+      _csAddress.Reset()
+      Me.RefreshMotherInfo()
+      Me.RefreshFatherInfo()
+      Me.RefreshAddressInfo()
       Me.lblChildTitle.Text = Resources.Texts.IAMain_ChildTitleNone
       _suspendEditionEvents = False
     End Sub
@@ -1172,11 +1175,6 @@ Namespace Forms
           Me.cbDateIsApprox.Checked = False
         End If
 
-        ' Parents / adress info
-        Me.RefreshMotherInfo()
-        Me.RefreshFatherInfo()
-        Me.RefreshAddressInfo()
-
         ' Mother
         _csMother.Reset()
         ' The binding happens with the suspend flag set, so selecting the child's own parent does
@@ -1202,6 +1200,11 @@ Namespace Forms
           addresses.Add(_currentChild.ChildAddress)
           Me.cmbAddress.DataSource = addresses
         End If
+
+        ' Parents / adress info
+        Me.RefreshMotherInfo()
+        Me.RefreshFatherInfo()
+        Me.RefreshAddressInfo()
 
         ' Passing False only enables the panel; passing True would clear it again.
         Me.DisableChildUI(False)

@@ -357,7 +357,7 @@ Partial Public Class NSMain
                     retSB.AppendFormat("({0}-{1})" & vbTab & "{2}" & vbCrLf, _
                                         _currentSurvey.Options.AgeGroups(iResult), _
                                         If(iResult = _currentSurvey.Options.AgeGroups.Length - 2, _currentSurvey.Options.AgeGroups(iResult + 1), _currentSurvey.Options.AgeGroups(iResult + 1) - 1), _
-                                        AnthroComputation.Round(result.PopCount, 0))
+                                        AnthroComputation.Round(result.PopCount + result.PopOedemaCount, 0))
                 ElseIf AnthroAnalysis.ComputeOnlyNegative(ind) Then
                     retSB.AppendFormat("({0}-{1})" & vbTab & "{2}" & vbTab & "{3}" & vbTab & "{4}" & vbTab & "{5}" & vbTab & "{6}" & vbTab & "{7}" & vbTab & "{8}" & vbCrLf, _
                                         _currentSurvey.Options.AgeGroups(iResult), _
