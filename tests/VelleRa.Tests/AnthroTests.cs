@@ -105,6 +105,8 @@ namespace VelleRa.Tests
             Assert.Equal(5m, res.PopCount);
             Assert.Equal(60.0m, res.SD2Neg); // 3 of 5 below -2
             Assert.Equal(20.0m, res.SD3Neg); // 1 of 5 below -3
+            // A lone score has no spread, so it draws no density curve, whatever its weight.
+            Assert.Empty(AnthroAnalysis.GetEpanechnikovDensityPoints(new[] { 0.5m }, new[] { 2m }, out _, out _));
         }
     }
 }

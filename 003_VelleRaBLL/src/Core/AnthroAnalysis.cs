@@ -359,9 +359,9 @@ namespace VelleRa.BLL.Core
                 sumWZScores += zScores[i];
                 sampleSize += (weights[i] > 0 ? weights[i] : 1);
             }
-            // With a total weight of 0 or 1, empty arrays are returned. The later sd step divides
-            // by (count - 1).
-            if (sampleSize == 0 || sampleSize == 1)
+            // With a total weight of 0 or 1, or fewer than two scores, empty arrays are returned.
+            // The later sd step divides by (count - 1).
+            if (sampleSize == 0 || sampleSize == 1 || zScores.Length < 2)
             {
                 abscissa = new double[0];
                 return new double[0];
@@ -557,7 +557,7 @@ namespace VelleRa.BLL.Core
                                 // same kind of index kept in allGood. The second overload reads
                                 // both back that way.
                                 notPassed.Add(i);
-                                badCount += rec.WeightingFactor;
+                                badCount += (rec.WeightingFactor > 0 ? rec.WeightingFactor : 1);
                             }
                         }
                     }
@@ -594,8 +594,8 @@ namespace VelleRa.BLL.Core
         }
 
         /// <summary>
-        /// population and rowIndexes hold indices into surv.Records. population must carry a
-        /// positive total weight, because decimal division by zero throws.
+        /// population and rowIndexes hold indices into surv.Records. population must not be
+        /// empty, because decimal division by zero throws.
         /// </summary>
         public static decimal ComputeMotorMilestonesPrevalences(List<int> rowIndexes, List<int> population, Survey surv, out decimal[] ci)
         {
@@ -608,7 +608,7 @@ namespace VelleRa.BLL.Core
             foreach(int ri in population)
             {
                 rec = surv.Records[ri];
-                total += rec.WeightingFactor;
+                total += (rec.WeightingFactor > 0 ? rec.WeightingFactor : 1);
 
                 if (rowIndexes.Contains(ri))
                 {
