@@ -62,6 +62,11 @@ namespace VelleRa.BLL.Core
                 trx.Rollback();
                 throw new Exception("Error deleting 'orphan' mothers: " + e.Message, e);
             }
+            finally
+            {
+                if (cnn != null && cnn.State == ConnectionState.Open)
+                    cnn.Close();
+            }
         }
     }
 }
