@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Text;
 using System.Xml;
 using VelleRa.BLL;
@@ -343,9 +344,9 @@ namespace VelleRa.BLL.Core
             StringBuilder arrayBuilder = new StringBuilder();
             for (int buildInd = 0; buildInd < values.Length; buildInd++)
             {
-                // Append(decimal) and decimal.Parse both use the current culture, so a value
-                // written as "1,5" under one culture can fail to parse under another.
-                arrayBuilder.Append(values[buildInd]);
+                // Written with the invariant culture so the stored text reads back the same
+                // under any culture.
+                arrayBuilder.Append(values[buildInd].ToString(CultureInfo.InvariantCulture));
                 if (buildInd != values.Length - 1)
                     arrayBuilder.Append(_VALUESEPARATOR);
             }
@@ -364,7 +365,7 @@ namespace VelleRa.BLL.Core
             {
                 foreach (string token in value.Split(_VALUESEPARATOR))
                 {
-                    decimalList.Add(decimal.Parse(token));
+                    decimalList.Add(decimal.Parse(token.Replace(',', '.'), NumberStyles.Float, CultureInfo.InvariantCulture));
                 }
                 result = decimalList.ToArray();
             }
