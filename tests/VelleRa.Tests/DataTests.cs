@@ -59,8 +59,9 @@ namespace VelleRa.Tests
             Country qqa = Country.GetCountries(false).Single(c => c.ISO3Code == "QQA");
             Assert.Contains(Country.GetCountries(false), c => c.Name == "Åland Test");
 
-            SALB.LoadSALBFromFile(write("salb.txt", "North\tQQA001\tNorth East\tQQA001001\nNorth\tQQA001\tNorth West\tQQA001002\nSouth\tQQA002\tSouth Bay\tQQA002001\n"), Country.GetCountries(false));
+            SALB.LoadSALBFromFile(write("salb.txt", "North\tQQA001\tNorth East\tQQA001001\nNorth\tQQA001\tNorth West\tQQA001002\nSouth\tQQA002\tSouth Bay\tQQA002001\nIsles\tQQB001\tMain Isle\tQQB001001\n"), Country.GetCountries(false));
             Assert.Equal(new[] { "North", "South" }, SALB.Level1.GetBoundaries(qqa.CountryID, false).Select(l => l.Name).OrderBy(n => n));
+            Assert.Equal(new[] { "Isles" }, SALB.Level1.GetBoundaries(Country.GetCountries(false).Single(c => c.ISO3Code == "QQB").CountryID, false).Select(l => l.Name));
             Assert.Equal(new[] { "North East", "North West" }, SALB.Level2.GetBoundaries(qqa.CountryID, "001", false).Select(l => l.Name).OrderBy(n => n));
 
             GeographicalData.LoadFromFile(GeographicalData.DataType.Districts, write("districts.txt", "Alpha\nBeta\nalpha\n"));

@@ -97,12 +97,10 @@ namespace VelleRa.BLL.Reference
                     level2Id = level2Code.Substring(6, 3);
 
                     // Get the country ID from the country ISO3
-                    if (country == null)
+                    if (country == null || country.ISO3Code != countryISO3)
                     {
-                        // The country is looked up only for the first row and reused for every
-                        // later row, so the whole file is treated as one country's data. A later
-                        // row whose code starts with a different ISO3 is still saved under the
-                        // first row's CountryID.
+                        // The country is looked up again whenever the row's ISO3 prefix differs
+                        // from the previous one, so each row is saved under its own CountryID.
                         country = countriesRef.Find(delegate(Country c) { if (c.ISO3Code == countryISO3) return true; else return false; });
                         if (country == null)
                         {
