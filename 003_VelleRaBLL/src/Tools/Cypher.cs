@@ -52,8 +52,8 @@ namespace VelleRa.BLL.Tools
       dESProvider.GenerateIV();
 
       CypherKeys cypherKeys = new CypherKeys();
-      cypherKeys.Key = Encoding.Unicode.GetString(dESProvider.Key, 0, dESProvider.Key.Length);
-      cypherKeys.IV = Encoding.Unicode.GetString(dESProvider.IV, 0, dESProvider.IV.Length);
+      cypherKeys.Key = Convert.ToBase64String(dESProvider.Key);
+      cypherKeys.IV = Convert.ToBase64String(dESProvider.IV);
       return cypherKeys;
     }
   }
