@@ -302,7 +302,7 @@ Public Class NSTests
             Case ".dbf"
                 Dim widths As Integer() = {1, 5, 5, 8, 8}
                 Using w As New BinaryWriter(File.Create(f))
-                    w.Write(New Byte() {3, 120, 1, 1}) : w.Write(rows.Length) : w.Write(CShort(32 + 32 * names.Length + 1)) : w.Write(CShort(1 + widths.Sum())) : w.Write(New Byte(19) {})
+                    w.Write(New Byte() {3, 120, 1, 1}) : w.Write(rows.Length + 1) : w.Write(CShort(32 + 32 * names.Length + 1)) : w.Write(CShort(1 + widths.Sum())) : w.Write(New Byte(19) {})
                     For i As Integer = 0 To names.Length - 1
                         w.Write(Text.Encoding.ASCII.GetBytes(names(i).PadRight(11, ChrW(0)))) : w.Write(CByte(AscW("C"c))) : w.Write(New Byte(3) {}) : w.Write(CByte(widths(i))) : w.Write(New Byte(14) {})
                     Next
@@ -310,6 +310,8 @@ Public Class NSTests
                     For Each r As String() In rows
                         w.Write(Text.Encoding.ASCII.GetBytes(" " & String.Concat(r.Select(Function(v, i) v.PadRight(widths(i))))))
                     Next
+                    ' A record flagged as deleted is not imported.
+                    w.Write(Text.Encoding.ASCII.GetBytes("*" & String.Concat(rows(0).Select(Function(v, i) v.PadRight(widths(i))))))
                 End Using
             Case ".wns"
                 ' Title, column names, one tab-separated record per line (33 fixed columns), then after the

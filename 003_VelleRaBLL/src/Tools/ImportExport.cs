@@ -1241,7 +1241,7 @@ namespace VelleRa.BLL.Tools
                     // are required for understanding this format..
 
                     //Open the file
-                    using (FileStream sourceReader = System.IO.File.Open(filePath, FileMode.Open))
+                    using (FileStream sourceReader = System.IO.File.Open(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                     {
                         // The BinaryReader is closed explicitly below, not by the using block, so
                         // an exception leaves only the FileStream to be disposed.
@@ -1318,17 +1318,17 @@ namespace VelleRa.BLL.Tools
                         {
                             row = table.NewRow();
                             //get the deleted character
-                            sourceStream.ReadChar();
+                            char deletedFlag = sourceStream.ReadChar();
 
                             for (int iLoop2 = 0; iLoop2 < iFLen.Length; iLoop2++)
                             {
-                                // ReadChars decodes with the reader's default encoding (UTF-8). A
-                                // multi-byte sequence can therefore consume more bytes than the
-                                // field width and shift every later field.
-                                row[iLoop2] = new string(sourceStream.ReadChars(iFLen[iLoop2])).Trim();
+                                // Each field is read as exactly its byte width, then decoded, so
+                                // later fields keep their offsets.
+                                row[iLoop2] = Encoding.GetEncoding("ISO-8859-1").GetString(sourceStream.ReadBytes(iFLen[iLoop2])).Trim();
                             }
                             //Add the row to the table
-                            table.Rows.Add(row);
+                            if (deletedFlag != '*')
+                                table.Rows.Add(row);
                         }
 
                         // Close the file
