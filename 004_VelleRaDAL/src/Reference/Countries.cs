@@ -23,6 +23,9 @@ order by Name asc";
         private const string _UPDATE =
 @"update Countries set Name = @Name where ISO3Code = @ISO3Code";
 
+        private const string _GETID =
+@"select CountryID from Countries where ISO3Code = @ISO3Code";
+
         private const string _DELETEALL =
 @"delete from Countries
 where CountryID not in (select CountryID from SALBLevel1)";
@@ -43,7 +46,7 @@ where CountryID not in (select CountryID from SALBLevel1)";
         /// <param name="trx">Underlying transaction.</param>
         /// <param name="iso3Code">ISO 3166-1 alpha-3 country code.</param>
         /// <param name="name">The country's (English) name.</param>
-        /// <returns>SQL identity answer (last inserted ID).</returns>
+        /// <returns>The country's ID (SQL identity answer when inserted).</returns>
         public static int AddOrUpdate(IDbTransaction trx, string iso3Code, string name)
         {
             XParam[] parameters = { new XParamString("@ISO3Code", iso3Code), new XParamString("@Name", name) };
@@ -51,7 +54,10 @@ where CountryID not in (select CountryID from SALBLevel1)";
             if ((int)DBHelper.ExecuteScalar(trx, _ADD_CHECK, new XParam[] { parameters[0] }) == 0)
                 DBHelper.ExecuteNonQuery(trx, _ADD, parameters);
             else
+            {
                 DBHelper.ExecuteNonQuery(trx, _UPDATE, parameters);
+                return (int)DBHelper.ExecuteScalar(trx, _GETID, new XParam[] { parameters[0] });
+            }
 
             return DBHelper.GetDBIdentity(trx);
         }
