@@ -82,12 +82,11 @@ namespace VelleRa.BLL.Tools
             double doubleValue;
             decimal floatValue;
             string genderValue;
-            string mmValue;
+            string measureTypeText;
             int intValue;
             decimal decimalValue;
             int uintValue;
             string variableTypeValue;
-            bool preresult;
             try
             {
                 switch (type)
@@ -100,8 +99,7 @@ namespace VelleRa.BLL.Tools
                                 || textValueL.CompareTo("yes") == 0)
                         {
                             result = true;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         else if (textValueL.CompareTo("0") == 0
                                 || textValueL.CompareTo("n") == 0
@@ -109,8 +107,7 @@ namespace VelleRa.BLL.Tools
                                 || textValueL.CompareTo("no") == 0)
                         {
                             result = false;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.Date:
@@ -145,8 +142,7 @@ namespace VelleRa.BLL.Tools
                                 && (!(param2 is DateTime) || dateValue <= (DateTime)param2))
                         {
                             result = dateValue;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.DateSpecial:
@@ -154,8 +150,7 @@ namespace VelleRa.BLL.Tools
                         // add time of day. For example, 1.5 gives 31 December 1899 at 12:00.
                         doubleValue = double.Parse(textValue);
                         result = new DateTime(1899, 12, 30).AddDays(doubleValue);
-                        preresult = true;
-                        return preresult;
+                        return true;
     
                     case FieldType.Float:
                         // get the initial float and put it on the necessary format
@@ -177,8 +172,7 @@ namespace VelleRa.BLL.Tools
                                 && (!(param2 is decimal) || floatValue <= (decimal)param2))
                         {
                             result = floatValue;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.Gender:
@@ -191,8 +185,7 @@ namespace VelleRa.BLL.Tools
                             // "2" maps to Girl when read, but WriteField writes Girl as "0", so
                             // "2" does not survive a round trip.
                             result = Gender.Boy;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         else if (genderValue.CompareTo("0") == 0
                                 || genderValue.CompareTo("2") == 0
@@ -201,29 +194,26 @@ namespace VelleRa.BLL.Tools
                                 || genderValue.CompareTo("false") == 0)
                         {
                             result = Gender.Girl;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.MeasureType:
                         // "l" and "1" mean true, "h" and "0" mean false; WriteField writes "1" and
                         // "0".
-                        mmValue = textValue.ToLower();
-                        if (mmValue.CompareTo("1") == 0
-                                || mmValue.CompareTo("l") == 0
-                                || mmValue.CompareTo("true") == 0)
+                        measureTypeText = textValue.ToLower();
+                        if (measureTypeText.CompareTo("1") == 0
+                                || measureTypeText.CompareTo("l") == 0
+                                || measureTypeText.CompareTo("true") == 0)
                         {
                             result = true;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
-                        else if (mmValue.CompareTo("0") == 0
-                                || mmValue.CompareTo("h") == 0
-                                || mmValue.CompareTo("false") == 0)
+                        else if (measureTypeText.CompareTo("0") == 0
+                                || measureTypeText.CompareTo("h") == 0
+                                || measureTypeText.CompareTo("false") == 0)
                         {
                             result = false;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.MMStateSpecial:
@@ -237,8 +227,7 @@ namespace VelleRa.BLL.Tools
                         if (-1 <= intValue && intValue <= 3)
                         {
                             result = intValue;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.Text:
@@ -246,14 +235,12 @@ namespace VelleRa.BLL.Tools
                         if (param1 is int && textValue.Length > (int)param1)
                         {
                             result = textValue.Substring(0, (int)param1);
-                            preresult = true;
                         }
                         else
                         {
                             result = textValue;
-                            preresult = true;
                         }
-                        return preresult;
+                        return true;
                     case FieldType.UnsignedFloat:
                         // get the initial float and put it on the necessary format
                         if (floatMaxPrecision >= 0)
@@ -275,8 +262,7 @@ namespace VelleRa.BLL.Tools
                                 && (!(param2 is decimal) || decimalValue <= (decimal)param2))
                         {
                             result = decimalValue;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.UnsignedInteger:
@@ -288,8 +274,7 @@ namespace VelleRa.BLL.Tools
                                 && (!(param2 is int) || uintValue <= (int)param2))
                         {
                             result = uintValue;
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                     case FieldType.VariableTypeSpecial:
@@ -297,20 +282,17 @@ namespace VelleRa.BLL.Tools
                         if (variableTypeValue.CompareTo("character") == 0)
                         {
                             result = typeof(VelleRa.BLL.Core.Data.Text);
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         else if (variableTypeValue.CompareTo("numeric") == 0)
                         {
                             result = typeof(VelleRa.BLL.Core.Data.Num);
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         else if (variableTypeValue.CompareTo("date") == 0)
                         {
                             result = typeof(VelleRa.BLL.Core.Data.Date);
-                            preresult = true;
-                            return preresult;
+                            return true;
                         }
                         break;
                 }
@@ -1241,26 +1223,26 @@ namespace VelleRa.BLL.Tools
                     // are required for understanding this format..
 
                     //Open the file
-                    using (FileStream sourceReader = System.IO.File.Open(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                    using (FileStream fileStream = System.IO.File.Open(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                     {
                         // The BinaryReader is closed explicitly below, not by the using block, so
                         // an exception leaves only the FileStream to be disposed.
-                        BinaryReader sourceStream = new BinaryReader(sourceReader);
+                        BinaryReader binaryReader = new BinaryReader(fileStream);
 
                         // *** READ THE INFO HEADER ***
 
                         // Read the first 32 bytes of the dbf file.
                         // Bytes 4 to 7 are used to determine the number of records in the dbf file.
-                        byte[] rips = new byte[32];	// rips is just a variable name I used, it has no particular meaning
+                        byte[] infoHeader = new byte[32];
 
-                        rips = sourceStream.ReadBytes(rips.Length);
+                        infoHeader = binaryReader.ReadBytes(infoHeader.Length);
                         // BitConverter uses the machine's byte order, so this reading of the
                         // little-endian count and header length holds only on little-endian hosts.
-                        int iCurRecCount = System.BitConverter.ToInt32(rips, 4);	// extract the count from the 4 bytes
+                        int iCurRecCount = System.BitConverter.ToInt32(infoHeader, 4);	// extract the count from the 4 bytes
 
                         // Now the next bytes give the length of the header.  The header includes the field
                         // descriptors and terminator byte. The header preceeds the records in the dbf file.
-                        int iHeaderLen = System.BitConverter.ToInt16(rips, 8);
+                        int iHeaderLen = System.BitConverter.ToInt16(infoHeader, 8);
 
                         // The field descriptors take 32 bytes each, and along with the info & terminator
                         // byte at the beginning of the header make up the entire header length, so calculate
@@ -1272,19 +1254,19 @@ namespace VelleRa.BLL.Tools
                         // length of 97 gives (97 - 32) / 32 = 2 fields.
                         iNumFields = (iHeaderLen - 32) / 32;
 
-                        rips = null;
+                        infoHeader = null;
 
                         //Go to the field descriptors
-                        byte[] bryteBuffer;
+                        byte[] descriptorBytes;
 
                         //Lets use a byte string to read them.
-                        bryteBuffer = new byte[32];
+                        descriptorBytes = new byte[32];
 
                         //Lets dimension an array to store the field length of later use.
                         int[] iFLen = new int[iNumFields];
                         for (int iLoop = 0; iLoop < iNumFields; iLoop++)
                         {
-                            bryteBuffer = sourceStream.ReadBytes(bryteBuffer.Length);
+                            descriptorBytes = binaryReader.ReadBytes(descriptorBytes.Length);
                             //Lets get the name of the field
                             StringBuilder sFieldName = new StringBuilder();
                             // The name is the first 11 bytes of the descriptor with the NUL
@@ -1292,10 +1274,10 @@ namespace VelleRa.BLL.Tools
                             // reported as InvalidStructure.
                             for (int iLoop2 = 0; iLoop2 < 11; iLoop2++)
                             {
-                                char sngleChr = System.Convert.ToChar(bryteBuffer[iLoop2]);
-                                if (sngleChr.CompareTo('\0') != 0)
+                                char nameChar = System.Convert.ToChar(descriptorBytes[iLoop2]);
+                                if (nameChar.CompareTo('\0') != 0)
                                 {
-                                    sFieldName.Append(sngleChr);
+                                    sFieldName.Append(nameChar);
                                 }
                             }
 
@@ -1303,7 +1285,7 @@ namespace VelleRa.BLL.Tools
 
                             //create the corresponding columns if necessary
                             //The length of the field is stored in the 17th byte of the field descriptor
-                            iFLen[iLoop] = System.Convert.ToInt32(bryteBuffer[16]);
+                            iFLen[iLoop] = System.Convert.ToInt32(descriptorBytes[16]);
                             column.MaxLength = iFLen[iLoop];
 
                             table.Columns.Add(column);
@@ -1311,20 +1293,20 @@ namespace VelleRa.BLL.Tools
 
                         // This consumes the header terminator so that the stream sits on the first
                         // record.
-                        sourceStream.ReadChar();
+                        binaryReader.ReadChar();
 
                         DataRow row;
                         for (int iLoop = 0; iLoop < iCurRecCount; iLoop++)
                         {
                             row = table.NewRow();
                             //get the deleted character
-                            char deletedFlag = sourceStream.ReadChar();
+                            char deletedFlag = binaryReader.ReadChar();
 
                             for (int iLoop2 = 0; iLoop2 < iFLen.Length; iLoop2++)
                             {
                                 // Each field is read as exactly its byte width, then decoded, so
                                 // later fields keep their offsets.
-                                row[iLoop2] = Encoding.GetEncoding("ISO-8859-1").GetString(sourceStream.ReadBytes(iFLen[iLoop2])).Trim();
+                                row[iLoop2] = Encoding.GetEncoding("ISO-8859-1").GetString(binaryReader.ReadBytes(iFLen[iLoop2])).Trim();
                             }
                             //Add the row to the table
                             if (deletedFlag != '*')
@@ -1332,7 +1314,7 @@ namespace VelleRa.BLL.Tools
                         }
 
                         // Close the file
-                        sourceStream.Close();
+                        binaryReader.Close();
 
                         return table;
                     }
