@@ -51,13 +51,13 @@ namespace VelleRa.BLL.Core
                     // The age is converted to whole months by truncating days / 30.4375 (365.25 /
                     // 12). For example, 365 days gives 11.99, which becomes 11. Records outside
                     // the first and last configured age limits are skipped.
-                    if ((int)(ageInDays / (decimal)30.4375) < options.AgeGroups[0]) continue;
-                    if ((int)(ageInDays / (decimal)30.4375) > options.AgeGroups[options.AgeGroups.Length - 1]) continue;
+                    if ((int)(ageInDays / AnthroComputation.DAYSINMONTH) < options.AgeGroups[0]) continue;
+                    if ((int)(ageInDays / AnthroComputation.DAYSINMONTH) > options.AgeGroups[options.AgeGroups.Length - 1]) continue;
                 }
 
                 // Records older than 1856 days are always excluded. Records with no age pass this
                 // check.
-                if (ageInDays != null && ageInDays > 1856) continue;
+                if (ageInDays != null && ageInDays > AnthroComputation.MAXDAYS) continue;
 
                 AnthropometricResult anthroResult = rec.AnthroResult;
                 decimal zScore = anthroResult.GetZScore(curIndicator);
@@ -93,9 +93,9 @@ namespace VelleRa.BLL.Core
                 {
                     if (curIndicator == Indicator.BMI4Age || curIndicator == Indicator.Weight4Age || curIndicator == 0)
                     {
-                        res.PopOedemaCount = res.PopOedemaCount + ((decimal)1 * rec.WeightingFactor);
-                        res.SD3Neg = res.SD3Neg + ((decimal)1 * rec.WeightingFactor);
-                        res.SD2Neg = res.SD2Neg + ((decimal)1 * rec.WeightingFactor);
+                        res.PopOedemaCount = res.PopOedemaCount + rec.WeightingFactor;
+                        res.SD3Neg = res.SD3Neg + rec.WeightingFactor;
+                        res.SD2Neg = res.SD2Neg + rec.WeightingFactor;
 
                         // Oedema records still need the cluster bookkeeping in the improved
                         // design. The cluster keys were created above, so indexing here cannot
@@ -103,9 +103,9 @@ namespace VelleRa.BLL.Core
                         if (!improvedClusterAnalysis) continue;
                         if (rec.Cluster == null) continue;
                         nrRecordsPerCluster[(int)rec.Cluster]++;
-                        popPerCluster[(int)rec.Cluster] = popPerCluster[(int)rec.Cluster] + ((decimal)1 * rec.WeightingFactor);
-                        posPerCluster_SD3Minus[(int)rec.Cluster] = posPerCluster_SD3Minus[(int)rec.Cluster] + ((decimal)1 * rec.WeightingFactor);
-                        posPerCluster_SD2Minus[(int)rec.Cluster] = posPerCluster_SD2Minus[(int)rec.Cluster] + ((decimal)1 * rec.WeightingFactor);
+                        popPerCluster[(int)rec.Cluster] = popPerCluster[(int)rec.Cluster] + rec.WeightingFactor;
+                        posPerCluster_SD3Minus[(int)rec.Cluster] = posPerCluster_SD3Minus[(int)rec.Cluster] + rec.WeightingFactor;
+                        posPerCluster_SD2Minus[(int)rec.Cluster] = posPerCluster_SD2Minus[(int)rec.Cluster] + rec.WeightingFactor;
                         continue;
                     }
                 }
@@ -114,14 +114,14 @@ namespace VelleRa.BLL.Core
                 // per-indicator bounds are excluded from every statistic.
                 if (zScore != Global.DECIMALNaN && CheckZBounds(curIndicator, zScore, options))
                 {
-                    res.PopCount = res.PopCount + ((decimal)1 * rec.WeightingFactor);
+                    res.PopCount = res.PopCount + rec.WeightingFactor;
 
                     if (improvedClusterAnalysis)
                     {
                         if (rec.Cluster != null)
                         {
                             nrRecordsPerCluster[(int)rec.Cluster]++;
-                            popPerCluster[(int)rec.Cluster] = popPerCluster[(int)rec.Cluster] + ((decimal)1 * rec.WeightingFactor);
+                            popPerCluster[(int)rec.Cluster] = popPerCluster[(int)rec.Cluster] + rec.WeightingFactor;
                         }
                     }
 
@@ -134,19 +134,19 @@ namespace VelleRa.BLL.Core
                     // SD2Neg, and likewise on the positive side.
                     if (zScore < -3)
                     {
-                        res.SD3Neg = res.SD3Neg + ((decimal)1 * rec.WeightingFactor);
+                        res.SD3Neg = res.SD3Neg + rec.WeightingFactor;
                         if (improvedClusterAnalysis)
                         {
-                            if (rec.Cluster != null) posPerCluster_SD3Minus[(int)rec.Cluster] = posPerCluster_SD3Minus[(int)rec.Cluster] + (1 * rec.WeightingFactor);
+                            if (rec.Cluster != null) posPerCluster_SD3Minus[(int)rec.Cluster] = posPerCluster_SD3Minus[(int)rec.Cluster] + rec.WeightingFactor;
                         }
                     }
 
                     if (zScore < -2)
                     {
-                        res.SD2Neg = res.SD2Neg + ((decimal)1 * rec.WeightingFactor);
+                        res.SD2Neg = res.SD2Neg + rec.WeightingFactor;
                         if (improvedClusterAnalysis)
                         {
-                            if (rec.Cluster != null) posPerCluster_SD2Minus[(int)rec.Cluster] = posPerCluster_SD2Minus[(int)rec.Cluster] + (1 * rec.WeightingFactor);
+                            if (rec.Cluster != null) posPerCluster_SD2Minus[(int)rec.Cluster] = posPerCluster_SD2Minus[(int)rec.Cluster] + rec.WeightingFactor;
                         }
                     }
 
@@ -156,28 +156,28 @@ namespace VelleRa.BLL.Core
                     {
                         if (zScore > 1)
                         {
-                            res.SD1 = res.SD1 + ((decimal)1 * rec.WeightingFactor);
+                            res.SD1 = res.SD1 + rec.WeightingFactor;
                             if (improvedClusterAnalysis)
                             {
-                                if (rec.Cluster != null) posPerCluster_SD1[(int)rec.Cluster] = posPerCluster_SD1[(int)rec.Cluster] + (1 * rec.WeightingFactor);
+                                if (rec.Cluster != null) posPerCluster_SD1[(int)rec.Cluster] = posPerCluster_SD1[(int)rec.Cluster] + rec.WeightingFactor;
                             }
                         }
 
                         if (zScore > 2)
                         {
-                            res.SD2 = res.SD2 + ((decimal)1 * rec.WeightingFactor);
+                            res.SD2 = res.SD2 + rec.WeightingFactor;
                             if (improvedClusterAnalysis)
                             {
-                                if (rec.Cluster != null) posPerCluster_SD2[(int)rec.Cluster] = posPerCluster_SD2[(int)rec.Cluster] + (1 * rec.WeightingFactor);
+                                if (rec.Cluster != null) posPerCluster_SD2[(int)rec.Cluster] = posPerCluster_SD2[(int)rec.Cluster] + rec.WeightingFactor;
                             }
                         }
 
                         if (zScore > 3)
                         {
-                            res.SD3 = res.SD3 + ((decimal)1 * rec.WeightingFactor);
+                            res.SD3 = res.SD3 + rec.WeightingFactor;
                             if (improvedClusterAnalysis)
                             {
-                                if (rec.Cluster != null) posPerCluster_SD3[(int)rec.Cluster] = posPerCluster_SD3[(int)rec.Cluster] + (1 * rec.WeightingFactor);
+                                if (rec.Cluster != null) posPerCluster_SD3[(int)rec.Cluster] = posPerCluster_SD3[(int)rec.Cluster] + rec.WeightingFactor;
                             }
                         }
                     }
@@ -350,13 +350,12 @@ namespace VelleRa.BLL.Core
         public static double[] GetEpanechnikovDensityPoints(decimal[] zScores, decimal[] weights, out double[] abscissa, out decimal sampleSize)
         {
             List<double> abscissaList = new List<double>();
-            List<double> ordinateList = new List<double>();
-            decimal sumWZScores = new decimal(0);
+            decimal meanZScore = new decimal(0);
             sampleSize = new decimal(0);
             int i;
             for (i = 0; i < zScores.Length; i++)
             {
-                sumWZScores += zScores[i];
+                meanZScore += zScores[i];
                 sampleSize += (weights[i] > 0 ? weights[i] : 1);
             }
             // With a total weight of 0 or 1, or fewer than two scores, empty arrays are returned.
@@ -366,12 +365,12 @@ namespace VelleRa.BLL.Core
                 abscissa = new double[0];
                 return new double[0];
             }
-            sumWZScores /= zScores.Length;
+            meanZScore /= zScores.Length;
 
             decimal sd = 0;
             for (i = 0; i < zScores.Length; i++)
             {
-                sd += (decimal)Math.Pow((double)(zScores[i] - sumWZScores), 2.0);
+                sd += (decimal)Math.Pow((double)(zScores[i] - meanZScore), 2.0);
             }
             sd = (decimal)Math.Sqrt((double)(sd / (zScores.Length - 1)));
 
@@ -412,14 +411,13 @@ namespace VelleRa.BLL.Core
                 abscissaList.Add((double)x);
             }
             abscissa = abscissaList.ToArray();
-            ordinateList = ordinateRelativeList;
-            return ordinateList.ToArray();
+            return ordinateRelativeList.ToArray();
         }
 
         public static double[] GetNormalCurvePoints(int resolution, out double[] abscissa)
         {
             List<double> ordinates = new List<double>(), xaxis = new List<double>();
-            double step = (double)10.0 / resolution;
+            double step = 10.0 / resolution;
             double x;
 
             // The x values run from -5 up to but not including 5, giving about `resolution` points
@@ -524,13 +522,13 @@ namespace VelleRa.BLL.Core
         {
             // The lower age comes from column 5 of the milestone's coordinates, in months. The
             // upper limit is fixed at 24 months. Both are converted to days with 30.4375.
-            decimal minDays = (decimal)Motor.MM_COORDINATES[(int)mm][5] * (decimal)30.4375;
-            int maxDays = (int)AnthroComputation.Round((decimal)24 * 30.4375M, 0);
+            decimal minDays = (decimal)Motor.MM_COORDINATES[(int)mm][5] * AnthroComputation.DAYSINMONTH;
+            int maxDays = (int)AnthroComputation.Round(Motor.MM_MAXMONTHS * AnthroComputation.DAYSINMONTH, 0);
             decimal? numDays;
             decimal prev = 0;
             decimal badCount = 0;
-            bool draftResult = false;
-            List<int> notPassed = new List<int>(), allGood = new List<int>();
+            bool anyAnswered = false;
+            List<int> notPassed = new List<int>(), answeredIndexes = new List<int>();
             count = 0;
 
             int i = 0;
@@ -548,13 +546,13 @@ namespace VelleRa.BLL.Core
                             // Only records with an answer for the milestone enter the denominator.
                             // Non-positive weights count as 1 there.
                             count = count + (rec.WeightingFactor > 0 ? rec.WeightingFactor : 1);
-                            allGood.Add(surv.Records.IndexOf(rec));
-                            draftResult = true;
+                            answeredIndexes.Add(surv.Records.IndexOf(rec));
+                            anyAnswered = true;
 
                             if (!(bool)hasMM)
                             {
                                 // The stored index is the record's position in surv.Records, the
-                                // same kind of index kept in allGood. The second overload reads
+                                // same kind of index kept in answeredIndexes. The second overload reads
                                 // both back that way.
                                 notPassed.Add(i);
                                 badCount += (rec.WeightingFactor > 0 ? rec.WeightingFactor : 1);
@@ -570,7 +568,7 @@ namespace VelleRa.BLL.Core
 
             // When no record is in range with an answer, the result, both interval bounds and the
             // arrays signal -1 or empty.
-            if (!draftResult)
+            if (!anyAnswered)
             {
                 ci[0] = -1;
                 ci[1] = -1;
@@ -584,7 +582,7 @@ namespace VelleRa.BLL.Core
             ci = ComputeCI(badCount, count);
 
             rowIndexes = notPassed.ToArray();
-            recordsInvolved = allGood.ToArray();
+            recordsInvolved = answeredIndexes.ToArray();
 
             ci[0] = AnthroComputation.Round(ci[0] * 100, 2);
             ci[1] = AnthroComputation.Round(ci[1] * 100, 2);
@@ -650,15 +648,15 @@ namespace VelleRa.BLL.Core
                 // Age bins run from AgeGroups[i-1] up to but not including AgeGroups[i] months,
                 // except the last bin, which also takes exactly the last limit. With {0, 6, 12}:
                 // 11 months goes to bin 1, 12 months goes to bin 1, and 13 months is dropped.
-                if (ageInDays >= ((decimal)options.AgeGroups[0]) * (decimal)30.4375)
+                if (ageInDays >= ((decimal)options.AgeGroups[0]) * AnthroComputation.DAYSINMONTH)
                 {
                     for (int i = 1; i < options.AgeGroups.Length; i++)
                     {
-                        if ((int)(ageInDays / (decimal)30.4375) >= options.AgeGroups[i])
+                        if ((int)(ageInDays / AnthroComputation.DAYSINMONTH) >= options.AgeGroups[i])
                         {
                             if (i != options.AgeGroups.Length - 1)
                                 continue;
-                            else if ((int)(ageInDays / (decimal)30.4375) != options.AgeGroups[i])
+                            else if ((int)(ageInDays / AnthroComputation.DAYSINMONTH) != options.AgeGroups[i])
                                 continue;
                         }
 
@@ -729,13 +727,13 @@ namespace VelleRa.BLL.Core
                 linearScaleRes.Add(cluster, clusterRes1);
             }
 
-            decimal var;
+            decimal residual;
             decimal sumOfSquares = 0;
 
             foreach (int cluster in clusterRes.Keys)
             {
-                var = linearScaleRes[cluster];
-                sumOfSquares += var * var;
+                residual = linearScaleRes[cluster];
+                sumOfSquares += residual * residual;
             }
 
             // The denominator k·(k-1) needs at least two clusters. The null t-value check above

@@ -353,18 +353,18 @@ namespace VelleRa.BLL.Core
 
                 // Rows come back in database order and are copied to the arrays as they are, so
                 // the query controls the point order along the x axis.
-                System.Data.DataTable m_currentData = DAL.Reference.AnthroReferenceData.GetIndicatorRefDataCurves(sex == Gender.Boy, (dispType == GraphDisplayType.zScore), (int)ind);
+                System.Data.DataTable curveData = DAL.Reference.AnthroReferenceData.GetIndicatorRefDataCurves(sex == Gender.Boy, (dispType == GraphDisplayType.zScore), (int)ind);
 
                 int counter;
-                if (m_currentData.Rows.Count > 0)
+                if (curveData.Rows.Count > 0)
                 {
-                    referenceData.Init(dispType, m_currentData.Rows.Count);
+                    referenceData.Init(dispType, curveData.Rows.Count);
                     counter = 0;
                     if (dispType == GraphDisplayType.zScore)
                     {
-                        foreach (System.Data.DataRow r in m_currentData.Rows)
+                        foreach (System.Data.DataRow r in curveData.Rows)
                         {
-                            referenceData.XCoord[counter] = (double)Convert.ToDouble(r["XCoord"]) / (double)scaleCoef;
+                            referenceData.XCoord[counter] = Convert.ToDouble(r["XCoord"]) / (double)scaleCoef;
                             referenceData.SD3Neg[counter] = Convert.ToDouble(r["SD3Neg"]);
                             referenceData.SD2Neg[counter] = Convert.ToDouble(r["SD2Neg"]);
                             referenceData.SD1Neg[counter] = Convert.ToDouble(r["SD1Neg"]);
@@ -377,9 +377,9 @@ namespace VelleRa.BLL.Core
                     }
                     else
                     {
-                        foreach (System.Data.DataRow r in m_currentData.Rows)
+                        foreach (System.Data.DataRow r in curveData.Rows)
                         {
-                            referenceData.XCoord[counter] = (double)Convert.ToDouble(r["XCoord"]) / (double)scaleCoef;
+                            referenceData.XCoord[counter] = Convert.ToDouble(r["XCoord"]) / (double)scaleCoef;
                             referenceData.P03[counter] = Convert.ToDouble(r["P03"]);
                             referenceData.P15[counter] = Convert.ToDouble(r["P15"]);
                             referenceData.M[counter] = Convert.ToDouble(r["M"]);
@@ -458,16 +458,16 @@ namespace VelleRa.BLL.Core
                         double scaleS = ((double)refData.P50 - (double)refData.P03) / 1.88;
 
                         referenceData.XCoord[cnt] = (double)c / (double)scaleCoef;
-                        referenceData.SD3Neg[cnt] = (double)(-3 * scaleS + (double)refData.P50);
-                        referenceData.SD2Neg[cnt] = (double)(-2 * scaleS + (double)refData.P50);
-                        referenceData.SD1Neg[cnt] = (double)(-1 * scaleS + (double)refData.P50);
+                        referenceData.SD3Neg[cnt] = -3 * scaleS + (double)refData.P50;
+                        referenceData.SD2Neg[cnt] = -2 * scaleS + (double)refData.P50;
+                        referenceData.SD1Neg[cnt] = -1 * scaleS + (double)refData.P50;
                         referenceData.M[cnt] = (double)refData.P50;
 
                         scaleS = ((double)refData.P97 - (double)refData.P50) / 1.88;
 
-                        referenceData.SD1[cnt] = (double)(1 * scaleS + (double)refData.P50);
-                        referenceData.SD2[cnt] = (double)(2 * scaleS + (double)refData.P50);
-                        referenceData.SD3[cnt] = (double)(3 * scaleS + (double)refData.P50);
+                        referenceData.SD1[cnt] = 1 * scaleS + (double)refData.P50;
+                        referenceData.SD2[cnt] = 2 * scaleS + (double)refData.P50;
+                        referenceData.SD3[cnt] = 3 * scaleS + (double)refData.P50;
 
                         cnt += 1;
                     }
@@ -493,12 +493,12 @@ namespace VelleRa.BLL.Core
                         referenceData.P03[cnt] = (double)refData.P03;
                         // P15 and P85 are drawn at -1/+1 estimated SD. The stored NCHS values give
                         // only P03, P50 and P97.
-                        referenceData.P15[cnt] = (double)(-scaleS + (double)refData.P50);
+                        referenceData.P15[cnt] = -scaleS + (double)refData.P50;
                         referenceData.M[cnt] = (double)refData.P50;
 
                         scaleS = ((double)refData.P97 - (double)refData.P50) / 1.88;
 
-                        referenceData.P85[cnt] = (double)(scaleS + (double)refData.P50);
+                        referenceData.P85[cnt] = scaleS + (double)refData.P50;
                         referenceData.P97[cnt] = (double)refData.P97;
 
                         cnt += 1;
@@ -551,7 +551,7 @@ namespace VelleRa.BLL.Core
                             refData.P97 = 1.36997e+1m + 2.34726e-1m * x2 - 1.2581e-3m * x2 * x2 + 8.9e-5m * x2 * x2 * x2;
                         }
 
-                        if (x >= 115 && x <= Convert.ToInt64(NCHSMAXLENGTHORHEIGHT_MALE))
+                        if (x >= 115 && x <= NCHSMAXLENGTHORHEIGHT_MALE)
                         {
                             x2 = x - 115;
                             refData.P03 = 1.71038e+1m + 3.11893e-1m * x2 + 3.9831e-3m * x2 * x2 - 2.77e-5m * x2 * x2 * x2;
@@ -563,7 +563,7 @@ namespace VelleRa.BLL.Core
                     {
                         // For girls' weight-for-height, the segment boundary is at
                         // NCHSLENGTH_LIMIT (85 cm) rather than 80 cm as for boys.
-                        if (x >= 55 && x < Convert.ToInt64(NCHSLENGTH_LIMIT))
+                        if (x >= 55 && x < NCHSLENGTH_LIMIT)
                         {
                             x2 = x - 55;
                             refData.P03 = 3.03896e+0m + 2.76098e-1m * x2 - 2.2693e-3m * x2 * x2 + 2.01e-5m * x2 * x2 * x2;
@@ -574,7 +574,7 @@ namespace VelleRa.BLL.Core
                         // The offset is taken from the 85 cm limit constant, so changing that
                         // constant moves this segment's origin and its coefficients no longer
                         // match.
-                        if (x >= Convert.ToInt64(NCHSLENGTH_LIMIT) && x < 108)
+                        if (x >= NCHSLENGTH_LIMIT && x < 108)
                         {
                             x2 = x - NCHSLENGTH_LIMIT;
                             refData.P03 = 9.82301e+0m + 1.94286e-1m * x2 - 4.578e-4m * x2 * x2 + 5.38e-5m * x2 * x2 * x2;
@@ -582,7 +582,7 @@ namespace VelleRa.BLL.Core
                             refData.P97 = 1.44026e+1m + 2.37072e-1m * x2 + 1.8687e-3m * x2 * x2 + 2.69e-5m * x2 * x2 * x2;
                         }
 
-                        if (x >= 108 && x <= Convert.ToInt64(NCHSMAXLENGTHORHEIGHT_FEMALE))
+                        if (x >= 108 && x <= NCHSMAXLENGTHORHEIGHT_FEMALE)
                         {
                             x2 = x - 108;
                             refData.P03 = 1.47037e+1m + 2.58573e-1m * x2 + 3.2529e-3m * x2 * x2 + 1.69e-5m * x2 * x2 * x2;
@@ -981,9 +981,9 @@ namespace VelleRa.BLL.Core
 
         private static IndicatorValue ComputeWeight4Age(decimal ageInDays, decimal weight, Gender sex, bool hasOedema, AnthroMode currentStandards)
         {
-            // The weight threshold is INPUT_MINWEIGHT written out, and -1 (unknown) fails it.
+            // The weight threshold is INPUT_MINWEIGHT, and -1 (unknown) fails it.
             // Oedema suppresses weight-based z-scores.
-            if (!hasOedema && ageInDays >= 0 && ageInDays <= MAXDAYS && weight >= 0.9M)
+            if (!hasOedema && ageInDays >= 0 && ageInDays <= MAXDAYS && weight >= INPUT_MINWEIGHT)
             {
                 if (currentStandards == AnthroMode.MELVADEX)
                 {
@@ -994,14 +994,14 @@ namespace VelleRa.BLL.Core
                 else // NCHS
                 {
                     // The age stays in days with fractions and is not rounded as in the MELVADEX path.
-                    NCHS.NCHSRefData uneData = GetNCHSRefData(sex, ageInDays, GraphIndicator.Weight4Age);
+                    NCHS.NCHSRefData nchsRef = GetNCHSRefData(sex, ageInDays, GraphIndicator.Weight4Age);
                     IndicatorValue ind = new IndicatorValue(true);
 
                     // P50 stays -1 when the age falls outside every fitted segment (61 months or
                     // more), giving an unknown result.
-                    if (weight!=-1 && uneData.P50 != -1)
+                    if (weight!=-1 && nchsRef.P50 != -1)
                     {
-                        decimal diff = weight - uneData.P50;
+                        decimal diff = weight - nchsRef.P50;
 
                         if (diff > 0)
                         {
@@ -1009,11 +1009,11 @@ namespace VelleRa.BLL.Core
                             // is scaled so that P97 is at NCHSFACTOR SD (1.8807936). Below the
                             // median, the P03–P50 spread is used. For example, P03 = 8, P50 = 10,
                             // weight 9 gives 1.8807936 / 2 * -1 = -0.94.
-                            ind.Z = NCHSFACTOR / (uneData.P97 - uneData.P50) * diff;
+                            ind.Z = NCHSFACTOR / (nchsRef.P97 - nchsRef.P50) * diff;
                         }
                         else
                         {
-                            ind.Z = NCHSFACTOR / (uneData.P50 - uneData.P03) * diff;
+                            ind.Z = NCHSFACTOR / (nchsRef.P50 - nchsRef.P03) * diff;
                         }
 
                         ind.P = Centile(ind.Z);
@@ -1042,20 +1042,20 @@ namespace VelleRa.BLL.Core
             {
                 // Under NCHS, no range check is done before the lookup. Ages past 61 months leave
                 // P50 at -1 and so give an unknown result.
-                NCHS.NCHSRefData uneData = GetNCHSRefData(sex, ageInDays, GraphIndicator.LengthOrHeight4Age);
+                NCHS.NCHSRefData nchsRef = GetNCHSRefData(sex, ageInDays, GraphIndicator.LengthOrHeight4Age);
                 IndicatorValue ind = new IndicatorValue(true);
 
-                if (lengthOrHeight != -1 && uneData.P50 != -1)
+                if (lengthOrHeight != -1 && nchsRef.P50 != -1)
                 {
-                    decimal diff = lengthOrHeight - uneData.P50;
+                    decimal diff = lengthOrHeight - nchsRef.P50;
 
                     if (diff > 0)
                     {
-                        ind.Z = NCHSFACTOR / (uneData.P97 - uneData.P50) * diff;
+                        ind.Z = NCHSFACTOR / (nchsRef.P97 - nchsRef.P50) * diff;
                     }
                     else
                     {
-                        ind.Z = NCHSFACTOR / (uneData.P50 - uneData.P03) * diff;
+                        ind.Z = NCHSFACTOR / (nchsRef.P50 - nchsRef.P03) * diff;
                     }
 
                     ind.P = Centile(ind.Z);
@@ -1069,7 +1069,7 @@ namespace VelleRa.BLL.Core
         private static IndicatorValue ComputeWeight4LengthOrHeight(decimal weight, decimal lengthOrHeight, Gender sex, bool useLength, bool hasOedema, AnthroMode currentStandards)
         {
             ReferenceData refDat;
-            if (!hasOedema && weight >= 0.9M)
+            if (!hasOedema && weight >= INPUT_MINWEIGHT)
             {
                 if (currentStandards == AnthroMode.MELVADEX)
                 {
@@ -1094,23 +1094,23 @@ namespace VelleRa.BLL.Core
                 }
                 else // NCHS
                 {
-                    NCHS.NCHSRefData uneData;
+                    NCHS.NCHSRefData nchsRef;
                     // Under NCHS, this picks the length or height polynomial by IsLength. If no
                     // segment covers the value, P50 stays -1 and the result is unknown.
-                    uneData=GetNCHSRefData(sex, lengthOrHeight, useLength ? GraphIndicator.Weight4Length : GraphIndicator.Weight4Height);
+                    nchsRef=GetNCHSRefData(sex, lengthOrHeight, useLength ? GraphIndicator.Weight4Length : GraphIndicator.Weight4Height);
                     IndicatorValue ind = new IndicatorValue(true);
 
-                    if (weight != -1 && uneData.P50 != -1)
+                    if (weight != -1 && nchsRef.P50 != -1)
                     {
-                        decimal diff = weight - uneData.P50;
+                        decimal diff = weight - nchsRef.P50;
 
                         if (diff > 0)
                         {
-                            ind.Z = NCHSFACTOR / (uneData.P97 - uneData.P50) * diff;
+                            ind.Z = NCHSFACTOR / (nchsRef.P97 - nchsRef.P50) * diff;
                         }
                         else
                         {
-                            ind.Z = NCHSFACTOR / (uneData.P50 - uneData.P03) * diff;
+                            ind.Z = NCHSFACTOR / (nchsRef.P50 - nchsRef.P03) * diff;
                         }
 
                         ind.P = Centile(ind.Z);
@@ -1231,28 +1231,28 @@ namespace VelleRa.BLL.Core
                     {
                         if (indVal.Z < -3)
                         {
-                            decimal s0, s1;
+                            decimal sdMinus3, sdMinus2;
 
                             // This is the value of the -3 SD curve: M*(1 + L*S*z)^(1/L) with z =
                             // -3. The line below gives the -2 SD curve. It divides by L, so L = 0
                             // takes this path without a guard.
-                            s0 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * -3M), (double)(1M / refDat.L));
-                            s1 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * -2M), (double)(1M / refDat.L));
+                            sdMinus3 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * -3M), (double)(1M / refDat.L));
+                            sdMinus2 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * -2M), (double)(1M / refDat.L));
 
                             // For example, if the -3 SD curve is at 10, the -2 SD curve at 11 and
                             // Y = 9.5, then z = -3 - (10 - 9.5) / (11 - 10) = -3.5.
-                            indVal.Z = -3 - (s0 - refDat.Y) / (s1 - s0);
+                            indVal.Z = -3 - (sdMinus3 - refDat.Y) / (sdMinus2 - sdMinus3);
                         }
                         if (indVal.Z > 3)
                         {
-                            decimal s3, s4;
+                            decimal sdPlus2, sdPlus3;
 
-                            s3 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * 2M), (double)(1M / refDat.L));
-                            s4 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * 3M), (double)(1M / refDat.L));
+                            sdPlus2 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * 2M), (double)(1M / refDat.L));
+                            sdPlus3 = refDat.M * (decimal)Math.Pow((double)(1M + refDat.L * refDat.S * 3M), (double)(1M / refDat.L));
 
                             // By symmetry, with +2 SD at 20, +3 SD at 22 and Y = 23, z = 3 + (23 -
                             // 22) / 2 = 3.5.
-                            indVal.Z = 3 + (refDat.Y - s4) / (s4 - s3);
+                            indVal.Z = 3 + (refDat.Y - sdPlus3) / (sdPlus3 - sdPlus2);
                         }
                     }
                     indVal.P = Centile(indVal.Z);
@@ -1362,27 +1362,27 @@ namespace VelleRa.BLL.Core
                 {
                     // Here lengthOrHeight has more than one decimal place, so the two neighbouring
                     // 0.1 cm rows are found. Round gives the nearer one, and the other is 0.1 away
-                    // on the opposite side. For 65.43, Round gives 65.4, so the code sets xUp =
-                    // 65.4 and xDown = 65.5. For 65.47, Round gives 65.5, so xUp = 65.4 and xDown
-                    // stays 65.5. The names are swapped: xDown always holds the higher value.
-                    decimal xDown = Round(lengthOrHeight, 1);
-                    decimal xUp;
-                    if (xDown > lengthOrHeight)
+                    // on the opposite side. For 65.43, Round gives 65.4, so the code sets xLow =
+                    // 65.4 and xHigh = 65.5. For 65.47, Round gives 65.5, so xLow = 65.4 and xHigh
+                    // stays 65.5.
+                    decimal xHigh = Round(lengthOrHeight, 1);
+                    decimal xLow;
+                    if (xHigh > lengthOrHeight)
                     {
-                        xUp = xDown - 0.1M;
+                        xLow = xHigh - 0.1M;
                     }
                     else 
                     {
-                        xUp = xDown;
-                        xDown = xUp + 0.1M;
+                        xLow = xHigh;
+                        xHigh = xLow + 0.1M;
                     }
                     // This is the fraction of the way from the lower row to the higher one. For
                     // 65.43 it is (65.43 - 65.4) / 0.1 = 0.3. Because the two rows are always
                     // exactly 0.1 apart, the divisor is never zero.
-                    decimal weigth = (lengthOrHeight - xUp) / (xDown - xUp);
+                    decimal fraction = (lengthOrHeight - xLow) / (xHigh - xLow);
 
-                    object keyUp = GetHashKey(sex, xDown);
-                    object keyDown = GetHashKey(sex, xUp);
+                    object keyUp = GetHashKey(sex, xHigh);
+                    object keyDown = GetHashKey(sex, xLow);
 
                     // If either neighbouring row is missing, the result is marked extreme.
                     // CalculateZandP then sees M = -1 and returns an unknown value, even after
@@ -1396,10 +1396,10 @@ namespace VelleRa.BLL.Core
                     //Result is a manual interpolation between the two cached reference rows
                     return new ReferenceData()
                     {
-                        X = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.X, refUp.X, weigth),
-                        L = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.L, refUp.L, weigth),
-                        M = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.M, refUp.M, weigth),
-                        S = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.S, refUp.S, weigth)
+                        X = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.X, refUp.X, fraction),
+                        L = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.L, refUp.L, fraction),
+                        M = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.M, refUp.M, fraction),
+                        S = VelleRa.DAL.Reference.AnthroReferenceData.GetInterpolatedValue(refDown.S, refUp.S, fraction)
                     };
                 }
             }
