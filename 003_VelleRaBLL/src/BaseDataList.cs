@@ -94,7 +94,7 @@ namespace VelleRa.BLL
       // Delete removed objects
       for (int i = 0; i < _deletedItems.Count; i++)
       {
-        T bo = (T)_deletedItems[i];
+        T bo = _deletedItems[i];
         bo.ApplyDataChanges(trx);
       }
       _deletedItems.Clear();
@@ -102,7 +102,7 @@ namespace VelleRa.BLL
       // Update objects
       for (int i = 0; i < this.Count; i++)
       {
-        T bo = (T)this[i];
+        T bo = this[i];
         bo.ApplyDataChanges(trx);
       }
 

@@ -20,7 +20,8 @@ namespace VelleRa.BLL.Core
         /// <summary>Minimum age for a standing height (731 days)</summary>
         public const int HEIGHT_MINDAYS = 731;
         /// <summary>
-        /// Only its declaration is shown here. The NCHS switch between length and height uses
+        /// Height (cm) under which a record of unknown age is taken as a recumbent length. The
+        /// NCHS switch between length and height uses
         /// NCHSLENGTH_LIMIT.
         /// </summary>
         public const int LENGTH_LIMIT = 87;

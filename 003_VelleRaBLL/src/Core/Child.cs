@@ -682,21 +682,21 @@ namespace VelleRa.BLL.Core
             {
                 // This is a hack to get around the fact that a child will not be available in the file if
                 // it doesn't have any visits.
-                BaseDataList<Visit> lastVisits;
+                BaseDataList<Visit> visitsToWrite;
                 bool localVisitIsDummy;
                 if (child.Visits.Count == 0)
                 {
                     localVisitIsDummy = true;
-                    lastVisits = new BaseDataList<Visit>();
-                    lastVisits.Add(new Visit(child));
+                    visitsToWrite = new BaseDataList<Visit>();
+                    visitsToWrite.Add(new Visit(child));
                 }
                 else
                 {
                     localVisitIsDummy = false;
-                    lastVisits = child.Visits;
+                    visitsToWrite = child.Visits;
                 }
 
-                foreach (Visit visit in lastVisits)
+                foreach (Visit visit in visitsToWrite)
                 {
                     DataRow dr = dt.NewRow();
 
@@ -969,21 +969,21 @@ namespace VelleRa.BLL.Core
                             // The two numbers after the flag are the accepted range. Values
                             // outside it are rejected, and in this import that makes ParseField
                             // throw.
-                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("Weight"), true, 0.9m, 58m, true);
+                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("Weight"), true, AnthroComputation.INPUT_MINWEIGHT, AnthroComputation.INPUT_MAXWEIGHT, true);
                             visit.Weight = (decimal?)retVal;
-                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("Height"), true, 38m, 150m, true);
+                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("Height"), true, AnthroComputation.INPUT_MINLENGTHORHEIGHT, AnthroComputation.INPUT_MAXLENGTHORHEIGHT, true);
                             visit.Height = (decimal?)retVal;
                             ParseField(out retVal, FieldType.MeasureType, xmlRead.GetAttribute("IsRecumbent"), false, true);
                             visit.IsRecumbent = (bool)retVal;
                             ParseField(out retVal, FieldType.Boolean, xmlRead.GetAttribute("HasOedema"), false, true);
                             visit.HasOedema = (bool)retVal;
-                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("HC"), true, 25m, 64m, true);
+                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("HC"), true, AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, true);
                             visit.HC = (decimal?)retVal;
-                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("MUAC"), true, 6m, 35m, true);
+                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("MUAC"), true, AnthroComputation.INPUT_MINMUAC, AnthroComputation.INPUT_MAXMUAC, true);
                             visit.MUAC = (decimal?)retVal;
-                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("TSF"), true, 1.8m, 40m, true);
+                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("TSF"), true, AnthroComputation.INPUT_MINTSF, AnthroComputation.INPUT_MAXTSF, true);
                             visit.TSF = (decimal?)retVal;
-                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("SSF"), true, 1.8m, 40m, true);
+                            ParseField(out retVal, FieldType.UnsignedFloat, xmlRead.GetAttribute("SSF"), true, AnthroComputation.INPUT_MINSSF, AnthroComputation.INPUT_MAXSSF, true);
                             visit.SSF = (decimal?)retVal;
 
                             bool mmAssessed;
@@ -1335,14 +1335,14 @@ namespace VelleRa.BLL.Core
 
                             splitLine = line.Split('\t');
 
-                            bool aRetVal;
+                            bool dateParsed;
                             // When a birth date is known, it is passed as the lower bound for the
                             // visit date. Without a birth date, only the date format is checked.
                             if (lastChild.DateOfBirth.HasValue)
-                                aRetVal = ParseField(out retVal, FieldType.Date, splitLine[0], false, lastChild.DateOfBirth.Value, false);
+                                dateParsed = ParseField(out retVal, FieldType.Date, splitLine[0], false, lastChild.DateOfBirth.Value, false);
                             else
-                                aRetVal = ParseField(out retVal, FieldType.Date, splitLine[0], false, false);
-                            if (aRetVal)
+                                dateParsed = ParseField(out retVal, FieldType.Date, splitLine[0], false, false);
+                            if (dateParsed)
                                 visit.Date = (DateTime)retVal;
                             else
                             {
@@ -1358,21 +1358,21 @@ namespace VelleRa.BLL.Core
                             // Numbers in the legacy file may use a comma as the decimal separator,
                             // so it is replaced with '.' before parsing. The two numbers after the
                             // flag are the accepted range, here 0.9 to 58.
-                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[2].Replace(',', '.'), true, 0.9m, 58m, ref fieldWarning))
+                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[2].Replace(',', '.'), true, AnthroComputation.INPUT_MINWEIGHT, AnthroComputation.INPUT_MAXWEIGHT, ref fieldWarning))
                                 visit.Weight = (decimal?)retVal;
                             if (ParseFieldUpdateWarning(out retVal, FieldType.Boolean, splitLine[3], false, ref fieldWarning))
                                 visit.HasOedema = (bool)retVal;
                             if (ParseFieldUpdateWarning(out retVal, FieldType.MeasureType, splitLine[4], false, ref fieldWarning))
                                 visit.IsRecumbent = (bool)retVal;
-                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[5].Replace(',', '.'), true, 38m, 150m, ref fieldWarning))
+                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[5].Replace(',', '.'), true, AnthroComputation.INPUT_MINLENGTHORHEIGHT, AnthroComputation.INPUT_MAXLENGTHORHEIGHT, ref fieldWarning))
                                 visit.Height = (decimal?)retVal;
-                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[6].Replace(',', '.'), true, 6m, 35m, ref fieldWarning))
+                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[6].Replace(',', '.'), true, AnthroComputation.INPUT_MINMUAC, AnthroComputation.INPUT_MAXMUAC, ref fieldWarning))
                                 visit.MUAC = (decimal?)retVal;
-                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[7].Replace(',', '.'), true, 25m, 64m, ref fieldWarning))
+                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[7].Replace(',', '.'), true, AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, ref fieldWarning))
                                 visit.HC = (decimal?)retVal;
-                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[8].Replace(',', '.'), true, 1.8m, 40m, ref fieldWarning))
+                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[8].Replace(',', '.'), true, AnthroComputation.INPUT_MINTSF, AnthroComputation.INPUT_MAXTSF, ref fieldWarning))
                                 visit.TSF = (decimal?)retVal;
-                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[9].Replace(',', '.'), true, 1.8m, 40m, ref fieldWarning))
+                            if (ParseFieldUpdateWarning(out retVal, FieldType.UnsignedFloat, splitLine[9].Replace(',', '.'), true, AnthroComputation.INPUT_MINSSF, AnthroComputation.INPUT_MAXSSF, ref fieldWarning))
                                 visit.SSF = (decimal?)retVal;
 
                             bool mmAssessed;

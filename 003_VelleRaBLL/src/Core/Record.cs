@@ -1077,7 +1077,7 @@ namespace VelleRa.BLL.Core
 			ref DateTime lastUpdatedAt,
 			ref string district,
 			ref string province,
-			ref string state,
+			ref string addressState,
 			ref string country,
 			ref string sALBLevel1,
 			ref string sALBLevel2)
@@ -1122,9 +1122,7 @@ namespace VelleRa.BLL.Core
 			lastUpdatedAt = (DateTime) dr["LastUpdatedAt"];
 			district = DAL.DBHelper.GetNullableString(dr["District"]);
 			province = DAL.DBHelper.GetNullableString(dr["Province"]);
-			// The "State" column holds the address state and fills the AddressState field. It has
-			// nothing to do with DataState.
-			state = DAL.DBHelper.GetNullableString(dr["State"]);
+			addressState = DAL.DBHelper.GetNullableString(dr["State"]);
 			country = DAL.DBHelper.GetNullableString(dr["Country"]);
 			sALBLevel1 = DAL.DBHelper.GetNullableString(dr["SALBLevel1"]);
 			sALBLevel2 = DAL.DBHelper.GetNullableString(dr["SALBLevel2"]);

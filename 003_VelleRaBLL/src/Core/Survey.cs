@@ -483,10 +483,10 @@ namespace VelleRa.BLL.Core
                     ParseField(out curValue, FieldType.Gender, (string)row[(int)Survey.Field.Sex], false, true);
                     record.Sex = (Gender)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.Weight], true,
-                               new decimal(0.9), new decimal(58), true);
+                               AnthroComputation.INPUT_MINWEIGHT, AnthroComputation.INPUT_MAXWEIGHT, true);
                     record.Weight = (decimal?)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.Height], true,
-                               new decimal(38), new decimal(150), true);
+                               AnthroComputation.INPUT_MINLENGTHORHEIGHT, AnthroComputation.INPUT_MAXLENGTHORHEIGHT, true);
                     record.Height = (decimal?)curValue;
                     ParseField(out curValue, FieldType.MeasureType, (string)row[(int)Survey.Field.IsRecumbent], false,
                                true);
@@ -494,16 +494,16 @@ namespace VelleRa.BLL.Core
                     ParseField(out curValue, FieldType.Boolean, (string)row[(int)Survey.Field.HasOedema], true, true);
                     record.HasOedema = (bool)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.HC], true,
-                               new decimal(25), new decimal(64), true);
+                               AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, true);
                     record.HC = (decimal?)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.MUAC], true,
-                               new decimal(6), new decimal(35), true);
+                               AnthroComputation.INPUT_MINMUAC, AnthroComputation.INPUT_MAXMUAC, true);
                     record.MUAC = (decimal?)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.TSF], true,
-                               new decimal(1.8), new decimal(40), true);
+                               AnthroComputation.INPUT_MINTSF, AnthroComputation.INPUT_MAXTSF, true);
                     record.TSF = (decimal?)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.SSF], true,
-                               new decimal(1.8), new decimal(40), true);
+                               AnthroComputation.INPUT_MINSSF, AnthroComputation.INPUT_MAXSSF, true);
                     record.SSF = (decimal?)curValue;
 
                     foreach (MotorMilestone mm in Enum.GetValues(typeof(MotorMilestone)))
@@ -661,7 +661,7 @@ namespace VelleRa.BLL.Core
                       FieldType.Boolean);
                 // Age is exported in days, computed by GetAgeInDays, and delimited or XML import
                 // reads it back into Age as days.
-                row[Field.Age.ToString()] = ImportExport.WriteField((decimal?)record.GetAgeInDays(), FieldType.UnsignedFloat);
+                row[Field.Age.ToString()] = ImportExport.WriteField(record.GetAgeInDays(), FieldType.UnsignedFloat);
                 row[Field.Sex.ToString()] = ImportExport.WriteField(record.Sex, FieldType.Gender);
                 row[Field.Weight.ToString()] = ImportExport.WriteField(record.Weight, FieldType.UnsignedFloat);
                 row[Field.Height.ToString()] = ImportExport.WriteField(record.Height, FieldType.UnsignedFloat);
@@ -845,10 +845,10 @@ namespace VelleRa.BLL.Core
                             ParseField(out curValue, FieldType.Gender, reader.GetAttribute("Sex"), false, true);
                             record.Sex = (Gender)curValue;
                             ParseField(out curValue, FieldType.UnsignedFloat, reader.GetAttribute("Weight"), true,
-                                       new decimal(0.9), new decimal(58), true);
+                                       AnthroComputation.INPUT_MINWEIGHT, AnthroComputation.INPUT_MAXWEIGHT, true);
                             record.Weight = (decimal?)curValue;
                             ParseField(out curValue, FieldType.UnsignedFloat, reader.GetAttribute("Height"), true,
-                                       new decimal(38), new decimal(150), true);
+                                       AnthroComputation.INPUT_MINLENGTHORHEIGHT, AnthroComputation.INPUT_MAXLENGTHORHEIGHT, true);
                             record.Height = (decimal?)curValue;
                             ParseField(out curValue, FieldType.MeasureType, reader.GetAttribute("IsRecumbent"), false,
                                        true);
@@ -857,16 +857,16 @@ namespace VelleRa.BLL.Core
                                        true);
                             record.HasOedema = (bool?)curValue;
                             ParseField(out curValue, FieldType.UnsignedFloat, reader.GetAttribute("HC"), true,
-                                       new decimal(25), new decimal(64), true);
+                                       AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, true);
                             record.HC = (decimal?)curValue;
                             ParseField(out curValue, FieldType.UnsignedFloat, reader.GetAttribute("MUAC"), true,
-                                       new decimal(6), new decimal(35), true);
+                                       AnthroComputation.INPUT_MINMUAC, AnthroComputation.INPUT_MAXMUAC, true);
                             record.MUAC = (decimal?)curValue;
                             ParseField(out curValue, FieldType.UnsignedFloat, reader.GetAttribute("TSF"), true,
-                                       new decimal(1.8), new decimal(40), true);
+                                       AnthroComputation.INPUT_MINTSF, AnthroComputation.INPUT_MAXTSF, true);
                             record.TSF = (decimal?)curValue;
                             ParseField(out curValue, FieldType.UnsignedFloat, reader.GetAttribute("SSF"), true,
-                                       new decimal(1.8), new decimal(40), true);
+                                       AnthroComputation.INPUT_MINSSF, AnthroComputation.INPUT_MAXSSF, true);
                             record.SSF = (decimal?)curValue;
 
                             foreach (MotorMilestone mm in Enum.GetValues(typeof(MotorMilestone)))
@@ -950,7 +950,7 @@ namespace VelleRa.BLL.Core
                             writer.WriteAttributeString("LastName", ImportExport.WriteField(record.LastName, FieldType.Text));
                             writer.WriteAttributeString("DateOfBirth", ImportExport.WriteField(record.DateOfBirth, FieldType.Date));
                             writer.WriteAttributeString("DateOfBirthIsApprox", ImportExport.WriteField(record.DateOfBirthIsApprox, FieldType.Boolean));
-                            writer.WriteAttributeString("Age", ImportExport.WriteField((decimal?)record.GetAgeInDays(), FieldType.UnsignedFloat));
+                            writer.WriteAttributeString("Age", ImportExport.WriteField(record.GetAgeInDays(), FieldType.UnsignedFloat));
                             writer.WriteAttributeString("Sex", ImportExport.WriteField(record.Sex, FieldType.Gender));
                             writer.WriteAttributeString("Weight", ImportExport.WriteField(record.Weight, FieldType.UnsignedFloat));
                             writer.WriteAttributeString("Height", ImportExport.WriteField(record.Height, FieldType.UnsignedFloat));
@@ -1044,7 +1044,7 @@ namespace VelleRa.BLL.Core
                 {
                     // when additional data exists, we will want to keep track of it
                     Dictionary<int, int> addColumns = new Dictionary<int, int>();
-                    bool ageAndIsRecumbSetByPhaseI = false;
+                    bool isRecumbentGiven = false;
 
                     #region Import Settings
 
@@ -1192,7 +1192,7 @@ namespace VelleRa.BLL.Core
                     }
 
                     // now we can finally process actual records...
-                    while (((sr.Peek() != (int)0xA5) && ((fieldValueInString = ReadLineWithCount(sr, ref lineCount)).Length > 0)))
+                    while (((sr.Peek() != 0xA5) && ((fieldValueInString = ReadLineWithCount(sr, ref lineCount)).Length > 0)))
                     {
                         // create a record 
                         Record record = new Record(survey);
@@ -1233,7 +1233,7 @@ namespace VelleRa.BLL.Core
                             if (curValue != null)
                             {
                                 if (((decimal)curValue != new decimal(24)))
-                                    record.Age = new decimal(30.4375) * (decimal)curValue;
+                                    record.Age = AnthroComputation.DAYSINMONTH * (decimal)curValue;
                                 else
                                     record.Age = new decimal(731);
                             }
@@ -1244,7 +1244,7 @@ namespace VelleRa.BLL.Core
                         }
                         // Decimal commas are turned into points before parsing measurements.
                         if (ParseFieldUpdateWarning(out curValue, FieldType.UnsignedFloat, curValues[8].Replace(',', '.'), true, 
-                                                    new decimal(0.9), new decimal(58), ref fieldWarning))
+                                                    AnthroComputation.INPUT_MINWEIGHT, AnthroComputation.INPUT_MAXWEIGHT, ref fieldWarning))
                             record.Weight = (decimal?)curValue;
                         if (ParseFieldUpdateWarning(out curValue, FieldType.Boolean, curValues[9], true, ref fieldWarning))
                             record.HasOedema = (bool?)curValue;
@@ -1253,22 +1253,22 @@ namespace VelleRa.BLL.Core
                         if (ParseFieldUpdateWarning(out curValue, FieldType.MeasureType, curValues[10], false, ref fieldWarning))
                         {
                             record.IsRecumbent = (bool)curValue;
-                            ageAndIsRecumbSetByPhaseI = true;
+                            isRecumbentGiven = true;
                         }
                         if (ParseFieldUpdateWarning(out curValue, FieldType.UnsignedFloat, curValues[11].Replace(',', '.'), true, 
-                                                    new decimal(38), new decimal(150), ref fieldWarning))
+                                                    AnthroComputation.INPUT_MINLENGTHORHEIGHT, AnthroComputation.INPUT_MAXLENGTHORHEIGHT, ref fieldWarning))
                             record.Height = (decimal?)curValue;
                         if (ParseFieldUpdateWarning(out curValue, FieldType.UnsignedFloat, curValues[17].Replace(',', '.'), true, 
-                                                    new decimal(6), new decimal(35), ref fieldWarning))
+                                                    AnthroComputation.INPUT_MINMUAC, AnthroComputation.INPUT_MAXMUAC, ref fieldWarning))
                             record.MUAC = (decimal?)curValue;
                         if (ParseFieldUpdateWarning(out curValue, FieldType.UnsignedFloat, curValues[18].Replace(',', '.'), true, 
-                                                    new decimal(25), new decimal(64), ref fieldWarning))
+                                                    AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, ref fieldWarning))
                             record.HC = (decimal?)curValue;
                         if (ParseFieldUpdateWarning(out curValue, FieldType.UnsignedFloat, curValues[19].Replace(',', '.'), true, 
-                                                    new decimal(1.8), new decimal(40), ref fieldWarning))
+                                                    AnthroComputation.INPUT_MINTSF, AnthroComputation.INPUT_MAXTSF, ref fieldWarning))
                             record.TSF = (decimal?)curValue;
                         if (ParseFieldUpdateWarning(out curValue, FieldType.UnsignedFloat, curValues[20].Replace(',', '.'), true, 
-                                                    new decimal(1.8), new decimal(40), ref fieldWarning))
+                                                    AnthroComputation.INPUT_MINSSF, AnthroComputation.INPUT_MAXSSF, ref fieldWarning))
                             record.SSF = (decimal?)curValue;
                         // Unlike the other fields, the weighting factor is required here. A failed
                         // parse leaves the record's existing value.
@@ -1319,7 +1319,7 @@ namespace VelleRa.BLL.Core
                         }
 
                         // make sure recumbent field is set...
-                        if (!ageAndIsRecumbSetByPhaseI)
+                        if (!isRecumbentGiven)
                         {
                             // When the file gave no measure type, the default is recumbent below
                             // 731 days of age. If age cannot be derived, the default is recumbent
@@ -1327,9 +1327,9 @@ namespace VelleRa.BLL.Core
                             // null comparison is false.
                             decimal? ageInDays = record.GetAgeInDays();
                             if (ageInDays != null)
-                                record.IsRecumbent = (((decimal)ageInDays < 731) && ageInDays != null);
+                                record.IsRecumbent = (((decimal)ageInDays < AnthroComputation.HEIGHT_MINDAYS) && ageInDays != null);
                             else
-                                record.IsRecumbent = (record.Height < 87 && record.Height != null);
+                                record.IsRecumbent = (record.Height < AnthroComputation.LENGTH_LIMIT && record.Height != null);
                         }
 
                         // save it back to our new survey (its parent)...
@@ -1442,7 +1442,7 @@ namespace VelleRa.BLL.Core
                 DataRow row = importedData.Rows[rowIndex];
                 
                 Record record = new Record(survey);
-                bool ageAndIsRecumbSetByPhase = false;
+                bool isRecumbentGiven = false;
                 bool skipRecord = false;
 
                 foreach (KeyValuePair<Field, string> pair in mappings)
@@ -1539,7 +1539,7 @@ namespace VelleRa.BLL.Core
                                     // days rather than 730.5, which puts it at the 731-day
                                     // boundary and not just under it.
                                     if (((decimal)fieldValue != new decimal(24)))
-                                        record.Age = new decimal(30.4375) * (decimal)fieldValue;
+                                        record.Age = AnthroComputation.DAYSINMONTH * (decimal)fieldValue;
                                     else
                                         record.Age = new decimal(731);
                                 }
@@ -1549,7 +1549,7 @@ namespace VelleRa.BLL.Core
 
                         case Field.Weight:
 
-                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, new decimal(0.9), new decimal(58), false))
+                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, AnthroComputation.INPUT_MINWEIGHT, AnthroComputation.INPUT_MAXWEIGHT, false))
                             {
                                 // Weight is cropped with SymetricCrop to 2 decimal places. HC,
                                 // MUAC, TSF, SSF and Height get the same treatment on this import
@@ -1561,7 +1561,7 @@ namespace VelleRa.BLL.Core
 
                         case Field.Height:
 
-                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, new decimal(38), new decimal(150), false))
+                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, AnthroComputation.INPUT_MINLENGTHORHEIGHT, AnthroComputation.INPUT_MAXLENGTHORHEIGHT, false))
                             {
                                 if (fieldValue != null) record.Height = Core.AnthroComputation.SymetricCrop((decimal)fieldValue, 2);
                             }
@@ -1576,7 +1576,7 @@ namespace VelleRa.BLL.Core
                                 record.IsRecumbent = (bool)fieldValue;
                                 // A mapped and valid measure type overrides the age or height
                                 // default.
-                                ageAndIsRecumbSetByPhase = true;
+                                isRecumbentGiven = true;
                             }
                             else fieldWarning = true;
                             break;
@@ -1590,7 +1590,7 @@ namespace VelleRa.BLL.Core
 
                         case Field.HC:
 
-                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, new decimal(25), new decimal(64), false))
+                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, false))
                             {
                                 if (fieldValue != null) record.HC = Core.AnthroComputation.SymetricCrop((decimal)fieldValue, 2);
                             }
@@ -1599,7 +1599,7 @@ namespace VelleRa.BLL.Core
 
                         case Field.MUAC:
 
-                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, new decimal(6), new decimal(35), false))
+                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, AnthroComputation.INPUT_MINMUAC, AnthroComputation.INPUT_MAXMUAC, false))
                             {
                                 if (fieldValue != null) record.MUAC = Core.AnthroComputation.SymetricCrop((decimal)fieldValue, 2);
                             }
@@ -1608,7 +1608,7 @@ namespace VelleRa.BLL.Core
 
                         case Field.TSF:
 
-                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, new decimal(1.8), new decimal(40), false))
+                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, AnthroComputation.INPUT_MINTSF, AnthroComputation.INPUT_MAXTSF, false))
                             {
                                 if (fieldValue != null) record.TSF = Core.AnthroComputation.SymetricCrop((decimal)fieldValue, 2);
                             }
@@ -1617,7 +1617,7 @@ namespace VelleRa.BLL.Core
 
                         case Field.SSF:
 
-                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, new decimal(1.8), new decimal(40), false))
+                            if (ParseField(out fieldValue, FieldType.UnsignedFloat, (string)row[csvColumn], true, AnthroComputation.INPUT_MINSSF, AnthroComputation.INPUT_MAXSSF, false))
                             {
                                 if (fieldValue != null) record.SSF = Core.AnthroComputation.SymetricCrop((decimal)fieldValue, 2);
                             }
@@ -1712,14 +1712,14 @@ namespace VelleRa.BLL.Core
                 if (skipRecord) continue;
 
                 // make sure recumbent field is set...
-                if (!ageAndIsRecumbSetByPhase)
+                if (!isRecumbentGiven)
                 {
                     // Without a mapped measure type, the default is recumbent under 731 days of
                     // age. When age is unknown, a height under 87 is used instead. A null height
                     // gives false.
                     decimal? ageInDays = record.GetAgeInDays();
-                    if (ageInDays != null) record.IsRecumbent = (ageInDays < 731 && ageInDays != null);
-                    else record.IsRecumbent = (record.Height < 87 && record.Height != null);
+                    if (ageInDays != null) record.IsRecumbent = (ageInDays < AnthroComputation.HEIGHT_MINDAYS && ageInDays != null);
+                    else record.IsRecumbent = (record.Height < AnthroComputation.LENGTH_LIMIT && record.Height != null);
                 }
 
                 // set HasOedema to false for imports that do not contain it so that users can save

@@ -93,8 +93,8 @@ namespace VelleRa.BLL.Tools
                 _xmlDoc.RemoveAll();
                 XmlElement root = _xmlDoc.CreateElement("Log");
                 _xmlDoc.AppendChild(root);
-                XmlElement root2 = _xmlDoc.CreateElement("Entries");
-                root.AppendChild(root2);
+                XmlElement entriesElement = _xmlDoc.CreateElement("Entries");
+                root.AppendChild(entriesElement);
             }
         }
         /// <summary>
