@@ -121,16 +121,14 @@ namespace VelleRa.DAL
         /// </summary>
         public static object ExecuteScalar(string commandText, params XParam[] parameters)
         {
-            object o = new object();
             IDbConnection con = GetNewConnection();
 
             using (IDbCommand com = con.CreateCommand())
             {
                 com.CommandText = commandText;
                 AddParamToCommand(com, parameters);
-                o = com.ExecuteScalar();
+                return com.ExecuteScalar();
             }
-            return o;
         }
 
         /// <summary>
@@ -139,7 +137,6 @@ namespace VelleRa.DAL
         /// </summary>
         public static object ExecuteScalar(IDbTransaction trx, string commandText, params XParam[] parameters)
         {
-            object o = new object();
             IDbConnection con = trx.Connection;
 
             using (IDbCommand com = con.CreateCommand())
@@ -147,9 +144,8 @@ namespace VelleRa.DAL
                 com.Transaction = trx;
                 com.CommandText = commandText;
                 AddParamToCommand(com, parameters);
-                o = com.ExecuteScalar();
+                return com.ExecuteScalar();
             }
-            return o;
         }
 
         /// <summary>
@@ -193,28 +189,28 @@ namespace VelleRa.DAL
             if (parameters != null && parameters.Length > 0)
             {
                 //repeat matching of params until all are replaced
-                int ubnd = parameters.GetUpperBound(0);
+                int index = parameters.GetUpperBound(0);
                 ArrayList usedParamIndexes = new ArrayList(parameters.Length);
                 do
                 {
                     // wait while a longer parameter name that starts with this one is still in the text
-                    if (Array.Exists(parameters, p => p.Name.Length > parameters[ubnd].Name.Length && p.Name.StartsWith(parameters[ubnd].Name) && com.CommandText.Contains(p.Name))
-                        || usedParamIndexes.Contains(ubnd))
+                    if (Array.Exists(parameters, p => p.Name.Length > parameters[index].Name.Length && p.Name.StartsWith(parameters[index].Name) && com.CommandText.Contains(p.Name))
+                        || usedParamIndexes.Contains(index))
                     {
-                        if (ubnd == parameters.GetLowerBound(0))
-                            ubnd = parameters.GetUpperBound(0);
+                        if (index == parameters.GetLowerBound(0))
+                            index = parameters.GetUpperBound(0);
                         else
-                            ubnd--;
+                            index--;
                         continue;
                     }
 
-                    com.CommandText = com.CommandText.Replace(parameters[ubnd].Name, parameters[ubnd].ValueToDBString());
-                    usedParamIndexes.Add(ubnd);
+                    com.CommandText = com.CommandText.Replace(parameters[index].Name, parameters[index].ValueToDBString());
+                    usedParamIndexes.Add(index);
 
-                    if (ubnd == parameters.GetLowerBound(0))
-                        ubnd = parameters.GetUpperBound(0);
+                    if (index == parameters.GetLowerBound(0))
+                        index = parameters.GetUpperBound(0);
                     else
-                        ubnd--;
+                        index--;
                 } while (usedParamIndexes.Count < parameters.Length);
             }
         }

@@ -51,8 +51,8 @@ where ChildID = @ChildID";
         /// <param name="childID">The child's ID.</param>
         public static DataTable Get(int childID)
         {
-            XParam[] paramters = { new XParamInt("@ChildID", childID) };
-            return DBHelper.ExecuteDataset(_GET, paramters).Tables[0];
+            XParam[] parameters = { new XParamInt("@ChildID", childID) };
+            return DBHelper.ExecuteDataset(_GET, parameters).Tables[0];
         }
 
         /// <summary>
@@ -61,8 +61,8 @@ where ChildID = @ChildID";
         /// <param name="inArchive">Flag indicating whether the list should include only archived (true) or active records (false).</param>
         public static DataTable GetList(bool inArchive)
         {
-            XParam[] paramters = { new XParamBool("@IsArchived", inArchive) };
-            return DBHelper.ExecuteDataset(_GETLIST, paramters).Tables[0];
+            XParam[] parameters = { new XParamBool("@IsArchived", inArchive) };
+            return DBHelper.ExecuteDataset(_GETLIST, parameters).Tables[0];
         }
 
         /// <summary>
@@ -141,7 +141,7 @@ where ChildID = @ChildID";
             bool dateOfBirthIsApprox, bool sex, int? motherID, int? fatherID, int? addressID, string notes, DateTime? followUpDate, 
             int? followUpInterval, string followUpRefTo, bool isArchived, string createdBy, DateTime lastUpdatedAt)
         {
-            XParam[] paramters = 
+            XParam[] parameters = 
             {
                 new XParamInt("@DisplayID", displayID, true),
                 new XParamString("@FirstName", firstName, true),
@@ -161,7 +161,7 @@ where ChildID = @ChildID";
                 new XParamDateTime("@LastUpdatedAt", lastUpdatedAt)
             };
 
-            DBHelper.ExecuteNonQuery(trx, _ADD, paramters);
+            DBHelper.ExecuteNonQuery(trx, _ADD, parameters);
             return DBHelper.GetDBIdentity(trx);
         }
 
@@ -172,7 +172,7 @@ where ChildID = @ChildID";
             bool dateOfBirthIsApprox, bool sex, int? motherID, int? fatherID, int? addressID, string notes, DateTime? followUpDate, 
             int? followUpInterval, string followUpRefTo, bool isArchived, string lastUpdatedBy, DateTime lastUpdatedAt)
         {
-            XParam[] paramters = 
+            XParam[] parameters = 
             {
                 new XParamInt("@ChildID", childID),
                 new XParamInt("@DisplayID", displayID, true),
@@ -193,16 +193,16 @@ where ChildID = @ChildID";
                 new XParamDateTime("@LastUpdatedAt", lastUpdatedAt)
             };
 
-            DBHelper.ExecuteNonQuery(trx, _UPDATE, paramters);
+            DBHelper.ExecuteNonQuery(trx, _UPDATE, parameters);
         }
 
         public static void Delete(IDbTransaction trx, int childID)
         {
-            XParam[] paramters = { new XParamInt("@ChildID", childID)};
+            XParam[] parameters = { new XParamInt("@ChildID", childID)};
 
             //delete child's visits first
-            DBHelper.ExecuteNonQuery(trx, _DELETECHILDVISITS, paramters);
-            DBHelper.ExecuteNonQuery(trx, _DELETE, paramters);
+            DBHelper.ExecuteNonQuery(trx, _DELETECHILDVISITS, parameters);
+            DBHelper.ExecuteNonQuery(trx, _DELETE, parameters);
         }
     }
 }

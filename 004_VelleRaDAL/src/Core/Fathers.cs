@@ -91,7 +91,7 @@ where not exists (select Children.FatherID from Children where Children.FatherID
 			decimal? height,
 			decimal? weight,
 			DateTime? dateOfBirth,
-			bool dateOfBIrthIsApprox,
+			bool dateOfBirthIsApprox,
 			string notes,
 			string createdBy,
 			DateTime lastUpdatedAt)
@@ -103,7 +103,7 @@ where not exists (select Children.FatherID from Children where Children.FatherID
 					new XParamDecimal("@Height", height, true),
 					new XParamDecimal("@Weight", weight, true),
 					new XParamDateTime("@DateOfBirth", dateOfBirth, true),
-					new XParamBool("@DateOfBirthIsApprox", dateOfBIrthIsApprox),
+					new XParamBool("@DateOfBirthIsApprox", dateOfBirthIsApprox),
 					new XParamString("@Notes", notes, true),
 					new XParamString("@CreatedBy", createdBy),
 					new XParamDateTime("@LastUpdatedAt", lastUpdatedAt)

@@ -61,8 +61,7 @@ where not exists (select Children.MotherID from Children where Children.MotherID
 
 		public static DataTable Get(int motherId)
 		{
-			XParamInt parmId = new XParamInt("@MotherID", motherId);
-			return DBHelper.ExecuteDataset(_GET, parmId).Tables[0];
+			return DBHelper.ExecuteDataset(_GET, new XParamInt("@MotherID", motherId)).Tables[0];
 		}
 
 		public static int CountSearchResults(string searchText)
@@ -92,7 +91,7 @@ where not exists (select Children.MotherID from Children where Children.MotherID
 			decimal? height,
 			decimal? weight,
 			DateTime? dateOfBirth,
-			bool dateOfBIrthIsApprox,
+			bool dateOfBirthIsApprox,
 			string notes,
 			string createdBy,
 			DateTime lastUpdatedAt)
@@ -104,7 +103,7 @@ where not exists (select Children.MotherID from Children where Children.MotherID
 					new XParamDecimal("@Height", height, true),
 					new XParamDecimal("@Weight", weight, true),
 					new XParamDateTime("@DateOfBirth", dateOfBirth, true),
-					new XParamBool("@DateOfBirthIsApprox", dateOfBIrthIsApprox),
+					new XParamBool("@DateOfBirthIsApprox", dateOfBirthIsApprox),
 					new XParamString("@Notes", notes, true),
 					new XParamString("@CreatedBy", createdBy),
 					new XParamDateTime("@LastUpdatedAt", lastUpdatedAt)

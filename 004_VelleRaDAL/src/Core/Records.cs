@@ -36,7 +36,7 @@ namespace VelleRa.DAL.Core
                             + " values (@SurveyID, @Date, @Cluster, @Team, @DisplayID, @Household, @WeightingFactor, @FirstName, @LastName, @DateOfBirth, @DateOfBirthIsApprox, @Age, @Sex, @Weight, @Height, @IsRecumbent, @HasOedema, @HC, @MUAC, @TSF, @SSF, @MM1, @MM1IsReported, @MM2, @MM2IsReported, @MM3, @MM3IsReported, @MM4, @MM4IsReported, @MM5, @MM5IsReported, @MM6, @MM6IsReported, @Notes, @AdditionalData, @CreatedBy, @LastUpdatedAt, @District, @Province, @State, @Country, @SALBLevel1, @SALBLevel2)";
         /// <summary>
         /// SurveyID and CreatedBy are not in the set list, so an update can never move a record to
-        /// another survey or change melvadex created it.
+        /// another survey or change its creator.
         /// </summary>
         private
             const string _UPDATE = " update Records"

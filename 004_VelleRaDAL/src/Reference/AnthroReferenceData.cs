@@ -24,7 +24,7 @@ namespace VelleRa.DAL.Reference
         #region MELVADEX calculations
 
         /// <summary>
-        /// Gets the reference values (L, M, S) for a given length or height dependent anthropometric indicator (wec, whz) 
+        /// Gets the reference values (L, M, S) for a given length or height dependent anthropometric indicator (wfl, whz) 
         /// from the database, indicated by the length/height indicator type, the sex and the length/height of the child.
         /// </summary>
         /// <param name="indicatorType">Type of the indicator to get reference values for.</param>
@@ -38,7 +38,7 @@ namespace VelleRa.DAL.Reference
             string lengthOrHeightColumnName;
             switch (indicatorType)
             {
-                case 0: //wec
+                case 0: //wfl
                     tableName = _REFTABLE_WEIGHT4LENGTH;
                     lengthOrHeightColumnName = "Length";
                     break;
@@ -91,7 +91,7 @@ namespace VelleRa.DAL.Reference
                 DataTable refVals = DBHelper.ExecuteDataset(query, parameters).Tables[0];
                 try
                 {
-                    DataRow rowVals2Int;
+                    DataRow interpolatedRow;
                     DataRow rowValsLow;
                     DataRow rowValsHigh;
                     if (Convert.ToDecimal(refVals.Rows[0][lengthOrHeightColumnName]) == heightLow)
@@ -105,19 +105,19 @@ namespace VelleRa.DAL.Reference
                         rowValsHigh = refVals.Rows[0];
                     }
                     //create new row to hold the results
-                    rowVals2Int = refVals.NewRow();
+                    interpolatedRow = refVals.NewRow();
                     for (int pos = 0; pos <= 3; pos++)
                     {
                         decimal lowVal = Convert.ToDecimal(rowValsLow[pos]);
                         decimal highVal = Convert.ToDecimal(rowValsHigh[pos]);
                         
                         //interpolate
-                        rowVals2Int[pos] = GetInterpolatedValue(lowVal, highVal, interpolationFactor);
+                        interpolatedRow[pos] = GetInterpolatedValue(lowVal, highVal, interpolationFactor);
                     }
 
                     //set the newly created row as the first row of the reference data table
                     refVals.Rows.Clear();
-                    refVals.Rows.Add(rowVals2Int);
+                    refVals.Rows.Add(interpolatedRow);
                     refVals.AcceptChanges();
 
                     return refVals;
@@ -255,8 +255,7 @@ namespace VelleRa.DAL.Reference
             {
                 new XParamBool("@sex", sex)
             };
-            System.Data.DataSet dsResults = DBHelper.ExecuteDataset(query, parameters);
-            return dsResults.Tables[0];
+            return DBHelper.ExecuteDataset(query, parameters).Tables[0];
         }
 
 
@@ -306,8 +305,7 @@ namespace VelleRa.DAL.Reference
             }
 
             string query = string.Format("select Sex, {0}, L, M, S from {1}", xCoordCol, tableName);
-            System.Data.DataSet dsResults = DBHelper.ExecuteDataset(query, null);
-            return dsResults.Tables[0];
+            return DBHelper.ExecuteDataset(query, null).Tables[0];
         }
 
         public static decimal GetInterpolatedValue(decimal lowValue, decimal highValue, decimal factor)
@@ -324,9 +322,9 @@ namespace VelleRa.DAL.Reference
         /// <param name="precision">The precision to round to.</param>
         private static decimal Round(decimal value, int precision)
         {
-            return (decimal)(Math.Sign(value)*
+            return Math.Sign(value)*
                 (System.Math.Abs(decimal.Floor(value * (decimal)Math.Pow(10, precision) + (decimal).5)) 
-                    / (decimal)System.Math.Pow(10, precision)));
+                    / (decimal)System.Math.Pow(10, precision));
         }
 
         #endregion
