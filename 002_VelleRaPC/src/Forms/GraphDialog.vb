@@ -661,7 +661,7 @@ Namespace Forms
         ''' </summary>
         ''' <returns>The number of measures available for drawing.</returns>
         Private Function DrawMeasures(ByRef outOfRange As Boolean) As Integer
-            Dim validAgeList As New List(Of Double)
+            Dim validXList As New List(Of Double)
             Dim validPointList As New List(Of Double)
 
             outOfRange = False
@@ -681,22 +681,22 @@ Namespace Forms
                     Continue For
                 End If
 
-                Dim age As Double
+                Dim xValue As Double
                 Dim yy As Double
 
                 Select Case _currentIndicator
                     Case GraphIndicator.Weight4Height
-                        ' Here age holds the x value in cm, not an age. Under Melvadex a length
+                        ' Here xValue holds the height in cm. Under Melvadex a length
                         ' reading is moved onto the height scale by subtracting 0.7 cm, so a
                         ' length of 80.0 plots at 79.3.
                         If result.IsLength AndAlso _currentStandards = AnthroMode.Melvadex Then
                             ' The length is converted to a height.
-                            age = CDbl(result.LengthOrHeightAdjusted - 0.7D)
+                            xValue = CDbl(result.LengthOrHeightAdjusted - 0.7D)
                         Else
-                            age = CDbl(result.LengthOrHeightAdjusted)
+                            xValue = CDbl(result.LengthOrHeightAdjusted)
                         End If
                         ' This range is applied whatever the standards are.
-                        If age < 65 OrElse age > 120 Then
+                        If xValue < 65 OrElse xValue > 120 Then
                             'Out of range case.
                             outOfRange = True
                             Continue For
@@ -707,12 +707,12 @@ Namespace Forms
                         ' 80.7 under Melvadex.
                         If (Not result.IsLength) AndAlso _currentStandards = AnthroMode.Melvadex Then
                             ' The height is converted to a length.
-                            age = CDbl(result.LengthOrHeightAdjusted + 0.7D)
+                            xValue = CDbl(result.LengthOrHeightAdjusted + 0.7D)
                         Else
-                            age = CDbl(result.LengthOrHeightAdjusted)
+                            xValue = CDbl(result.LengthOrHeightAdjusted)
                         End If
                         If _currentStandards = AnthroMode.Melvadex Then
-                            If age < 45 OrElse age > 110 Then
+                            If xValue < 45 OrElse xValue > 110 Then
                                 'Out of range case.
                                 outOfRange = True
                                 Continue For
@@ -721,8 +721,8 @@ Namespace Forms
                         ' The NCHS limits depend on sex. When the standards are Nothing, neither
                         ' range check here applies.
                         If _currentStandards = AnthroMode.NCHS _
-                            AndAlso ((result.Sex = Gender.Boy AndAlso (age < 49 OrElse age > 145)) _
-                                OrElse (result.Sex = Gender.Girl AndAlso (age < 49 OrElse age > 137))) Then
+                            AndAlso ((result.Sex = Gender.Boy AndAlso (xValue < 49 OrElse xValue > 145)) _
+                                OrElse (result.Sex = Gender.Girl AndAlso (xValue < 49 OrElse xValue > 137))) Then
                             'Out of range case.
                             outOfRange = True
                             Continue For
@@ -730,8 +730,8 @@ Namespace Forms
 
                     Case Else
                         ' computed exactly for proper placement on the graph
-                        age = CDbl(result.AgeInDays / 30.4375D)
-                        If age < 0 OrElse age > 1856 Then
+                        xValue = CDbl(result.AgeInDays / 30.4375D)
+                        If xValue < 0 OrElse xValue > 1856 Then
                             'Out of range case.
                             outOfRange = True
                             Continue For
@@ -763,11 +763,11 @@ Namespace Forms
                 ' Points keep the order of _anthroResults, which is chronological for a track. The
                 ' connecting line therefore follows time order, even when x is length and not
                 ' monotonic.
-                validAgeList.Add(age)
+                validXList.Add(xValue)
                 validPointList.Add(yy)
 
                 ' Draw this point...
-                Dim vertLine As New NPlot.VerticalLine(age)
+                Dim vertLine As New NPlot.VerticalLine(xValue)
                 ' Only the current result gets a legend entry. Its label is the tooltip text, so
                 ' the legend shows its age and score.
                 If index = _currentResultIndex Then
@@ -806,14 +806,14 @@ Namespace Forms
 
             ' Draw the lines connecting the dots.
             Dim pointPlot As New PointPlot(New Marker(Marker.MarkerType.Circle, 8, Color.Navy))
-            pointPlot.AbscissaData = validAgeList.ToArray()
+            pointPlot.AbscissaData = validXList.ToArray()
             pointPlot.OrdinateData = validPointList.ToArray()
             pointPlot.ShowInLegend = False
             gSurface.Add(pointPlot)
 
             ' The connecting line needs at least two points and the multiple-points mode. The
             ' point plot above is added even when the lists are empty.
-            If _showMultiplePoints AndAlso validAgeList.Count > 1 Then
+            If _showMultiplePoints AndAlso validXList.Count > 1 Then
                 Dim linesPlot As New LinePlot()
                 linesPlot.Color = Color.FromArgb(160, Color.Navy)
                 linesPlot.Pen.Width = 2
@@ -826,7 +826,7 @@ Namespace Forms
             ' The milestone colour legend is only meaningful in milestone mode.
             pnlLabel.Visible = False
 
-            Return validAgeList.Count
+            Return validXList.Count
         End Function
 
         Private Sub DrawMilestones()

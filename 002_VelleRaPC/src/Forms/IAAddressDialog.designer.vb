@@ -1,4 +1,3 @@
-Imports WAI = VelleRa.BLL.Core.Address
 
 Namespace Forms
 Partial Class IAAddressDialog

@@ -1,6 +1,5 @@
 Imports VelleRa.PC.Resources
 Imports VelleRa.BLL.Tools
-Imports WAI = VelleRa.BLL.Core.Address
 
 Namespace Forms
 Partial Public Class IAAddressDialog

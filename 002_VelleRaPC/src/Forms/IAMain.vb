@@ -341,7 +341,7 @@ Namespace Forms
       If openFileDialog.ShowDialog() = DialogResult.OK Then
         Using waitNotice As New WaitNotice(Me, Texts._Msg_ImportChildren)
           Dim childrenList As BaseDataList(Of Child)
-          Dim parentError() As ImportFieldError = Nothing
+          Dim importWarnings() As ImportFieldError = Nothing
           ' Nothing assigned to a Boolean gives False.
           Dim defaultUsed As Boolean = Nothing
           ' Only a .dat extension, in any letter case, goes to the PhaseIDAT importer. Every other
@@ -350,7 +350,7 @@ Namespace Forms
             ' PhaseIDAT file
             ' Import file
             Try
-              childrenList = Core.Child.ImportChildrenFromPhaseIDAT(Me.openFileDialog.FileName, parentError, defaultUsed)
+              childrenList = Core.Child.ImportChildrenFromPhaseIDAT(Me.openFileDialog.FileName, importWarnings, defaultUsed)
             Catch ex As ImportException
               Utils.DisplayImportError(Me.openFileDialog.FileName, ex)
               ' Exit Sub inside the Using block still disposes the wait notice.
@@ -358,8 +358,8 @@ Namespace Forms
             End Try
             ' Row errors take precedence. The default-value warning is shown only when there are
             ' no row errors.
-            If (Not parentError Is Nothing) AndAlso (parentError.Length <> 0) Then
-              Utils.DisplayImportWarningRows(Me.openFileDialog.FileName, parentError)
+            If (Not importWarnings Is Nothing) AndAlso (importWarnings.Length <> 0) Then
+              Utils.DisplayImportWarningRows(Me.openFileDialog.FileName, importWarnings)
             ElseIf defaultUsed Then
               Utils.DisplayImportWarningFields(Me.openFileDialog.FileName)
             End If
@@ -752,11 +752,11 @@ Namespace Forms
 
     Private Sub btnAddressEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
       If Me.cmbAddress.Items.Count > 0 AndAlso TypeOf Me.cmbAddress.SelectedItem Is Core.Address Then
-        Dim editParentDialog As New IAAddressDialog(DirectCast(Me.cmbAddress.SelectedItem, Core.Address))
-        If editParentDialog.ShowDialog = DialogResult.OK Then
+        Dim editAddressDialog As New IAAddressDialog(DirectCast(Me.cmbAddress.SelectedItem, Core.Address))
+        If editAddressDialog.ShowDialog = DialogResult.OK Then
           _csAddress.Reset()
           Dim addresses As New BaseDataList(Of Core.Address)
-          addresses.Add(CType(editParentDialog.CurrentAddress, Core.Address))
+          addresses.Add(CType(editAddressDialog.CurrentAddress, Core.Address))
           Me.cmbAddress.DataSource = addresses
         End If
       End If

@@ -310,7 +310,7 @@ Namespace Forms
             LoadSurveyList(False)
         End Sub
 
-        Private Sub cblSurveys_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub clbSurveys_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
             RefreshUI()
         End Sub
 

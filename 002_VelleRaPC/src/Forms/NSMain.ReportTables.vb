@@ -29,10 +29,10 @@ Partial Public Class NSMain
 
 
     Private Function GetMELVADEXReport(ByVal sex As Gender, ByVal byCluster As Boolean) As String
-        Dim prevsBySexSummary As New List(Of List(Of AnalysisResult))
+        Dim prevsByIndicator As New List(Of List(Of AnalysisResult))
         Dim inds As Integer() = Nothing
         ' The order of these values decides which block of columns each indicator fills. The first
-        ' fills the W4A columns, the second H4A and the third W4H. Only in NSThreshold mode does a
+        ' fills the W4A columns, the second H4A and the third W4H. Only under the MELVADEX standards does a
         ' fourth fill BMI4A, and the rows below read element 3 only in that mode.
         If AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
             inds = New Integer() {1, 2, 0, 3}
@@ -43,29 +43,29 @@ Partial Public Class NSMain
             ' The integer goes through its enum name to become an Indicator. If a value is not
             ' defined in Indicator, GetName returns Nothing and Enum.Parse throws.
             Dim ind As Indicator = CType([Enum].Parse(GetType(Indicator), [Enum].GetName(GetType(Indicator), x)), Indicator)
-            Dim prevsValueSummaryByCluster As List(Of AnalysisResult) = New List(Of AnalysisResult)
+            Dim indicatorPrevs As List(Of AnalysisResult) = New List(Of AnalysisResult)
             If byCluster Then
                 ' In every branch, element 0 of each list is the total and elements 1 onward are
                 ' the groups. The row loop below reads index i from all indicator lists at once,
                 ' so every list must have the same length. By cluster, sex is ignored and the
                 ' total uses both sexes.
-                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, Gender.Undefined, True).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, True, False))
-                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByCluster(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase))
+                indicatorPrevs.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, Gender.Undefined, True).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, True, False))
+                indicatorPrevs.AddRange(AnthroAnalysis.GetPrevalencesValuesByCluster(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase))
             ElseIf sex <> Gender.Undefined Then
-                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, sex, False).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
-                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroupsAndSex(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, sex, False))
+                indicatorPrevs.Add(AnthroAnalysis.ComputePrevalences(AnthroAnalysis.GetFilteredRecords(_currentSurvey, sex, False).ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
+                indicatorPrevs.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroupsAndSex(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, sex, False))
             Else
-                prevsValueSummaryByCluster.Add(AnthroAnalysis.ComputePrevalences(_currentSurvey.Records.ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
-                prevsValueSummaryByCluster.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroups(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, False))
+                indicatorPrevs.Add(AnthroAnalysis.ComputePrevalences(_currentSurvey.Records.ToArray(), True, ind, _currentSurvey.Options, NSAnalysisType.MELVADEXGlobalDatabase, False, False))
+                indicatorPrevs.AddRange(AnthroAnalysis.GetPrevalencesValuesByAgeGroups(_currentSurvey.Options, _currentSurvey.Records.ToArray(), ind, NSAnalysisType.MELVADEXGlobalDatabase, False))
             End If
             ' An indicator without measured children has no prevalence, mean or SD: Decimal.MinValue, which
             ' the written report leaves blank, rather than the -1 and 0 of the result.
-            For i As Integer = 0 To prevsValueSummaryByCluster.Count - 1
-                Dim r As AnalysisResult = prevsValueSummaryByCluster(i)
+            For i As Integer = 0 To indicatorPrevs.Count - 1
+                Dim r As AnalysisResult = indicatorPrevs(i)
                 If r.PopCount = 0 Then r.SD3Neg = Decimal.MinValue : r.SD2Neg = Decimal.MinValue : r.SD1 = Decimal.MinValue : r.SD2 = Decimal.MinValue : r.SD3 = Decimal.MinValue : r.PopMean = Decimal.MinValue : r.PopSD = Decimal.MinValue
-                prevsValueSummaryByCluster(i) = r
+                indicatorPrevs(i) = r
             Next
-            prevsBySexSummary.Add(prevsValueSummaryByCluster)
+            prevsByIndicator.Add(indicatorPrevs)
         Next
 
         Dim retSb As New StringBuilder()
@@ -88,7 +88,7 @@ Partial Public Class NSMain
             rowText = Texts._Reports_Total
             ' By cluster with no cluster results, only the two header lines are returned and no
             ' total row is written.
-            If prevsBySexSummary(0).Count < 2 Then
+            If prevsByIndicator(0).Count < 2 Then
                 Return retSb.ToString()
             End If
         Else
@@ -97,7 +97,7 @@ Partial Public Class NSMain
             rowText = String.Format("{0} ({1}-{2})", Texts._Reports_Total, _currentSurvey.Options.AgeGroups(0), _currentSurvey.Options.AgeGroups(_currentSurvey.Options.AgeGroups.Length - 1))
         End If
         ' N counts oedema cases along with measured children, here and in every row below.
-        pCount = prevsBySexSummary(0)(0).PopCount + prevsBySexSummary(0)(0).PopOedemaCount
+        pCount = prevsByIndicator(0)(0).PopCount + prevsByIndicator(0)(0).PopOedemaCount
         ' When the total is zero, a row with N = 0 and blank cells is still written. It still
         ' passes all 24 arguments the line format needs.
         If Round2(pCount) = 0 Then
@@ -130,49 +130,49 @@ Partial Public Class NSMain
             retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                         rowText, _
                         AnthroComputation.Round(pCount, 0), _
-                        prevsBySexSummary(0)(0).SD3Neg, _
-                        prevsBySexSummary(0)(0).SD2Neg, _
-                        Round2(prevsBySexSummary(0)(0).PopMean), _
-                        Round2(prevsBySexSummary(0)(0).PopSD), _
-                            prevsBySexSummary(1)(0).SD3Neg, _
-                        prevsBySexSummary(1)(0).SD2Neg, _
-                        Round2(prevsBySexSummary(1)(0).PopMean), _
-                        Round2(prevsBySexSummary(1)(0).PopSD), _
-                        prevsBySexSummary(2)(0).SD3Neg, _
-                        prevsBySexSummary(2)(0).SD2Neg, _
-                        prevsBySexSummary(2)(0).SD1, _
-                        prevsBySexSummary(2)(0).SD2, _
-                        prevsBySexSummary(2)(0).SD3, _
-                        Round2(prevsBySexSummary(2)(0).PopMean), _
-                        Round2(prevsBySexSummary(2)(0).PopSD), _
-                        prevsBySexSummary(3)(0).SD3Neg, _
-                        prevsBySexSummary(3)(0).SD2Neg, _
-                        prevsBySexSummary(3)(0).SD1, _
-                        prevsBySexSummary(3)(0).SD2, _
-                        prevsBySexSummary(3)(0).SD3, _
-                        Round2(prevsBySexSummary(3)(0).PopMean), _
-                        Round2(prevsBySexSummary(3)(0).PopSD))
+                        prevsByIndicator(0)(0).SD3Neg, _
+                        prevsByIndicator(0)(0).SD2Neg, _
+                        Round2(prevsByIndicator(0)(0).PopMean), _
+                        Round2(prevsByIndicator(0)(0).PopSD), _
+                            prevsByIndicator(1)(0).SD3Neg, _
+                        prevsByIndicator(1)(0).SD2Neg, _
+                        Round2(prevsByIndicator(1)(0).PopMean), _
+                        Round2(prevsByIndicator(1)(0).PopSD), _
+                        prevsByIndicator(2)(0).SD3Neg, _
+                        prevsByIndicator(2)(0).SD2Neg, _
+                        prevsByIndicator(2)(0).SD1, _
+                        prevsByIndicator(2)(0).SD2, _
+                        prevsByIndicator(2)(0).SD3, _
+                        Round2(prevsByIndicator(2)(0).PopMean), _
+                        Round2(prevsByIndicator(2)(0).PopSD), _
+                        prevsByIndicator(3)(0).SD3Neg, _
+                        prevsByIndicator(3)(0).SD2Neg, _
+                        prevsByIndicator(3)(0).SD1, _
+                        prevsByIndicator(3)(0).SD2, _
+                        prevsByIndicator(3)(0).SD3, _
+                        Round2(prevsByIndicator(3)(0).PopMean), _
+                        Round2(prevsByIndicator(3)(0).PopSD))
         Else
-            ' Outside NSThreshold mode there is no fourth indicator list, so the seven BMI4A cells
+            ' When not under the MELVADEX standards there is no fourth indicator list, so the seven BMI4A cells
             ' are left empty to keep the column count at 24.
             retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                          rowText, _
                                  AnthroComputation.Round(pCount, 0), _
-                         prevsBySexSummary(0)(0).SD3Neg, _
-                         prevsBySexSummary(0)(0).SD2Neg, _
-                         Round2(prevsBySexSummary(0)(0).PopMean), _
-                         Round2(prevsBySexSummary(0)(0).PopSD), _
-                             prevsBySexSummary(1)(0).SD3Neg, _
-                         prevsBySexSummary(1)(0).SD2Neg, _
-                         Round2(prevsBySexSummary(1)(0).PopMean), _
-                         Round2(prevsBySexSummary(1)(0).PopSD), _
-                         prevsBySexSummary(2)(0).SD3Neg, _
-                         prevsBySexSummary(2)(0).SD2Neg, _
-                         prevsBySexSummary(2)(0).SD1, _
-                         prevsBySexSummary(2)(0).SD2, _
-                         prevsBySexSummary(2)(0).SD3, _
-                         Round2(prevsBySexSummary(2)(0).PopMean), _
-                         Round2(prevsBySexSummary(2)(0).PopSD), _
+                         prevsByIndicator(0)(0).SD3Neg, _
+                         prevsByIndicator(0)(0).SD2Neg, _
+                         Round2(prevsByIndicator(0)(0).PopMean), _
+                         Round2(prevsByIndicator(0)(0).PopSD), _
+                             prevsByIndicator(1)(0).SD3Neg, _
+                         prevsByIndicator(1)(0).SD2Neg, _
+                         Round2(prevsByIndicator(1)(0).PopMean), _
+                         Round2(prevsByIndicator(1)(0).PopSD), _
+                         prevsByIndicator(2)(0).SD3Neg, _
+                         prevsByIndicator(2)(0).SD2Neg, _
+                         prevsByIndicator(2)(0).SD1, _
+                         prevsByIndicator(2)(0).SD2, _
+                         prevsByIndicator(2)(0).SD3, _
+                         Round2(prevsByIndicator(2)(0).PopMean), _
+                         Round2(prevsByIndicator(2)(0).PopSD), _
                          String.Empty, _
                          String.Empty, _
                          String.Empty, _
@@ -184,7 +184,7 @@ Partial Public Class NSMain
         End If
 
         ' The loop starts at 1 because element 0 was written as the total row.
-        For i As Integer = 1 To prevsBySexSummary(0).Count - 1
+        For i As Integer = 1 To prevsByIndicator(0).Count - 1
 
             If byCluster Then
                 ' Cluster numbers are offset by one from the list, since list element 0 is the
@@ -198,7 +198,7 @@ Partial Public Class NSMain
                                         _currentSurvey.Options.AgeGroups(i - 1), _
                                         If(i = _currentSurvey.Options.AgeGroups.Length - 1, _currentSurvey.Options.AgeGroups(i), _currentSurvey.Options.AgeGroups(i) - 1))
             End If
-            If prevsBySexSummary(0)(i).PopCount + prevsBySexSummary(0)(i).PopOedemaCount = 0 Then
+            If prevsByIndicator(0)(i).PopCount + prevsByIndicator(0)(i).PopOedemaCount = 0 Then
                 retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                                   rowText, _
                                   0, _
@@ -227,48 +227,48 @@ Partial Public Class NSMain
             ElseIf AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX Then
                 retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                    rowText, _
-                                 AnthroComputation.Round(prevsBySexSummary(0)(i).PopCount + prevsBySexSummary(0)(i).PopOedemaCount, 0), _
-                   prevsBySexSummary(0)(i).SD3Neg, _
-                   prevsBySexSummary(0)(i).SD2Neg, _
-                   Round2(prevsBySexSummary(0)(i).PopMean), _
-                   Round2(prevsBySexSummary(0)(i).PopSD), _
-                   prevsBySexSummary(1)(i).SD3Neg, _
-                   prevsBySexSummary(1)(i).SD2Neg, _
-                   Round2(prevsBySexSummary(1)(i).PopMean), _
-                   Round2(prevsBySexSummary(1)(i).PopSD), _
-                   prevsBySexSummary(2)(i).SD3Neg, _
-                   prevsBySexSummary(2)(i).SD2Neg, _
-                   prevsBySexSummary(2)(i).SD1, _
-                   prevsBySexSummary(2)(i).SD2, _
-                   prevsBySexSummary(2)(i).SD3, _
-                   Round2(prevsBySexSummary(2)(i).PopMean), _
-                   Round2(prevsBySexSummary(2)(i).PopSD), _
-                   prevsBySexSummary(3)(i).SD3Neg, _
-                   prevsBySexSummary(3)(i).SD2Neg, _
-                   prevsBySexSummary(3)(i).SD1, _
-                   prevsBySexSummary(3)(i).SD2, _
-                   prevsBySexSummary(3)(i).SD3, _
-                   Round2(prevsBySexSummary(3)(i).PopMean), _
-                   Round2(prevsBySexSummary(3)(i).PopSD))
+                                 AnthroComputation.Round(prevsByIndicator(0)(i).PopCount + prevsByIndicator(0)(i).PopOedemaCount, 0), _
+                   prevsByIndicator(0)(i).SD3Neg, _
+                   prevsByIndicator(0)(i).SD2Neg, _
+                   Round2(prevsByIndicator(0)(i).PopMean), _
+                   Round2(prevsByIndicator(0)(i).PopSD), _
+                   prevsByIndicator(1)(i).SD3Neg, _
+                   prevsByIndicator(1)(i).SD2Neg, _
+                   Round2(prevsByIndicator(1)(i).PopMean), _
+                   Round2(prevsByIndicator(1)(i).PopSD), _
+                   prevsByIndicator(2)(i).SD3Neg, _
+                   prevsByIndicator(2)(i).SD2Neg, _
+                   prevsByIndicator(2)(i).SD1, _
+                   prevsByIndicator(2)(i).SD2, _
+                   prevsByIndicator(2)(i).SD3, _
+                   Round2(prevsByIndicator(2)(i).PopMean), _
+                   Round2(prevsByIndicator(2)(i).PopSD), _
+                   prevsByIndicator(3)(i).SD3Neg, _
+                   prevsByIndicator(3)(i).SD2Neg, _
+                   prevsByIndicator(3)(i).SD1, _
+                   prevsByIndicator(3)(i).SD2, _
+                   prevsByIndicator(3)(i).SD3, _
+                   Round2(prevsByIndicator(3)(i).PopMean), _
+                   Round2(prevsByIndicator(3)(i).PopSD))
             Else
                 retSb.AppendFormat(_WHOREPORT_BLOCKLINE, _
                    rowText, _
-                    AnthroComputation.Round(prevsBySexSummary(0)(i).PopCount + prevsBySexSummary(0)(i).PopOedemaCount, 0), _
-                   prevsBySexSummary(0)(i).SD3Neg, _
-                   prevsBySexSummary(0)(i).SD2Neg, _
-                   Round2(prevsBySexSummary(0)(i).PopMean), _
-                   Round2(prevsBySexSummary(0)(i).PopSD), _
-                   prevsBySexSummary(1)(i).SD3Neg, _
-                   prevsBySexSummary(1)(i).SD2Neg, _
-                   Round2(prevsBySexSummary(1)(i).PopMean), _
-                   Round2(prevsBySexSummary(1)(i).PopSD), _
-                   prevsBySexSummary(2)(i).SD3Neg, _
-                   prevsBySexSummary(2)(i).SD2Neg, _
-                   prevsBySexSummary(2)(i).SD1, _
-                   prevsBySexSummary(2)(i).SD2, _
-                   prevsBySexSummary(2)(i).SD3, _
-                   Round2(prevsBySexSummary(2)(i).PopMean), _
-                   Round2(prevsBySexSummary(2)(i).PopSD), _
+                    AnthroComputation.Round(prevsByIndicator(0)(i).PopCount + prevsByIndicator(0)(i).PopOedemaCount, 0), _
+                   prevsByIndicator(0)(i).SD3Neg, _
+                   prevsByIndicator(0)(i).SD2Neg, _
+                   Round2(prevsByIndicator(0)(i).PopMean), _
+                   Round2(prevsByIndicator(0)(i).PopSD), _
+                   prevsByIndicator(1)(i).SD3Neg, _
+                   prevsByIndicator(1)(i).SD2Neg, _
+                   Round2(prevsByIndicator(1)(i).PopMean), _
+                   Round2(prevsByIndicator(1)(i).PopSD), _
+                   prevsByIndicator(2)(i).SD3Neg, _
+                   prevsByIndicator(2)(i).SD2Neg, _
+                   prevsByIndicator(2)(i).SD1, _
+                   prevsByIndicator(2)(i).SD2, _
+                   prevsByIndicator(2)(i).SD3, _
+                   Round2(prevsByIndicator(2)(i).PopMean), _
+                   Round2(prevsByIndicator(2)(i).PopSD), _
                    String.Empty, _
                    String.Empty, _
                    String.Empty, _
@@ -434,19 +434,19 @@ Partial Public Class NSMain
         Dim sb As StringBuilder = New StringBuilder
         ' Non-achiever listings gathered per milestone go into this builder. It is appended only
         ' when a composite line is computed.
-        Dim srNuminationors As New StringBuilder
+        Dim nonAchieverListings As New StringBuilder
         sb.AppendLine(Texts._Reports_MMTitle)
         sb.AppendLine()
         sb.AppendLine(Texts._Reports_MMPrevFailure)
         sb.AppendLine()
-        Dim achievers As List(Of Integer) = New List(Of Integer)
-        Dim deniedRecords As List(Of Integer) = New List(Of Integer)
+        Dim nonAchieverRows As List(Of Integer) = New List(Of Integer)
+        Dim assessedRows As List(Of Integer) = New List(Of Integer)
         Dim denominator As Decimal = 0
 
         ' The last title belongs to the composite line. The loop covers only the six milestones,
         ' and index 6 is used after it.
         Dim TitleMM As String() = New String() {Texts.MMDialog_MM1Title, Texts.MMDialog_MM2Title, Texts.MMDialog_MM3Title, Texts.MMDialog_MM4Title, Texts.MMDialog_MM5Title, Texts.MMDialog_MM6Title, Texts._Reports_MMCompFailure}
-        Dim carriesSX As Boolean = False
+        Dim anyMilestoneNA As Boolean = False
         For mm As Integer = 0 To TitleMM.Length - 2
             Dim pd As Decimal() = Nothing
             Dim nonAchievers As Integer() = Nothing
@@ -470,40 +470,40 @@ Partial Public Class NSMain
                 denominator = Math.Max(pts, denominator)
 
                 If nonAchievers.Length > 0 Then
-                    srNuminationors.AppendLine(TitleMM(mm) & ":")
-                    srNuminationors.Append(GetNonAchieversListing(nonAchievers))
+                    nonAchieverListings.AppendLine(TitleMM(mm) & ":")
+                    nonAchieverListings.Append(GetNonAchieversListing(nonAchievers))
                 End If
                 ' Record numbers from every milestone's nonAchievers are merged without
-                ' duplicates, so achievers.Count counts each record once. With {3, 7} and {7, 9}
+                ' duplicates, so nonAchieverRows.Count counts each record once. With {3, 7} and {7, 9}
                 ' the list becomes {3, 7, 9} and the count is 3.
                 For Each j As Integer In nonAchievers
-                    If Not achievers.Contains(j) Then
-                        achievers.Add(j)
+                    If Not nonAchieverRows.Contains(j) Then
+                        nonAchieverRows.Add(j)
                     End If
                 Next
                 ' Records from dnms are merged the same way, once each, before being passed to the
                 ' composite calculation.
                 For Each j As Integer In dnms
-                    If Not deniedRecords.Contains(j) Then
-                        deniedRecords.Add(j)
+                    If Not assessedRows.Contains(j) Then
+                        assessedRows.Add(j)
                     End If
                 Next
             Else
                 sb.AppendLine(String.Format("{0}: " & vbTab & "{1}*", TitleMM(mm), Texts._Value_NA))
-                carriesSX = True
+                anyMilestoneNA = True
             End If
         Next
         ' The composite prevalence and the non-achiever listing appear only if at least one record
         ' failed some milestone. Otherwise only an N/A line is written.
-        If achievers.Count > 0 Then
+        If nonAchieverRows.Count > 0 Then
             sb.AppendLine()
             Dim pj As Decimal() = Nothing
 
-            Dim pct As Decimal = AnthroAnalysis.ComputeMotorMilestonesPrevalences(achievers, deniedRecords, _currentSurvey, pj)
-            sb.AppendFormat("{0} ({1}/{2}):" & vbTab & "{3}%" & vbTab & "({4}%, {5}%)" & vbCrLf, TitleMM(6), achievers.Count, denominator, Round1(pct), Round1(pj(0)), Round1(pj(1)))
+            Dim pct As Decimal = AnthroAnalysis.ComputeMotorMilestonesPrevalences(nonAchieverRows, assessedRows, _currentSurvey, pj)
+            sb.AppendFormat("{0} ({1}/{2}):" & vbTab & "{3}%" & vbTab & "({4}%, {5}%)" & vbCrLf, TitleMM(6), nonAchieverRows.Count, denominator, Round1(pct), Round1(pj(0)), Round1(pj(1)))
 
             ' The footnote is written only when some milestone had no denominator.
-            If carriesSX Then
+            If anyMilestoneNA Then
                 sb.AppendLine()
                 sb.AppendFormat("* {0}" & vbCrLf, Texts._Reports_MMNoteNA)
             End If
@@ -512,12 +512,12 @@ Partial Public Class NSMain
             sb.AppendLine()
             sb.AppendLine(Texts._Reports_MMNonAchievers)
             sb.AppendLine()
-            sb.Append(srNuminationors.ToString())
+            sb.Append(nonAchieverListings.ToString())
 
         Else
             sb.AppendLine()
             sb.AppendLine(String.Format("{0}: " & vbTab & "{1}", TitleMM(6), Texts._Value_NA))
-            If carriesSX Then
+            If anyMilestoneNA Then
                 sb.AppendLine()
                 sb.AppendFormat("* {0}" & vbCrLf, Texts._Reports_MMNoteNA)
             End If

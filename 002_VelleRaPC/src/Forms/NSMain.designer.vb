@@ -201,8 +201,8 @@ Partial Class NSMain
         Me.clbSurveys.FormattingEnabled = True
         Me.clbSurveys.Name = "clbSurveys"
         AddHandler Me.clbSurveys.SelectedIndexChanged, AddressOf Me.clbSurveys_SelectedIndexChanged
-        AddHandler Me.clbSurveys.DoubleClick, AddressOf Me.cblSurveys_DoubleClick
-        AddHandler Me.clbSurveys.Click, AddressOf Me.cblSurveys_DoubleClick
+        AddHandler Me.clbSurveys.DoubleClick, AddressOf Me.clbSurveys_DoubleClick
+        AddHandler Me.clbSurveys.Click, AddressOf Me.clbSurveys_DoubleClick
         '
         'tsChildren
         '

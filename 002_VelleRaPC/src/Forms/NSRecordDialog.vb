@@ -239,34 +239,34 @@ Public Class NSRecordDialog
         Me._addDataVarLinks = Utils.CreateAddDataControls(Me.pnlAdditionalData, Me._currentRecord.AdditionalData)
 
         'Copy fields from last record if any are empty
-        Dim theAdditionalData As Record = Nothing
+        Dim latestRecord As Record = Nothing
         ' Picks the record with the latest LastUpdatedAt. When several share it, the first one
         ' found wins. When editing, this can be the current record itself. With no records,
         ' nothing is copied.
         For Each r As Record In Me._currentSurvey.Records
-            If theAdditionalData Is Nothing OrElse r.LastUpdatedAt > theAdditionalData.LastUpdatedAt Then
-                theAdditionalData = r
+            If latestRecord Is Nothing OrElse r.LastUpdatedAt > latestRecord.LastUpdatedAt Then
+                latestRecord = r
             End If
         Next
 
-        If theAdditionalData IsNot Nothing Then
+        If latestRecord IsNot Nothing Then
             ' Only empty address fields are filled. A SALB code is always copied together with its
             ' name.
-            If Me._currentRecord.District Is Nothing AndAlso theAdditionalData.District IsNot Nothing Then _
-                Me._currentRecord.District = theAdditionalData.District
-            If Me._currentRecord.Province Is Nothing AndAlso theAdditionalData.Province IsNot Nothing Then _
-                Me._currentRecord.Province = theAdditionalData.Province
-            If Me._currentRecord.AddressState Is Nothing AndAlso theAdditionalData.AddressState IsNot Nothing Then _
-                Me._currentRecord.AddressState = theAdditionalData.AddressState
-            If Me._currentRecord.Country Is Nothing AndAlso theAdditionalData.Country IsNot Nothing Then _
-                Me._currentRecord.Country = theAdditionalData.Country
-            If Me._currentRecord.SALBLevel1 Is Nothing AndAlso theAdditionalData.SALBLevel1 IsNot Nothing Then
-                Me._currentRecord.SALBLevel1 = theAdditionalData.SALBLevel1
-                Me._currentRecord.SALBLevel1Name = theAdditionalData.SALBLevel1Name
+            If Me._currentRecord.District Is Nothing AndAlso latestRecord.District IsNot Nothing Then _
+                Me._currentRecord.District = latestRecord.District
+            If Me._currentRecord.Province Is Nothing AndAlso latestRecord.Province IsNot Nothing Then _
+                Me._currentRecord.Province = latestRecord.Province
+            If Me._currentRecord.AddressState Is Nothing AndAlso latestRecord.AddressState IsNot Nothing Then _
+                Me._currentRecord.AddressState = latestRecord.AddressState
+            If Me._currentRecord.Country Is Nothing AndAlso latestRecord.Country IsNot Nothing Then _
+                Me._currentRecord.Country = latestRecord.Country
+            If Me._currentRecord.SALBLevel1 Is Nothing AndAlso latestRecord.SALBLevel1 IsNot Nothing Then
+                Me._currentRecord.SALBLevel1 = latestRecord.SALBLevel1
+                Me._currentRecord.SALBLevel1Name = latestRecord.SALBLevel1Name
             End If
-            If Me._currentRecord.SALBLevel2 Is Nothing AndAlso theAdditionalData.SALBLevel2 IsNot Nothing Then
-                Me._currentRecord.SALBLevel2 = theAdditionalData.SALBLevel2
-                Me._currentRecord.SALBLevel2Name = theAdditionalData.SALBLevel2Name
+            If Me._currentRecord.SALBLevel2 Is Nothing AndAlso latestRecord.SALBLevel2 IsNot Nothing Then
+                Me._currentRecord.SALBLevel2 = latestRecord.SALBLevel2
+                Me._currentRecord.SALBLevel2Name = latestRecord.SALBLevel2Name
             End If
         End If
 
@@ -293,16 +293,16 @@ Public Class NSRecordDialog
             txtCountry.Text = Utils.NullableStringToText(Me._currentRecord.Country)
             Return
         End If
-        Dim aControl As Integer = Program.AppSettings.AddressRefData
+        Dim addressRef As Integer = Program.AppSettings.AddressRefData
         If Me._currentSurvey.Options.AddressRefData <> -1 Then _
-            aControl = Me._currentSurvey.Options.AddressRefData
+            addressRef = Me._currentSurvey.Options.AddressRefData
         ' Both country combos get the text; only the visible one is saved.
         cmbCountry.Text = Utils.NullableStringToText(Me._currentRecord.Country)
         cmbCountrySALB.Text = Utils.NullableStringToText(Me._currentRecord.Country)
         ' SALB mode needs a set order. The level-1 list must be loaded before its SelectedValue is
         ' set, and level 2 must be reloaded for that level-1 choice before its SelectedValue is
         ' set. The stored names are then re-read from what the lists display.
-        If aControl = 1 Then
+        If addressRef = 1 Then
             RefreshSALBLevel1And2()
             If Me._currentRecord.SALBLevel1 IsNot Nothing Then
                 cmbSALBLevel1.SelectedValue = Me._currentRecord.SALBLevel1
@@ -442,11 +442,11 @@ Public Class NSRecordDialog
     End Sub
 
     Private Sub cmbCountry_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim aControl As Integer = Program.AppSettings.AddressRefData
+        Dim addressRef As Integer = Program.AppSettings.AddressRefData
         ' -1 again means the application setting applies.
         If Me._currentSurvey IsNot Nothing AndAlso Me._currentSurvey.Options.AddressRefData <> -1 Then _
-            aControl = Me._currentSurvey.Options.AddressRefData
-        If aControl = 1 Then
+            addressRef = Me._currentSurvey.Options.AddressRefData
+        If addressRef = 1 Then
             RefreshSALBLevel1And2()
         End If
     End Sub
@@ -577,11 +577,11 @@ Public Class NSRecordDialog
         ' In SALB mode this overwrites any country set above. SelectedValue is Nothing when no
         ' item is selected, and so is the stored code.
         If Me._countryStateForSALB Then
-            Dim aControl As Integer = Program.AppSettings.AddressRefData
+            Dim addressRef As Integer = Program.AppSettings.AddressRefData
             If Me._currentSurvey.Options.AddressRefData <> -1 Then _
-                aControl = Me._currentSurvey.Options.AddressRefData
+                addressRef = Me._currentSurvey.Options.AddressRefData
             Me._currentRecord.Country = If(Me.cmbCountrySALB.Text.Trim().Length = 0, Nothing, Me.cmbCountrySALB.Text.Trim())
-            If aControl = 1 Then
+            If addressRef = 1 Then
                 Me._currentRecord.SALBLevel1 = DirectCast(Me.cmbSALBLevel1.SelectedValue, String)
                 Me._currentRecord.SALBLevel1Name = Me.cmbSALBLevel1.Text
                 Me._currentRecord.SALBLevel2 = DirectCast(Me.cmbSALBLevel2.SelectedValue, String)
