@@ -745,7 +745,7 @@ Namespace Forms
       If newAddressDialog.ShowDialog = DialogResult.OK Then
         _csAddress.Reset()
         Dim addresses As New BaseDataList(Of Address)
-        addresses.Add(CType(newAddressDialog.CurrentAddress, Address))
+        addresses.Add(newAddressDialog.CurrentAddress)
         Me.cmbAddress.DataSource = addresses
       End If
     End Sub
@@ -756,7 +756,7 @@ Namespace Forms
         If editAddressDialog.ShowDialog = DialogResult.OK Then
           _csAddress.Reset()
           Dim addresses As New BaseDataList(Of Core.Address)
-          addresses.Add(CType(editAddressDialog.CurrentAddress, Core.Address))
+          addresses.Add(editAddressDialog.CurrentAddress)
           Me.cmbAddress.DataSource = addresses
         End If
       End If

@@ -23,9 +23,9 @@ Partial Public Class NSMain
             Resources.Texts._Reports_MMAgeM)
 
         For i As Int32 = 0 To indexes.Length - 1
-            ' Records must actually be a List; indexes are zero-based positions in it, shown
+            ' Indexes are zero-based positions in Records, shown
             ' one-based in the row column.
-            Dim record As VelleRa.BLL.Core.Record = DirectCast(_currentSurvey.Records, List(Of VelleRa.BLL.Core.Record))(indexes(i))
+            Dim record As VelleRa.BLL.Core.Record = _currentSurvey.Records(indexes(i))
             ' 30.4375 is 365.25 / 12 days per month, so 365 days gives 11.99 months. A missing age
             ' leaves the cell empty.
             sb.AppendFormat("{0}" & vbTab & "{1}" & vbTab & "{2}" & vbCrLf, _
@@ -42,7 +42,7 @@ Partial Public Class NSMain
     Private Function GetChildrenWithOedemaCount() As String
 
         Dim children As Int32 = 0
-        For Each rec As Record In DirectCast(_currentSurvey.Records, List(Of VelleRa.BLL.Core.Record))
+        For Each rec As Record In _currentSurvey.Records
             ' Records with no oedema value are not counted.
             If rec.HasOedema.HasValue Then If rec.HasOedema.Value = True Then children += 1
         Next
