@@ -159,7 +159,7 @@ Public Class NSTests
         Using f As NSMain = Open(Unique())
             Dim s As Survey = Current(f)
             s.AdditionalDataDef = New BLL.Core.Data.AdditionalData("<Data><Cat ID=""S1"" Descr=""Household""><Txt ID=""WATER"" Descr=""Water source""></Txt></Cat></Data>")
-            s.Options.AddressRefData = 0 ' address as free text
+            s.Options.AddressRefData = Config.AddressReference.DoNotUse ' address as free text
             Invoke(f, "BindRecordsToGrid")
             Run(f, "tsbRecordsNew_Click", Nothing, Typed(Nothing, "North"))
             s.Options.UseAutoIDRecord = False

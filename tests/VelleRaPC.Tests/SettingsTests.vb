@@ -48,7 +48,7 @@ Public Class SettingsTests
 
             ' The lists mode with countries and districts (1 Or 8) gives the address dialog those two lists.
             Dim refData As Integer = Program.AppSettings.AddressRefData, lists As Integer = Program.AppSettings.AddressLists
-            Program.AppSettings.AddressRefData = Config.AddressReference.UseLists : Program.AppSettings.AddressLists = 9
+            Program.AppSettings.AddressRefData = Config.AddressReference.UseLists : Program.AppSettings.AddressLists = Config.AddressList.UseCountryList Or Config.AddressList.UseDistrictList
             Using a As New IAAddressDialog()
                 a.Show()
                 Assert.Contains("Zedland", Names(Field(Of ComboBox)(a, "cmbCountry")))

@@ -23,28 +23,28 @@ Partial Public Class ACMain
 
         ' The designer leaves minimum and maximum at 0, so the ranges are set here. This happens
         ' before handlers are attached, so these starting values trigger no recalculation.
-        nudWeight.Minimum = 0.9D
-        nudWeight.Maximum = 58
+        nudWeight.Minimum = AnthroComputation.INPUT_MINWEIGHT
+        nudWeight.Maximum = AnthroComputation.INPUT_MAXWEIGHT
         nudWeight.Value = 9D
 
-        nudHeight.Minimum = 38
-        nudHeight.Maximum = 150
+        nudHeight.Minimum = AnthroComputation.INPUT_MINLENGTHORHEIGHT
+        nudHeight.Maximum = AnthroComputation.INPUT_MAXLENGTHORHEIGHT
         nudHeight.Value = 73
 
-        nudHC.Minimum = 25
-        nudHC.Maximum = 64
+        nudHC.Minimum = AnthroComputation.INPUT_MINHC
+        nudHC.Maximum = AnthroComputation.INPUT_MAXHC
         nudHC.Value = 45
 
-        nudMUAC.Minimum = 6
-        nudMUAC.Maximum = 35
+        nudMUAC.Minimum = AnthroComputation.INPUT_MINMUAC
+        nudMUAC.Maximum = AnthroComputation.INPUT_MAXMUAC
         nudMUAC.Value = 15
 
-        nudTSF.Minimum = 1.8D
-        nudTSF.Maximum = 40
+        nudTSF.Minimum = AnthroComputation.INPUT_MINTSF
+        nudTSF.Maximum = AnthroComputation.INPUT_MAXTSF
         nudTSF.Value = 8D
 
-        nudSSF.Minimum = 1.8D
-        nudSSF.Maximum = 40
+        nudSSF.Minimum = AnthroComputation.INPUT_MINSSF
+        nudSSF.Maximum = AnthroComputation.INPUT_MAXSSF
         nudSSF.Value = 7D
 
         AddHandler dtpDateOfVisit.ValueChanged, AddressOf Me.dtpDateOfVisit_ValueChanged

@@ -691,12 +691,12 @@ Namespace Forms
                         ' length of 80.0 plots at 79.3.
                         If result.IsLength AndAlso _currentStandards = AnthroMode.Melvadex Then
                             ' The length is converted to a height.
-                            xValue = CDbl(result.LengthOrHeightAdjusted - 0.7D)
+                            xValue = CDbl(result.LengthOrHeightAdjusted - AnthroComputation.HEIGHTCORRECTION)
                         Else
                             xValue = CDbl(result.LengthOrHeightAdjusted)
                         End If
                         ' This range is applied whatever the standards are.
-                        If xValue < 65 OrElse xValue > 120 Then
+                        If xValue < AnthroComputation.MINHEIGHT OrElse xValue > AnthroComputation.MAXHEIGHT Then
                             'Out of range case.
                             outOfRange = True
                             Continue For
@@ -707,12 +707,12 @@ Namespace Forms
                         ' 80.7 under Melvadex.
                         If (Not result.IsLength) AndAlso _currentStandards = AnthroMode.Melvadex Then
                             ' The height is converted to a length.
-                            xValue = CDbl(result.LengthOrHeightAdjusted + 0.7D)
+                            xValue = CDbl(result.LengthOrHeightAdjusted + AnthroComputation.HEIGHTCORRECTION)
                         Else
                             xValue = CDbl(result.LengthOrHeightAdjusted)
                         End If
                         If _currentStandards = AnthroMode.Melvadex Then
-                            If xValue < 45 OrElse xValue > 110 Then
+                            If xValue < AnthroComputation.MINLENGTH OrElse xValue > AnthroComputation.MAXLENGTH Then
                                 'Out of range case.
                                 outOfRange = True
                                 Continue For
@@ -721,8 +721,8 @@ Namespace Forms
                         ' The NCHS limits depend on sex. When the standards are Nothing, neither
                         ' range check here applies.
                         If _currentStandards = AnthroMode.NCHS _
-                            AndAlso ((result.Sex = Gender.Boy AndAlso (xValue < 49 OrElse xValue > 145)) _
-                                OrElse (result.Sex = Gender.Girl AndAlso (xValue < 49 OrElse xValue > 137))) Then
+                            AndAlso ((result.Sex = Gender.Boy AndAlso (xValue < AnthroComputation.NCHSMINLENGTHORHEIGHT_MALE OrElse xValue > AnthroComputation.NCHSMAXLENGTHORHEIGHT_MALE)) _
+                                OrElse (result.Sex = Gender.Girl AndAlso (xValue < AnthroComputation.NCHSMINLENGTHORHEIGHT_FEMALE OrElse xValue > AnthroComputation.NCHSMAXLENGTHORHEIGHT_FEMALE))) Then
                             'Out of range case.
                             outOfRange = True
                             Continue For
@@ -730,7 +730,7 @@ Namespace Forms
 
                     Case Else
                         ' computed exactly for proper placement on the graph
-                        xValue = CDbl(result.AgeInDays / 30.4375D)
+                        xValue = CDbl(result.AgeInDays / AnthroComputation.DAYSINMONTH)
                         If xValue < 0 OrElse xValue > 1856 Then
                             'Out of range case.
                             outOfRange = True
@@ -779,7 +779,7 @@ Namespace Forms
                     ' The age part is left out for a zero or negative age. The whole months are
                     ' truncated, so 400 days shows as 13 months.
                     If result.AgeInDays > 0D Then
-                        toolTip.AppendFormat("{0}, ", Utils.GetLocalizedAgeFromMonths(CInt(Fix(result.AgeInDays / 30.4375D))))
+                        toolTip.AppendFormat("{0}, ", Utils.GetLocalizedAgeFromMonths(CInt(Fix(result.AgeInDays / AnthroComputation.DAYSINMONTH))))
                     End If
                     If _currentDisplay = GraphDisplayType.zScore Then
                         toolTip.AppendFormat("{0}: {1}", Resources.Texts._Label_zScore, result.GetZScore([Global].GraphIndicatorToIndicator(_currentIndicator)).ToString("N2"))
@@ -881,7 +881,7 @@ Namespace Forms
                     Continue For
                 End If
 
-                Dim vertLine As New NPlot.VerticalLine(CDbl(result.AgeInDays / 30.4375D))
+                Dim vertLine As New NPlot.VerticalLine(CDbl(result.AgeInDays / AnthroComputation.DAYSINMONTH))
                 If index = _currentResultIndex Then
                     vertLine.Pen.Color = _CURPOINTLINECOLOR
 
@@ -891,7 +891,7 @@ Namespace Forms
                     ' minimum.
                     label.AbscissaData = New Double() {gSurface.XAxis1.WorldMin + 1}
                     label.OrdinateData = New Double() {gSurface.YAxis1.WorldMax}
-                    label.TextData = New String() {Utils.GetLocalizedAgeFromMonths(CInt(Fix(result.AgeInDays / 30.4375D)))}
+                    label.TextData = New String() {Utils.GetLocalizedAgeFromMonths(CInt(Fix(result.AgeInDays / AnthroComputation.DAYSINMONTH)))}
                     label.Font = CType(_DEFAULTFONT.Clone(), Font)
                     label.Marker.Type = Marker.MarkerType.None
                     label.LabelTextPosition = LabelPointPlot.LabelPositions.BelowRight

@@ -84,7 +84,7 @@ Partial Public Class IAAddressDialog
             ' when the country is picked from the list.
             cmbCountry.Text = Utils.NullableStringToText(_currentAddress.Country)
 
-            If Program.AppSettings.AddressRefData = 1 Then
+            If Program.AppSettings.AddressRefData = VelleRa.BLL.Config.AddressReference.UseSALB Then
                 ' Called explicitly so the level lists are loaded before the saved values are
                 ' selected, even if setting the country text did not change the selected index.
                 Me.RefreshSALBLevel1And2()
@@ -111,7 +111,7 @@ Partial Public Class IAAddressDialog
     ''' Only the boundary mode (AddressRefData = 1) ties the level lists to the country.
     ''' </summary>
     Private Sub cmbCountry_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Program.AppSettings.AddressRefData = 1 Then
+        If Program.AppSettings.AddressRefData = VelleRa.BLL.Config.AddressReference.UseSALB Then
             Me.RefreshSALBLevel1And2()
         End If
     End Sub
@@ -151,7 +151,7 @@ Partial Public Class IAAddressDialog
                 .Country = If(cmbCountry.Text.Trim.Length = 0, Nothing, cmbCountry.Text.Trim)
 
 
-                If Program.AppSettings.AddressRefData = 1 Then
+                If Program.AppSettings.AddressRefData = VelleRa.BLL.Config.AddressReference.UseSALB Then
                     ' When a level list has no data source, SelectedValue is Nothing and the level
                     ' is stored as Nothing.
                     .SALBLevel1 = DirectCast(cmbSALBLevel1.SelectedValue, String)
@@ -187,7 +187,7 @@ Partial Public Class IAAddressDialog
     ' disables specific fields according to config settings
     Private Sub InitControlsForConfig()
         ' init the _fooState variables according to the configuration
-        If Program.AppSettings.AddressRefData = 1 Then
+        If Program.AppSettings.AddressRefData = VelleRa.BLL.Config.AddressReference.UseSALB Then
             ' Boundary mode shows only the country list and the two boundary levels. District,
             ' province and state are hidden.
             _districtState = Nothing
@@ -195,14 +195,14 @@ Partial Public Class IAAddressDialog
             _stateState = Nothing
             _countryState = True
             _salbState = True
-        ElseIf Program.AppSettings.AddressRefData = 2 Then
+        ElseIf Program.AppSettings.AddressRefData = VelleRa.BLL.Config.AddressReference.UseLists Then
             ' AddressLists is a bit set: 8 = district, 4 = province, 2 = state, 1 = country. For
             ' example, 9 gives list boxes for district and country and text boxes for province and
             ' state.
-            _districtState = (Program.AppSettings.AddressLists And 8) = 8
-            _provinceState = (Program.AppSettings.AddressLists And 4) = 4
-            _stateState = (Program.AppSettings.AddressLists And 2) = 2
-            _countryState = (Program.AppSettings.AddressLists And 1) = 1
+            _districtState = (Program.AppSettings.AddressLists And VelleRa.BLL.Config.AddressList.UseDistrictList) = VelleRa.BLL.Config.AddressList.UseDistrictList
+            _provinceState = (Program.AppSettings.AddressLists And VelleRa.BLL.Config.AddressList.UseProvinceList) = VelleRa.BLL.Config.AddressList.UseProvinceList
+            _stateState = (Program.AppSettings.AddressLists And VelleRa.BLL.Config.AddressList.UseStateList) = VelleRa.BLL.Config.AddressList.UseStateList
+            _countryState = (Program.AppSettings.AddressLists And VelleRa.BLL.Config.AddressList.UseCountryList) = VelleRa.BLL.Config.AddressList.UseCountryList
             _salbState = Nothing
         Else
             ' Any other setting uses plain text boxes for every field.

@@ -537,9 +537,9 @@ Namespace Forms
       If _suspendEditionEvents OrElse _currentChild Is Nothing Then
         Exit Sub
       End If
-      ' With neither radio button checked, sex is stored as -1, which SaveCurrentChild rejects.
+      ' With neither radio button checked, sex is stored as Gender.Undefined, which SaveCurrentChild rejects.
       ' The handler is wired to both buttons, so a single click runs it twice.
-      _currentChild.Sex = If(Me.rbSexFemale.Checked, Gender.Girl, If(Me.rbSexMale.Checked, Gender.Boy, CType(-1, Gender)))
+      _currentChild.Sex = If(Me.rbSexFemale.Checked, Gender.Girl, If(Me.rbSexMale.Checked, Gender.Boy, Gender.Undefined))
       UpdateIndicators()
     End Sub
 
@@ -1287,8 +1287,8 @@ Namespace Forms
     ''' </summary>
     Private Function SaveCurrentChild() As Boolean
       ' Check errors
-      If CInt(_currentChild.Sex) = -1 Then
-        ' -1 is the value rbSex_CheckedChanged stores when neither radio button is checked.
+      If _currentChild.Sex = Gender.Undefined Then
+        ' Gender.Undefined is the value rbSex_CheckedChanged stores when neither radio button is checked.
         Utils.ShowErrorBox(Resources.Texts.IAMain_MsgInvalidSex)
         Return False
       End If

@@ -35,10 +35,10 @@ Namespace Forms
 
             ' generate report content 
             Dim s As StringBuilder = New StringBuilder()
-            ' Casting -1 gives a Gender value that is neither Male nor Female. It is what the
+            ' Gender.Undefined (-1) is neither Girl nor Boy. It is what the
             ' both-sexes sections pass (s1 and s4), so g must be set back to it before any
             ' combined table is built after s2 or s3.
-            Dim g As Gender = CType(-1, Gender)
+            Dim g As Gender = Gender.Undefined
 
             ' GDB mode has its own layout. The country, reference, admin level and survey labels
             ' end in a colon with no value written after them.
@@ -58,7 +58,7 @@ Namespace Forms
 
                 ' The four GDB sections run in a fixed order: both sexes, males, females, then
                 ' both sexes by cluster. Only the last call passes True.
-                s.Append(GetMELVADEXReport(CType(-1, Gender), False))
+                s.Append(GetMELVADEXReport(Gender.Undefined, False))
                 s.AppendLine()
 
                 ' s2: male 
@@ -77,7 +77,7 @@ Namespace Forms
                 s.AppendLine()
                 ' s4: both genders by cluster         
                 s.AppendLine(Texts._Reports_S4ClusterCombined)
-                s.Append(GetMELVADEXReport(CType(-1, Gender), True))
+                s.Append(GetMELVADEXReport(Gender.Undefined, True))
                 s.AppendLine()
                 s.AppendFormat("*) {0}" & vbCrLf, If(AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX, Texts._Reports_ValuesBasedOnMELVADEX, Texts._Reports_ValuesBasedOnNCHS))
                 s.AppendLine(Texts._Reports_NoteValidZ)
@@ -282,7 +282,7 @@ Namespace Forms
 
                 ' s4: both genders by cluster         
                 If Not improvedClusterAnalysis Then
-                    g = CType(-1, Gender)
+                    g = Gender.Undefined
                     s.AppendLine(Texts._Reports_S4ClusterCombined)
                     s.AppendLine()
 

@@ -30,7 +30,7 @@ Partial Public Class NSMain
             ' leaves the cell empty.
             sb.AppendFormat("{0}" & vbTab & "{1}" & vbTab & "{2}" & vbCrLf, _
                 indexes(i) + 1, record.DisplayID, _
-                If(record.GetAgeInDays.HasValue = True, AnthroComputation.Round(record.GetAgeInDays.Value / 30.4375D, 2).ToString("N2"), String.Empty))
+                If(record.GetAgeInDays.HasValue = True, AnthroComputation.Round(record.GetAgeInDays.Value / AnthroComputation.DAYSINMONTH, 2).ToString("N2"), String.Empty))
 
         Next
         sb.AppendLine()

@@ -63,10 +63,10 @@ Namespace Forms
 			End Select
 			' AddressLists is a bit set: 1 country, 2 state, 4 province, 8 district. For example,
 			' 10 selects state and district.
-			cbRefCountryList.Checked = ((Program.AppSettings.AddressLists And 1) = 1)
-			cbRefStateList.Checked = ((Program.AppSettings.AddressLists And 2) = 2)
-			cbRefProvinceList.Checked = ((Program.AppSettings.AddressLists And 4) = 4)
-			cbRefDistrictList.Checked = ((Program.AppSettings.AddressLists And 8) = 8)
+			cbRefCountryList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseCountryList) = AddressList.UseCountryList)
+			cbRefStateList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseStateList) = AddressList.UseStateList)
+			cbRefProvinceList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseProvinceList) = AddressList.UseProvinceList)
+			cbRefDistrictList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseDistrictList) = AddressList.UseDistrictList)
 
 			cbRefDistrictList.Enabled = rbRefUseLists.Checked
 			cbRefProvinceList.Enabled = rbRefUseLists.Checked
@@ -83,10 +83,10 @@ Namespace Forms
 				End Select
 			End If
 			If _options.AddressLists <> -1 Then
-				cbRefCountryList.Checked = ((_options.AddressLists And 1) = 1)
-				cbRefStateList.Checked = ((_options.AddressLists And 2) = 2)
-				cbRefProvinceList.Checked = ((_options.AddressLists And 4) = 4)
-				cbRefDistrictList.Checked = ((_options.AddressLists And 8) = 8)
+				cbRefCountryList.Checked = ((_options.AddressLists And AddressList.UseCountryList) = AddressList.UseCountryList)
+				cbRefStateList.Checked = ((_options.AddressLists And AddressList.UseStateList) = AddressList.UseStateList)
+				cbRefProvinceList.Checked = ((_options.AddressLists And AddressList.UseProvinceList) = AddressList.UseProvinceList)
+				cbRefDistrictList.Checked = ((_options.AddressLists And AddressList.UseDistrictList) = AddressList.UseDistrictList)
 
 				cbRefDistrictList.Enabled = rbRefUseLists.Checked
 				cbRefProvinceList.Enabled = rbRefUseLists.Checked
@@ -211,10 +211,10 @@ Namespace Forms
 			' AddressLists is rewritten only for multilevel lists. Otherwise it keeps its previous
 			' value.
 			If _options.AddressRefData = CInt(AddressReference.UseLists) Then
-				_options.AddressLists = (If(cbRefCountryList.Checked, 1, 0))
-				If cbRefStateList.Checked Then _options.AddressLists = _options.AddressLists Or 2
-				If cbRefProvinceList.Checked Then _options.AddressLists = _options.AddressLists Or 4
-				If cbRefDistrictList.Checked Then _options.AddressLists = _options.AddressLists Or 8
+				_options.AddressLists = (If(cbRefCountryList.Checked, AddressList.UseCountryList, 0))
+				If cbRefStateList.Checked Then _options.AddressLists = _options.AddressLists Or AddressList.UseStateList
+				If cbRefProvinceList.Checked Then _options.AddressLists = _options.AddressLists Or AddressList.UseProvinceList
+				If cbRefDistrictList.Checked Then _options.AddressLists = _options.AddressLists Or AddressList.UseDistrictList
 			End If
 			Me.DialogResult = DialogResult.OK
 			Me.Close()
@@ -378,10 +378,10 @@ Namespace Forms
 					Case AddressReference.UseSALB : rbRefUseSALB.Checked = True
 					Case AddressReference.UseLists : rbRefUseLists.Checked = True
 				End Select
-				cbRefCountryList.Checked = ((Program.AppSettings.AddressLists And 1) = 1)
-				cbRefStateList.Checked = ((Program.AppSettings.AddressLists And 2) = 2)
-				cbRefProvinceList.Checked = ((Program.AppSettings.AddressLists And 4) = 4)
-				cbRefDistrictList.Checked = ((Program.AppSettings.AddressLists And 8) = 8)
+				cbRefCountryList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseCountryList) = AddressList.UseCountryList)
+				cbRefStateList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseStateList) = AddressList.UseStateList)
+				cbRefProvinceList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseProvinceList) = AddressList.UseProvinceList)
+				cbRefDistrictList.Checked = ((Program.AppSettings.AddressLists And AddressList.UseDistrictList) = AddressList.UseDistrictList)
 
 				cbRefDistrictList.Enabled = rbRefUseLists.Checked
 				cbRefProvinceList.Enabled = rbRefUseLists.Checked

@@ -41,18 +41,18 @@ Public Class NSRecordDialog
         Me.nudWtFactor.Maximum = Decimal.MaxValue
 
         ' Entry limits for the measurements. The control cannot hold a value outside them.
-        Me.nudWeight.Minimum = New Decimal(0.9)
-        Me.nudWeight.Maximum = New Decimal(58)
-        Me.nudHeight.Minimum = 38
-        Me.nudHeight.Maximum = 150
-        Me.nudHC.Minimum = 25
-        Me.nudHC.Maximum = 64
-        Me.nudMUAC.Minimum = 6
-        Me.nudMUAC.Maximum = 35
-        Me.nudTSF.Minimum = New Decimal(1.8)
-        Me.nudTSF.Maximum = 40
-        Me.nudSSF.Minimum = New Decimal(1.8)
-        Me.nudSSF.Maximum = 40
+        Me.nudWeight.Minimum = AnthroComputation.INPUT_MINWEIGHT
+        Me.nudWeight.Maximum = AnthroComputation.INPUT_MAXWEIGHT
+        Me.nudHeight.Minimum = AnthroComputation.INPUT_MINLENGTHORHEIGHT
+        Me.nudHeight.Maximum = AnthroComputation.INPUT_MAXLENGTHORHEIGHT
+        Me.nudHC.Minimum = AnthroComputation.INPUT_MINHC
+        Me.nudHC.Maximum = AnthroComputation.INPUT_MAXHC
+        Me.nudMUAC.Minimum = AnthroComputation.INPUT_MINMUAC
+        Me.nudMUAC.Maximum = AnthroComputation.INPUT_MAXMUAC
+        Me.nudTSF.Minimum = AnthroComputation.INPUT_MINTSF
+        Me.nudTSF.Maximum = AnthroComputation.INPUT_MAXTSF
+        Me.nudSSF.Minimum = AnthroComputation.INPUT_MINSSF
+        Me.nudSSF.Maximum = AnthroComputation.INPUT_MAXSSF
 
         _currentSurvey = aSurvey
         If aRecord Is Nothing Then
@@ -302,7 +302,7 @@ Public Class NSRecordDialog
         ' SALB mode needs a set order. The level-1 list must be loaded before its SelectedValue is
         ' set, and level 2 must be reloaded for that level-1 choice before its SelectedValue is
         ' set. The stored names are then re-read from what the lists display.
-        If addressRef = 1 Then
+        If addressRef = Config.AddressReference.UseSALB Then
             RefreshSALBLevel1And2()
             If Me._currentRecord.SALBLevel1 IsNot Nothing Then
                 cmbSALBLevel1.SelectedValue = Me._currentRecord.SALBLevel1
@@ -446,7 +446,7 @@ Public Class NSRecordDialog
         ' -1 again means the application setting applies.
         If Me._currentSurvey IsNot Nothing AndAlso Me._currentSurvey.Options.AddressRefData <> -1 Then _
             addressRef = Me._currentSurvey.Options.AddressRefData
-        If addressRef = 1 Then
+        If addressRef = Config.AddressReference.UseSALB Then
             RefreshSALBLevel1And2()
         End If
     End Sub
@@ -581,7 +581,7 @@ Public Class NSRecordDialog
             If Me._currentSurvey.Options.AddressRefData <> -1 Then _
                 addressRef = Me._currentSurvey.Options.AddressRefData
             Me._currentRecord.Country = If(Me.cmbCountrySALB.Text.Trim().Length = 0, Nothing, Me.cmbCountrySALB.Text.Trim())
-            If addressRef = 1 Then
+            If addressRef = Config.AddressReference.UseSALB Then
                 Me._currentRecord.SALBLevel1 = DirectCast(Me.cmbSALBLevel1.SelectedValue, String)
                 Me._currentRecord.SALBLevel1Name = Me.cmbSALBLevel1.Text
                 Me._currentRecord.SALBLevel2 = DirectCast(Me.cmbSALBLevel2.SelectedValue, String)
@@ -603,11 +603,11 @@ Public Class NSRecordDialog
             ' enabled, while 25.0 disables it.
             Dim months As Integer = CInt(Fix(AnthroComputation.GetAgeInMonths(Me.dtpDateOfBirth.Value, Me.dtpDateOfVisit.Value.Value)))
             Me.lblAge.Text = Utils.GetLocalizedAgeFromMonths(months)
-            Me.tabpMotor.Enabled = months <= 24
+            Me.tabpMotor.Enabled = months <= Motor.MM_MAXMONTHS
         ElseIf (Me.nudAge.Value IsNot Nothing) Then
             Dim months As Integer = CInt(Fix(AnthroComputation.GetAgeInMonths(Me.nudAge.Value.Value)))
             Me.lblAge.Text = Utils.GetLocalizedAgeFromMonths(months)
-            Me.tabpMotor.Enabled = months <= 24
+            Me.tabpMotor.Enabled = months <= Motor.MM_MAXMONTHS
         Else
             ' With no usable age, tabpMotor.Enabled keeps its previous value.
             Me.lblAge.Text = String.Format("{0}: {1}", Resources.Texts._Label_Age, Resources.Texts._Value_NA)
@@ -739,21 +739,21 @@ Public Class NSRecordDialog
         If Me._currentSurvey.Options.AddressLists <> -1 Then _
             addressListFlags = Me._currentSurvey.Options.AddressLists
 
-        If addressRef = 1 Then
+        If addressRef = Config.AddressReference.UseSALB Then
             Me._districtState = Nothing
             Me._provinceState = Nothing
             Me._stateState = Nothing
 
             Me._salbState = True
             ' Always True in this branch.
-            Me._countryStateForSALB = (addressRef = 1)
-        ElseIf addressRef = 2 Then
+            Me._countryStateForSALB = (addressRef = Config.AddressReference.UseSALB)
+        ElseIf addressRef = Config.AddressReference.UseLists Then
             ' Bits: 8 district, 4 province, 2 state, 1 country. Flags 10 (8 + 2) give combos for
             ' district and state, and text boxes for province and country.
-            Me._districtState = ((addressListFlags And 8) = 8)
-            Me._provinceState = ((addressListFlags And 4) = 4)
-            Me._stateState = ((addressListFlags And 2) = 2)
-            Me._countryState = ((addressListFlags And 1) = 1)
+            Me._districtState = ((addressListFlags And Config.AddressList.UseDistrictList) = Config.AddressList.UseDistrictList)
+            Me._provinceState = ((addressListFlags And Config.AddressList.UseProvinceList) = Config.AddressList.UseProvinceList)
+            Me._stateState = ((addressListFlags And Config.AddressList.UseStateList) = Config.AddressList.UseStateList)
+            Me._countryState = ((addressListFlags And Config.AddressList.UseCountryList) = Config.AddressList.UseCountryList)
 
             Me._salbState = Nothing
         Else

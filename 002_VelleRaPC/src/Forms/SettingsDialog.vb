@@ -59,10 +59,10 @@ Public Class SettingsDialog
 
         ' AddressLists is a bit set: 1 country, 2 state, 4 province, 8 district. For example, 5
         ' ticks the country and province boxes.
-        cbRefCountryList.Checked = (Program.AppSettings.AddressLists And 1) = 1
-        cbRefStateList.Checked = (Program.AppSettings.AddressLists And 2) = 2
-        cbRefProvinceList.Checked = (Program.AppSettings.AddressLists And 4) = 4
-        cbRefDistrictList.Checked = (Program.AppSettings.AddressLists And 8) = 8
+        cbRefCountryList.Checked = (Program.AppSettings.AddressLists And AddressList.UseCountryList) = AddressList.UseCountryList
+        cbRefStateList.Checked = (Program.AppSettings.AddressLists And AddressList.UseStateList) = AddressList.UseStateList
+        cbRefProvinceList.Checked = (Program.AppSettings.AddressLists And AddressList.UseProvinceList) = AddressList.UseProvinceList
+        cbRefDistrictList.Checked = (Program.AppSettings.AddressLists And AddressList.UseDistrictList) = AddressList.UseDistrictList
 
         ' Same enabling rule as rbRefData_CheckedChanged, so the boxes start in the right state
         ' even if no CheckedChanged event fires during setup.
@@ -267,10 +267,10 @@ Public Class SettingsDialog
 
         ' The first assignment resets the value, so unticked lists lose their bit. For example,
         ' country plus district gives 1 Or 8 = 9.
-        Program.AppSettings.AddressLists = If(cbRefCountryList.Checked, 1, 0)
-        If cbRefStateList.Checked Then Program.AppSettings.AddressLists = Program.AppSettings.AddressLists Or 2
-        If cbRefProvinceList.Checked Then Program.AppSettings.AddressLists = Program.AppSettings.AddressLists Or 4
-        If cbRefDistrictList.Checked Then Program.AppSettings.AddressLists = Program.AppSettings.AddressLists Or 8
+        Program.AppSettings.AddressLists = If(cbRefCountryList.Checked, AddressList.UseCountryList, 0)
+        If cbRefStateList.Checked Then Program.AppSettings.AddressLists = Program.AppSettings.AddressLists Or AddressList.UseStateList
+        If cbRefProvinceList.Checked Then Program.AppSettings.AddressLists = Program.AppSettings.AddressLists Or AddressList.UseProvinceList
+        If cbRefDistrictList.Checked Then Program.AppSettings.AddressLists = Program.AppSettings.AddressLists Or AddressList.UseDistrictList
 
         ' Saved before the warning is shown, so the new values are already stored when the user is
         ' told to restart.
