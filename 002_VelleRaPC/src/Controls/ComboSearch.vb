@@ -126,6 +126,7 @@ Namespace Controls
             _cmb.ValueMember = Nothing
             _cmb.Items.Clear()
             _cmb.Text = String.Empty
+            _prevSearchText = String.Empty
         End Sub
 
 #Region " Event Handlers "
