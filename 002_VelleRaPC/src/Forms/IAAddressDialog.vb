@@ -170,6 +170,9 @@ Partial Public Class IAAddressDialog
                 Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
 
                 XMLLog.Log(DateTime.Now, XMLLog.LogLevel.Error, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
+
+                Me.DialogResult = DialogResult.None
+                Return
             End Try
         End With
 
