@@ -284,9 +284,19 @@ Public Class IATests
     Public Sub ParentAndAddressAreEditedAndFoundByTheSearchCombo()
         Dim saved As Child = SaveChild("Parented", 703)
         Using ia As IAMain = OpenIA(saved)
-            Run(ia, "btnMotherNew_Click", Fill(Sub(w) Field(Of TextBox)(w, "txtLastName").Text = "Combomother", "Save"))
-            Run(ia, "btnMotherEdit_Click", Fill(Sub(w) Field(Of TextBox)(w, "txtFirstName").Text = "Eva", "Save"))
+            Run(ia, "btnMotherNew_Click", Fill(Sub(w)
+                                                   Field(Of TextBox)(w, "txtLastName").Text = "Combomother"
+                                                   Field(Of CheckBox)(w, "cbDateIsUnknown").Checked = False
+                                                   Field(Of DateTimePicker)(w, "dtpDateOfBirth").Value = New Date(1990, 12, 15)
+                                                   Field(Of CheckBox)(w, "cbDateIsApprox").Checked = True
+                                               End Sub, "Save"))
+            Run(ia, "btnMotherEdit_Click", Fill(Sub(w)
+                                                    Field(Of TextBox)(w, "txtFirstName").Text = "Eva"
+                                                    Dim dob As DateTimePicker = Field(Of DateTimePicker)(w, "dtpDateOfBirth")
+                                                    dob.Value = New Date(1990, 6, dob.Value.Day) ' an approximate date takes a new month
+                                                End Sub, "Save"))
             Assert.Equal("Eva", CType(Field(Of ComboBox)(ia, "cmbMother").SelectedItem, Mother).FirstName)
+            Assert.Equal(6, CType(Field(Of ComboBox)(ia, "cmbMother").SelectedItem, Mother).DateOfBirth.Value.Month)
             Run(ia, "tsbChildSave_Click")
             Dim combo As ComboBox = Field(Of ComboBox)(ia, "cmbMother")
             Field(Of ComboSearch(Of Mother))(ia, "_csMother").Reset()

@@ -96,6 +96,7 @@ Namespace Forms
             txtLastName.Text = Utils.NullableStringToText(_currentParent.LastName)
             ' With no stored date, the picker shows today and the unknown box below is checked.
             dtpDateOfBirth.Value = If(_currentParent.DateOfBirth.HasValue, _currentParent.DateOfBirth.Value, Date.Today)
+            _dobPrevDate = dtpDateOfBirth.Value
             cbDateIsApprox.Checked = _currentParent.DateOfBirthIsApprox
             ' NOTE: We assume a parent already has an unknown date of birth if it has no set value
             cbDateIsUnknown.Checked = Not _currentParent.DateOfBirth.HasValue
@@ -130,9 +131,9 @@ Namespace Forms
                     End If
 
                     _suspendEvents = True
-                    ' The upper bound of Next is exclusive, so the day falls in 1 to
-                    ' DaysInMonth-1. For a 30-day month that is 1 to 29.
-                    dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month)))
+                    ' The upper bound of Next is exclusive, so one is added and the day falls in
+                    ' 1 to DaysInMonth. For a 30-day month that is 1 to 30.
+                    dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month) + 1))
                     _suspendEvents = False
                 End If
                 ' Date of birth cannot be in the future
@@ -156,7 +157,7 @@ Namespace Forms
                 If cbDateIsApprox.Checked Then
                     _suspendEvents = True
                     ' Same random day rule as the date handler.
-                    dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month)))
+                    dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month) + 1))
                     If dtpDateOfBirth.Value > Date.Today Then dtpDateOfBirth.Value = Date.Today
                     ' Keeps the next ValueChanged from treating this day as a user edit.
                     _dobPrevDate = dtpDateOfBirth.Value
@@ -203,11 +204,14 @@ Namespace Forms
 
             ' Save changes
             Try
-                ' A failure is shown and logged. The dialog still closes with OK below.
+                ' A failure is shown and logged, and the dialog closes with Cancel.
                 _currentParent.ApplyDataChanges()
             Catch ex As Exception
                 Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
                 XMLLog.Log(Date.Now, XMLLog.LogLevel.Error, String.Format("{0}" & vbNewLine & vbNewLine & "Stack trace: {1}", ex.Message, ex.StackTrace))
+                DialogResult = Windows.Forms.DialogResult.Cancel
+                Close()
+                Exit Sub
             End Try
 
             DialogResult = Windows.Forms.DialogResult.OK
