@@ -360,12 +360,13 @@ Namespace Forms
                 ' File.Create overwrites any existing file at filename. Encoding.Unicode writes
                 ' UTF-16 with a byte-order mark, so the spreadsheet can detect the encoding of
                 ' localized text.
-                Dim sw As IO.StreamWriter = New IO.StreamWriter(IO.File.Create(filename), System.Text.Encoding.Unicode)
-                ' Every occurrence of Decimal.MinValue's current-culture text anywhere in the
-                ' report becomes a single space, so any cell rendered from that value shows as
-                ' blank in the spreadsheet. The replace runs on the whole text, not per column.
-                sw.Write(s.ToString().Replace(Decimal.MinValue.ToString(), " "))
-                sw.Close()
+                Using sw As IO.StreamWriter = New IO.StreamWriter(IO.File.Create(filename), System.Text.Encoding.Unicode)
+                    ' Every occurrence of Decimal.MinValue's current-culture text anywhere in the
+                    ' report becomes a single space, so any cell rendered from that value shows as
+                    ' blank in the spreadsheet. The replace runs on the whole text, not per column.
+                    sw.Write(s.ToString().Replace(Decimal.MinValue.ToString(), " "))
+                    sw.Close()
+                End Using
 
                 ' The spreadsheet is opened only after Close has flushed and released the file.
                 Utils.OpenExcel(filename)
