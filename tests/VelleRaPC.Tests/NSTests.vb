@@ -208,6 +208,14 @@ Public Class NSTests
             dob.Value = New Date(2019, 6, dob.Value.Day) ' a new month keeps the drawn day
             Assert.Equal(Utils.GetLocalizedAgeFromMonths(18), Ctl(Of Label)(d, "lblAge").Text)
         End Using
+        ' A saved approximate date, opened again, takes a new month too.
+        Dim r As New Record(s) With {.DateOfBirth = New Date(2019, 12, 15), .DateOfBirthIsApprox = True, .Date = _visit}
+        Using d As New NSRecordDialog(s, r)
+            d.Show()
+            Dim dob As DateTimePicker = Ctl(Of DateTimePicker)(d, "dtpDateOfBirth")
+            dob.Value = New Date(2019, 6, 15)
+            Assert.Equal(New Date(2019, 6, 1), New Date(dob.Value.Year, dob.Value.Month, 1))
+        End Using
     End Sub
 
     <Fact>

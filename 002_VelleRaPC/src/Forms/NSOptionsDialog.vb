@@ -343,6 +343,9 @@ Namespace Forms
 			nudMUAC4AMin.Value = _options.MinZScoreBounds(5) : nudMUAC4AMax.Value = _options.MaxZScoreBounds(5)
 			nudTSF4AMin.Value = _options.MinZScoreBounds(6) : nudTSF4AMax.Value = _options.MaxZScoreBounds(6)
 			nudSSF4AMin.Value = _options.MinZScoreBounds(7) : nudSSF4AMax.Value = _options.MaxZScoreBounds(7)
+			For Each ageCtrl As NumericUpDownX In _ageControls
+				ageCtrl.Value = Nothing
+			Next
 
 			_suspendEvents = False
 
