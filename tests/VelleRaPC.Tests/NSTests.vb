@@ -289,6 +289,13 @@ Public Class NSTests
                 Assert.True(Current(f).Options.UseAutoIDCluster)
                 Assert.NotEqual(before, Cell(f, 15, 0)) ' weight-for-age against the other reference
                 Assert.Equal(String.Empty, Cell(f, 16, 0)) ' no BMI-for-age in that reference
+                ' Reset gives the default age groups, whatever groups the dialog showed before.
+                Current(f).Options.AgeGroups = {0, 3, 5, 8}
+                Run(f, "tsbSurveyOptions_Click", Nothing, New Action(Of Form)(Sub(w)
+                                                                                 Ctl(Of Button)(w, "btnReset").PerformClick()
+                                                                                 Ctl(Of Button)(w, "btnOk").PerformClick()
+                                                                             End Sub))
+                Assert.Equal({0, 6, 12, 24, 36, 48, 60}, Current(f).Options.AgeGroups)
             Finally
                 AnthroComputation.NSCurrentStandards = AnthroMode.MELVADEX
             End Try

@@ -192,6 +192,7 @@ Public Class NSRecordDialog
         ' The picker cannot be empty, so it falls back from the record's birth date to the visit
         ' date and then to today.
         Me.dtpDateOfBirth.Value = If(_currentRecord.DateOfBirth.HasValue, _currentRecord.DateOfBirth.Value, If(_currentRecord.Date.HasValue, _currentRecord.Date.Value, Date.Today))
+        Me._dobPrevDate = Me.dtpDateOfBirth.Value
         Me.cbDateIsApprox.Checked = _currentRecord.DateOfBirthIsApprox
         ' "Unknown" exactly when the record has no birth date.
         Me.cbDateIsUnknown.Checked = Not _currentRecord.DateOfBirth.HasValue
@@ -439,6 +440,7 @@ Public Class NSRecordDialog
         ' Opens on the motor graph when the motor tab is the selected one.
         graphsDialog = New GraphDialog(Me._currentSurvey, Me._currentRecord, If(Me._currentRecord.AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), Me.tabcTabs.SelectedTab Is tabpMotor)
         graphsDialog.ShowDialog()
+        graphsDialog.Dispose()
     End Sub
 
     Private Sub cmbCountry_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -681,7 +683,9 @@ Public Class NSRecordDialog
                 Dim dialog As New MMDialog(m)
                 dialog.Width = 310
                 ' Cancelling the dialog undoes the check and hides the reported marker.
-                If (dialog.ShowDialog() <> DialogResult.OK) Then
+                Dim result As DialogResult = dialog.ShowDialog()
+                dialog.Dispose()
+                If (result <> DialogResult.OK) Then
                     Me._suspendEvents = True
                     Me._mmObservedBoxes(m).Checked = False
                     Me.SetReported(m, False)
