@@ -98,6 +98,10 @@ Public Class SettingsTests
         Dim s As VelleRa.PC.Properties.Settings = Program.AppSettings
         Dim saved As Object() = {s.Language, s.UseEnterForNextControl, s.DisableDefaultUpDownBehaviour, s.EnableRefDataCaching, s.AddressRefData, s.AddressLists}
         Try
+            s.Language = "xx" ' not offered: English is selected
+            Using d As New SettingsDialog()
+                Assert.Equal("en", Field(Of ComboBox)(d, "_cmbLanguage").SelectedValue)
+            End Using
             s.Language = "en"
             s.IAAdditionalDataTemplate = s.IAAdditionalDataTemplate ' Mono saves a string left at its default as empty
             Using d As New SettingsDialog()

@@ -37,12 +37,14 @@ Public Class SettingsDialog
         cmbLanguage.ValueMember = "Name"
         cmbLanguage.DisplayMember = "NativeName"
 
-        ' Any exception while selecting the saved language falls back to the first entry, English.
+        ' Any exception or missing match while selecting the saved language falls back to the first
+        ' entry, English.
         Try
             cmbLanguage.SelectedValue = Program.AppSettings.Language
         Catch
             cmbLanguage.SelectedIndex = 0
         End Try
+        If cmbLanguage.SelectedIndex < 0 Then cmbLanguage.SelectedIndex = 0
 
         cbUseEnter.Checked = Program.AppSettings.UseEnterForNextControl
         cbDisableUpDownDefault.Checked = Program.AppSettings.DisableDefaultUpDownBehaviour
