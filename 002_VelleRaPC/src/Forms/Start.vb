@@ -155,8 +155,9 @@ Namespace Forms
         '-- Menu Handlers --'
 
         Private Sub miSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-            Dim d As New SettingsDialog()
-            d.ShowDialog()
+            Using d As New SettingsDialog()
+                d.ShowDialog()
+            End Using
         End Sub
 
         Private Sub miHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -164,8 +165,9 @@ Namespace Forms
         End Sub
 
         Private Sub miAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-            Dim d As New AboutDialog()
-            d.ShowDialog()
+            Using d As New AboutDialog()
+                d.ShowDialog()
+            End Using
         End Sub
 
         Private Sub miExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
