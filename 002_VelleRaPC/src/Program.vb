@@ -93,6 +93,7 @@ Module Program
             Application.Run(New Forms.Start())
         Finally
             [Global].[Exit]()
+            GC.KeepAlive(mainInstanceMutex)
         End Try
     End Sub
 
