@@ -133,7 +133,7 @@ Partial Public Class ACMain
                 ' Each accepted year or month change draws a fresh random day for the approximate
                 ' date. Events are blocked so this assignment does not run the handler again.
                 dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _
-                                   _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month)))
+                                   _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month) + 1))
                 _dobBlockEvents = False
             End If
         End If
@@ -158,7 +158,7 @@ Partial Public Class ACMain
             ' Switching approximate on replaces the day with a random one. Switching it off leaves
             ' the date unchanged.
             dtpDateOfBirth.Value = New Date(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month, _
-                                   _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month)))
+                                   _random.Next(1, Date.DaysInMonth(dtpDateOfBirth.Value.Year, dtpDateOfBirth.Value.Month) + 1))
             ' Same clamp as in the birth date handler, needed because the random day may fall
             ' after the visit.
             If dtpDateOfBirth.Value > dtpDateOfVisit.Value Then

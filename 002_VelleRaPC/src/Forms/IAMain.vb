@@ -580,9 +580,9 @@ Namespace Forms
         Else
           _suspendEditionEvents = True
           ' A new month or year gets a new random day. Random.Next excludes its upper bound, so
-          ' the day falls between 1 and DaysInMonth - 1; in a 30-day month that is 1 to 29. The
-          ' suspend flag keeps this assignment from re-entering the handler.
-          Me.dtpDateOfBirth.Value = New DateTime(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, DateTime.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month)))
+          ' one is added and the day falls between 1 and DaysInMonth; in a 30-day month that is 1
+          ' to 30. The suspend flag keeps this assignment from re-entering the handler.
+          Me.dtpDateOfBirth.Value = New DateTime(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, DateTime.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month) + 1))
           _suspendEditionEvents = False
         End If
       End If
@@ -622,7 +622,7 @@ Namespace Forms
         ' Ticking the box randomises the day immediately and then applies the first-visit clamp.
         ' All of this runs with the flag set, so dtpDateOfBirth_ValueChanged does not check the
         ' new day against the old _dobPrevDate.
-        Me.dtpDateOfBirth.Value = New DateTime(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, DateTime.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month)))
+        Me.dtpDateOfBirth.Value = New DateTime(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, DateTime.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month) + 1))
         ' Prevent date of birth posterior to first visit
         If _currentChild.Visits.Count > 0 AndAlso Me.dtpDateOfBirth.Value > _currentChild.Visits(0).Date Then
           Me.dtpDateOfBirth.Value = _currentChild.Visits(0).Date

@@ -365,7 +365,7 @@ Public Class NSRecordDialog
                 Return
             Else
                 Me._suspendEvents = True
-                Me.dtpDateOfBirth.Value = New Date(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month)))
+                Me.dtpDateOfBirth.Value = New Date(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month) + 1))
                 Me._suspendEvents = False
             End If
         End If
@@ -385,9 +385,9 @@ Public Class NSRecordDialog
         ' Unchecking does nothing: the date keeps the day it was given.
         If (Me.cbDateIsApprox.Checked) Then
             Me._suspendEvents = True
-            ' Random.Next excludes its upper bound, so the day drawn runs from 1 to DaysInMonth -
-            ' 1. A 31-day month gives a day from 1 to 30.
-            Me.dtpDateOfBirth.Value = New Date(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month)))
+            ' Random.Next excludes its upper bound, so one is added and the day drawn runs from 1
+            ' to DaysInMonth. A 31-day month gives a day from 1 to 31.
+            Me.dtpDateOfBirth.Value = New Date(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month, _random.Next(1, Date.DaysInMonth(Me.dtpDateOfBirth.Value.Year, Me.dtpDateOfBirth.Value.Month) + 1))
             If (Me.dtpDateOfVisit.Value IsNot Nothing AndAlso Me.dtpDateOfBirth.Value > Me.dtpDateOfVisit.Value) Then
                 Me.dtpDateOfBirth.Value = Me.dtpDateOfVisit.Value.Value
             End If
