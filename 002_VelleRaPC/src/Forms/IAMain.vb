@@ -1653,11 +1653,12 @@ Namespace Forms
       ' Output
       Try
         'write the output in a file
-        Dim sw As New StreamWriter(File.Create(filename), Encoding.Unicode)
-        ' Any remaining Decimal.MinValue text is replaced by a space. Encoding.Unicode writes
-        ' UTF-16 with a byte order mark.
-        sw.Write(result.ToString.Replace(Decimal.MinValue.ToString, " "))
-        sw.Close()
+        Using sw As New StreamWriter(File.Create(filename), Encoding.Unicode)
+          ' Any remaining Decimal.MinValue text is replaced by a space. Encoding.Unicode writes
+          ' UTF-16 with a byte order mark.
+          sw.Write(result.ToString.Replace(Decimal.MinValue.ToString, " "))
+          sw.Close()
+        End Using
         ' The file is opened only after it has been written and closed.
         Utils.OpenExcel(filename)
       Catch

@@ -527,13 +527,14 @@ Partial Public Class NSMain
 
             ' Encoding.Unicode writes UTF-16 with a byte-order mark. File.Create overwrites any
             ' existing file.
-            Dim sw As StreamWriter = New StreamWriter(File.Create(filename), System.Text.Encoding.Unicode)
-            ' Any text equal to Decimal.MinValue formatted in the current culture becomes a single
-            ' space, so values carrying that number show as blank cells. The replace only matches
-            ' if the report text was formatted with the same culture as this call.
-            sw.Write(sb.ToString().Replace(Decimal.MinValue.ToString(), " "))
-            ' Closing flushes and releases the file before the spreadsheet is asked to open it.
-            sw.Close()
+            Using sw As StreamWriter = New StreamWriter(File.Create(filename), System.Text.Encoding.Unicode)
+                ' Any text equal to Decimal.MinValue formatted in the current culture becomes a
+                ' single space, so values carrying that number show as blank cells. The replace only
+                ' matches if the report text was formatted with the same culture as this call.
+                sw.Write(sb.ToString().Replace(Decimal.MinValue.ToString(), " "))
+                ' Closing flushes and releases the file before the spreadsheet is asked to open it.
+                sw.Close()
+            End Using
             Utils.OpenExcel(filename)
         Catch
             Utils.ShowErrorBox(Texts._Msg_FileError)
