@@ -236,9 +236,11 @@ Partial Public Class ACMain
             Dim gr As New GraphDialog( _
                    New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.Weight4Length)
             gr.ShowDialog()
+            gr.Dispose()
         Else
             Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.Weight4Height)
             gr.ShowDialog()
+            gr.Dispose()
 
         End If
     End Sub
@@ -246,36 +248,43 @@ Partial Public Class ACMain
     Private Sub indicatorDisplayPanel_GraphButtonClickedH4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.LengthOrHeight4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedW4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.Weight4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedBMI4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.BMI4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedSSF4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.SSF4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedTSF4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.TSF4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedMUAC4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.MUAC4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedHC4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim gr As New GraphDialog(New AnthropometricResult() {_anthroRes}, 0, GraphIndicator.HC4Age)
         gr.ShowDialog()
+        gr.Dispose()
     End Sub
 
     ''' <summary>

@@ -947,6 +947,7 @@ Namespace Forms
         ' row is plotted.
         Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), If(Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), False)
         graphForm.ShowDialog()
+        graphForm.Dispose()
       End If
     End Sub
 
@@ -955,41 +956,49 @@ Namespace Forms
       ' panel is enabled only while a visit is current.
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), If(Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedH4A(ByVal sender As Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.LengthOrHeight4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedW4A(ByVal sender As Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.Weight4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedBMI4A(ByVal sender As Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.BMI4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedHC4A(ByVal sender As Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.HC4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedMUAC4A(ByVal sender As System.Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.MUAC4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedTSF4A(ByVal sender As Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.TSF4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub indicatorDisplayPanel_GraphButtonClickedSSF4A(ByVal sender As Object, ByVal e As System.EventArgs)
       Dim graphForm As New GraphDialog(Me._currentChild, Me._currentChild.Visits(Me.dgvVisits.SelectedRows(0).Index), GraphIndicator.SSF4Age, False)
       graphForm.ShowDialog()
+      graphForm.Dispose()
     End Sub
 
     Private Sub dgvVisits_CellValueNeeded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs)

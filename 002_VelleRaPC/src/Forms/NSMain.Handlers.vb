@@ -625,31 +625,37 @@ Namespace Forms
             ' the dialog gets GraphIndicator.Weight4Height.
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), If(_currentSurvey.Records(dgvRecords.SelectedRows(0).Index).AnthroResult.IsLength, GraphIndicator.Weight4Length, GraphIndicator.Weight4Height), False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedH4A(ByVal sender As Object, ByVal e As EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.LengthOrHeight4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedW4A(ByVal sender As Object, ByVal e As EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.Weight4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedBMI4A(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.BMI4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedHC4A(ByVal sender As Object, ByVal e As EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.HC4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedMUAC4A(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.MUAC4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
 #End Region

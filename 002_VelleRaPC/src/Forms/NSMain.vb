@@ -590,11 +590,13 @@ Namespace Forms
         Private Sub indicatorDisplayPanel_GraphButtonClickedTSF4A(ByVal sender As Object, ByVal e As EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.TSF4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
         Private Sub indicatorDisplayPanel_GraphButtonClickedSSF4A(ByVal sender As Object, ByVal e As EventArgs)
             Dim graph As New GraphDialog(_currentSurvey, _currentSurvey.Records(dgvRecords.SelectedRows(0).Index), GraphIndicator.SSF4Age, False)
             graph.ShowDialog()
+            graph.Dispose()
         End Sub
 
 #End Region
