@@ -39,6 +39,7 @@ namespace VelleRa.Tests
         {
             Survey s = SurveyWithWater();
             string txt = TempFile(".txt"), xml = TempFile(".xml");
+            s.Records[1].HasOedema = null; // unknown, written as an empty cell
             Survey.ExportSurveyToDelimitedFile(s, txt, '\t', true);
             DataTable table = ImportExport.Delimited.ParseFile(txt, '\t', true);
             Assert.Equal(new[] { "well", "river" }, table.Rows.Cast<DataRow>().Select(r => (string)r["WATER"]));
@@ -46,6 +47,8 @@ namespace VelleRa.Tests
             Record[] read = Survey.ImportSurveysFromDelimitedFile(txt, '\t').Single().Records.ToArray();
             Assert.Equal(new[] { "from the well", "from the river" }, read.Select(r => r.Notes));
             Assert.All(read, r => Assert.Equal("nurse", r.CreatedBy));
+            Assert.Equal(new bool?[] { false, null }, read.Select(r => r.HasOedema));
+            s.Records[1].HasOedema = false;
 
             Survey.ExportSurveysToXML(new BaseDataList<Survey> { s }, xml, false);
             Survey back = Survey.ImportSurveysFromXML(xml).Single();

@@ -492,7 +492,7 @@ namespace VelleRa.BLL.Core
                                true);
                     record.IsRecumbent = (bool)curValue;
                     ParseField(out curValue, FieldType.Boolean, (string)row[(int)Survey.Field.HasOedema], true, true);
-                    record.HasOedema = (bool)curValue;
+                    record.HasOedema = (bool?)curValue;
                     ParseField(out curValue, FieldType.UnsignedFloat, (string)row[(int)Survey.Field.HC], true,
                                AnthroComputation.INPUT_MINHC, AnthroComputation.INPUT_MAXHC, true);
                     record.HC = (decimal?)curValue;
