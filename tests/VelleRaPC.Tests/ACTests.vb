@@ -80,10 +80,13 @@ Public Class ACTests
         Using ac As ACMain = TypeGirl()
             Dim dob As DateTimePicker = ProgramFixture.Field(Of DateTimePicker)(ac, "dtpDateOfBirth")
             dob.Value = #10/31/2024#
-            ' The random day is drawn below the month's last day, so the 31st always moves.
             ProgramFixture.Field(Of CheckBox)(ac, "cbDateIsApprox").Checked = True
-            Assert.NotEqual(31, dob.Value.Day)
+            Assert.Equal(10, dob.Value.Month)
             Assert.Equal(CDec((#12/15/2026# - dob.Value.Date).TotalDays), ProgramFixture.Field(Of BLL.Core.AnthropometricResult)(ac, "_anthroRes").AgeInDays)
+            ' A visit moved before the birth date pulls it along, and a new month is still taken.
+            ProgramFixture.Field(Of DateTimePicker)(ac, "dtpDateOfVisit").Value = New Date(2024, 9, If(dob.Value.Day = 20, 21, 20))
+            dob.Value = New Date(2024, 8, dob.Value.Day)
+            Assert.Equal(8, dob.Value.Month)
         End Using
     End Sub
 

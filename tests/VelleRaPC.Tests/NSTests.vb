@@ -207,6 +207,10 @@ Public Class NSTests
             Assert.Equal(New Date(2019, 12, 1), New Date(dob.Value.Year, dob.Value.Month, 1))
             dob.Value = New Date(2019, 6, dob.Value.Day) ' a new month keeps the drawn day
             Assert.Equal(Utils.GetLocalizedAgeFromMonths(18), Ctl(Of Label)(d, "lblAge").Text)
+            ' A visit moved before the birth date pulls it along, and a new month is still taken.
+            Ctl(Of Controls.NullableDateTimePicker)(d, "dtpDateOfVisit").Value = New Date(2019, 5, If(dob.Value.Day = 20, 21, 20))
+            dob.Value = New Date(2019, 4, dob.Value.Day)
+            Assert.Equal(4, dob.Value.Month)
         End Using
         ' A saved approximate date, opened again, takes a new month too.
         Dim r As New Record(s) With {.DateOfBirth = New Date(2019, 12, 15), .DateOfBirthIsApprox = True, .Date = _visit}

@@ -106,10 +106,11 @@ Partial Public Class ACMain
 
     Private Sub dtpDateOfVisit_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' A visit moved before the birth date pulls the birth date along. The handler is blocked
-        ' so no random day is drawn and _dobPrevDate is left unchanged.
+        ' so no random day is drawn; _dobPrevDate takes the new date.
         If dtpDateOfBirth.Value > dtpDateOfVisit.Value Then
             _dobBlockEvents = True
             dtpDateOfBirth.Value = dtpDateOfVisit.Value
+            _dobPrevDate = dtpDateOfBirth.Value
             _dobBlockEvents = False
         End If
         RefreshAge()
@@ -145,7 +146,7 @@ Partial Public Class ACMain
             _dobBlockEvents = False
         End If
         ' Records the accepted value so the next change can be checked for a day edit. It is only
-        ' updated here and when approximate is switched on.
+        ' updated here, when approximate is switched on and when the visit pulls the date along.
         _dobPrevDate = dtpDateOfBirth.Value
 
         RefreshAge()

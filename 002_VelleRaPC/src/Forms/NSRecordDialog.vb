@@ -347,6 +347,7 @@ Public Class NSRecordDialog
         If (dtpDateOfVisit.Value IsNot Nothing AndAlso dtpDateOfBirth.Value > dtpDateOfVisit.Value) Then
             Me._suspendEvents = True
             Me.dtpDateOfBirth.Value = dtpDateOfVisit.Value.Value
+            Me._dobPrevDate = Me.dtpDateOfBirth.Value
             Me._suspendEvents = False
         End If
         Me.RefreshAge()
