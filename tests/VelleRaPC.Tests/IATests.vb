@@ -207,6 +207,9 @@ Public Class IATests
             Field(Of TextBox)(ia, "txtFirstName").Text = "Changed"
             Run(ia, "tsbChildrenNew_Click", "Cancel")
             Assert.Equal("Changed", Field(Of TextBox)(ia, "txtFirstName").Text)
+            ' A save that fails keeps the child open with its edit.
+            WithoutDatabase(Sub() Run(ia, "tsbChildrenNew_Click", "Yes", "OK"))
+            Assert.Equal("Changed", Field(Of TextBox)(ia, "txtFirstName").Text)
             Run(ia, "tsbChildCancel_Click", "Yes")
             Assert.Equal("Ann", Field(Of TextBox)(ia, "txtFirstName").Text)
             Field(Of TextBox)(ia, "txtFirstName").Text = "Changed"

@@ -86,8 +86,11 @@ Public Class NSTests
             Field(Of TextBox)(f, "txtSurveyName").Text = "changed"
             Run(f, "tsbSurveyCancel_Click", Nothing, "Yes")
             Assert.Equal(name & "b", Field(Of TextBox)(f, "txtSurveyName").Text)
-            ' A change then New: the prompt's Yes saves it before the new survey opens.
+            ' A change then New: a save that fails keeps the survey open with the change.
             Field(Of TextBox)(f, "txtSurveyName").Text = name & "c"
+            WithoutDatabase(Sub() Run(f, "tsbSurveyNew_Click", Nothing, "Yes", "OK"))
+            Assert.Equal(name & "c", Field(Of TextBox)(f, "txtSurveyName").Text)
+            ' The prompt's Yes saves it before the new survey opens.
             Run(f, "tsbSurveyNew_Click", Nothing, "Yes")
             Assert.Contains(name & "c", Listed(f))
             Assert.Equal(0, Current(f).Records.Count)

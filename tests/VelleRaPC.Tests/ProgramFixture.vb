@@ -29,6 +29,17 @@ Public Class ProgramFixture
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
+    ''' <summary>Runs a job with the database file moved away, so that its saves fail.</summary>
+    Public Shared Sub WithoutDatabase(job As Action)
+        Dim db As String = Path.Combine(Folder, Program.DBFILE_SHORTNAME)
+        File.Move(db, db & ".away")
+        Try
+            job()
+        Finally
+            File.Move(db & ".away", db)
+        End Try
+    End Sub
+
     ''' <summary>Reads a private field of a form (its controls are private).</summary>
     Public Shared Function Field(Of T)(target As Object, name As String) As T
         Return CType(target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target), T)

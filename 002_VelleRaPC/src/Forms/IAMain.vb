@@ -1291,8 +1291,8 @@ Namespace Forms
     End Function
 
     ''' <summary>
-    ''' Returns False only when no sex is chosen. A failure in ApplyDataChanges is shown and logged,
-    ''' and the method still returns True and reloads the list.
+    ''' Returns False when no sex is chosen, or when ApplyDataChanges fails; the failure is shown
+    ''' and logged.
     ''' </summary>
     Private Function SaveCurrentChild() As Boolean
       ' Check errors
@@ -1327,6 +1327,7 @@ Namespace Forms
         Catch ex As Exception
           Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
           Tools.XMLLog.Log(DateTime.Now, Tools.XMLLog.LogLevel.Error, String.Format("{0}" & Constants.vbNewLine & Constants.vbNewLine & "Stack trace: {1}", ex.Message, ex.StackTrace))
+          Return False
         End Try
 
         Me.lblChildTitle.Text = String.Format(Resources.Texts.IAMain_ChildTitle, _currentChild.DisplayName)

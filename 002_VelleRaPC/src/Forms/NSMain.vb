@@ -328,8 +328,8 @@ Namespace Forms
         End Function
 
         ''' <summary>
-        ''' Returns False only when the survey has no name. A failure in ApplyDataChanges is shown
-        ''' and logged, and the list is still reloaded.
+        ''' Returns False when the survey has no name, or when ApplyDataChanges fails; the failure
+        ''' is shown and logged.
         ''' </summary>
         Private Function SaveCurrentSurvey() As Boolean
             If _currentSurvey.Name Is Nothing OrElse _currentSurvey.Name.Trim.Length = 0 Then
@@ -342,6 +342,7 @@ Namespace Forms
                 Catch ex As Exception
                     Utils.ShowErrorBox(Resources.Texts._Msg_SaveError)
                     BLL.Tools.XMLLog.Log(DateTime.Now, BLL.Tools.XMLLog.LogLevel.Error, String.Format("{0}" & vbCrLf & vbCrLf & "Stack trace: {1}", ex.Message, ex.StackTrace))
+                    Return False
                 End Try
             End Using
             ' Saving removes any record filter, so the grid is rebound in full.
