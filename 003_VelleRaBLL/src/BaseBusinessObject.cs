@@ -21,7 +21,7 @@ namespace VelleRa.BLL
       Deleted
     }
 
-    protected BaseBusinessObject.DataState state;
+    protected internal BaseBusinessObject.DataState state;
 
     /// <summary>
     /// Loads data from the database.

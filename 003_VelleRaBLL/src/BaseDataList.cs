@@ -91,20 +91,33 @@ namespace VelleRa.BLL
     /// <param name="trx">DB transaction to use.</param>
     public void ApplyDataChanges(IDbTransaction trx)
     {
-      // Delete removed objects
-      for (int i = 0; i < _deletedItems.Count; i++)
+      // The states are kept so that, when an item fails and the transaction is rolled back,
+      // the items saved before it are saved again on the next try.
+      List<BaseBusinessObject.DataState> states = this.ConvertAll(bo => bo.State);
+      try
       {
-        T bo = _deletedItems[i];
-        bo.ApplyDataChanges(trx);
+        // Delete removed objects
+        for (int i = 0; i < _deletedItems.Count; i++)
+        {
+          T bo = _deletedItems[i];
+          bo.ApplyDataChanges(trx);
+        }
+
+        // Update objects
+        for (int i = 0; i < this.Count; i++)
+        {
+          T bo = this[i];
+          bo.ApplyDataChanges(trx);
+        }
+      }
+      catch (Exception)
+      {
+        _deletedItems.ForEach(bo => bo.SetDeleted());
+        for (int i = 0; i < this.Count; i++)
+          this[i].state = states[i];
+        throw;
       }
       _deletedItems.Clear();
-
-      // Update objects
-      for (int i = 0; i < this.Count; i++)
-      {
-        T bo = this[i];
-        bo.ApplyDataChanges(trx);
-      }
 
       _state = BaseBusinessObject.DataState.Unchanged;
     }

@@ -38,6 +38,20 @@ namespace VelleRa.Tests
         }
 
         [Fact]
+        public void ListSaveThatFailsOnALaterChildKeepsItsDeletionAndAdditionForTheNextTry()
+        {
+            string tag = DatabaseFixture.Unique();
+            Child gone = Save(tag, 9101, false), broken = Save(tag, 9102, false);
+            BaseDataList<Child> list = new BaseDataList<Child> { gone, new Child { LastName = tag, DisplayID = 9103, Sex = Gender.Girl }, broken };
+            list.RemoveWithDelete(gone);
+            broken.Sex = Gender.Undefined; // its update throws
+            Assert.ThrowsAny<Exception>(() => list.ApplyDataChanges());
+            broken.Sex = Gender.Boy;
+            list.ApplyDataChanges();
+            Assert.Equal(new[] { 9102, 9103 }, Child.SearchChildren(null, tag + "*", Gender.Undefined, null, null, false, null, null).Select(c => c.DisplayID.Value).OrderBy(i => i).ToArray());
+        }
+
+        [Fact]
         public void ExportWritesEachFormatAndTheXmlImportsBack()
         {
             string tag = DatabaseFixture.Unique();
