@@ -1219,12 +1219,12 @@ namespace VelleRa.BLL.Core
                 {
                     // This is the LMS transform: z = ((Y/M)^L - 1) / (L*S). It is computed in
                     // double and cast back to decimal, and the cast throws OverflowException on
-                    // NaN or infinity; the catch below turns that into an unknown value. The L = 0
-                    // branch does not use the log form.
+                    // NaN or infinity; the catch below turns that into an unknown value. L = 0
+                    // takes the log form, z = ln(Y/M)/S.
                     if (refDat.L != 0)
                         indVal.Z = ((decimal)Math.Pow((double)(refDat.Y / refDat.M), (double)refDat.L) - 1) / (refDat.L * refDat.S);
                     else
-                        indVal.Z = (decimal)Math.Pow((double)(refDat.Y / refDat.M), (double)refDat.L);
+                        indVal.Z = (decimal)Math.Log((double)(refDat.Y / refDat.M)) / refDat.S;
 
 
                     //Correction if zScore is < -3 or > 3
